@@ -1,0 +1,54 @@
+Partial Class VideoSearch
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents cbSearch As EZFP_Button
+    Friend WithEvents cbClear As EZFP_Button
+    Friend WithEvents tabTags As EZFP_TabControl
+    Friend WithEvents cbNewTagGroup As EZFP_Button
+    Friend WithEvents cbDeleteTagGroup As EZFP_Button
+    Friend WithEvents cbApplyTagPreset As EZFP_Button
+    Friend WithEvents lblExactMatch As System.Windows.Forms.Label
+    Friend WithEvents TabControl3 As EZFP_TabControl
+    Friend WithEvents pnlTagOptions As System.Windows.Forms.Panel
+    Friend WithEvents pnlTagOptionsMovies As System.Windows.Forms.Panel
+    Friend WithEvents pnlTagOptionsPictures As System.Windows.Forms.Panel
+    Friend WithEvents cmbMovieDate As System.Windows.Forms.ComboBox
+    Friend WithEvents dtpMovieDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmbMovieFilesize As System.Windows.Forms.ComboBox
+    Friend WithEvents nMovieFilesize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cmbMovieWidth As System.Windows.Forms.ComboBox
+    Friend WithEvents chkMovieDate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMovieFilesize As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMovieWidth As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMovieHeight As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbMovieHeight As System.Windows.Forms.ComboBox
+    Friend WithEvents chkMovieKbps As System.Windows.Forms.CheckBox
+    Friend WithEvents nMovieKbps As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cmbMovieKBPS As System.Windows.Forms.ComboBox
+    Friend WithEvents chkMovieLength As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbMovieLength As System.Windows.Forms.ComboBox
+    Friend WithEvents nMovieLength As System.Windows.Forms.DateTimePicker
+    Friend WithEvents chkMovieType As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbMovieType As System.Windows.Forms.ComboBox
+    Friend WithEvents chkMovieRating As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbPictureType As System.Windows.Forms.ComboBox
+    Friend WithEvents chkPictureType As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPictureHeight As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbPictureHeight As System.Windows.Forms.ComboBox
+    Friend WithEvents chkPictureWidth As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPictureFilesize As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPictureDate As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbPictureWidth As System.Windows.Forms.ComboBox
+    Friend WithEvents nPictureFilesize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cmbPictureFilesize As System.Windows.Forms.ComboBox
+    Friend WithEvents dtpPictureDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmbPictureDate As System.Windows.Forms.ComboBox
+    Friend WithEvents chkPictureRating As System.Windows.Forms.CheckBox
+    Friend WithEvents EzfP_BorderPanel1 As EZFP_BorderPanel
+    Friend WithEvents EzfP_BorderPanel2 As EZFP_BorderPanel
+    Friend WithEvents chkMovieSearchUnion As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPictureSearchUnion As System.Windows.Forms.CheckBox
+    Friend WithEvents nMovieWidth As System.Windows.Forms.ComboBox
+    Friend WithEvents nMovieHeight As System.Windows.Forms.ComboBox
+    Friend WithEvents nPictureHeight As System.Windows.Forms.ComboBox
+End Class

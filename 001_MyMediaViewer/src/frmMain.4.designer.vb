@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits EZFPExtendedForm
+
+    Friend WithEvents X3ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X2ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X3ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X4ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X2ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X4ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X5ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X5ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X2ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents X3ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlBottomBorder As System.Windows.Forms.Panel
+    Friend WithEvents pnlRightBorder As System.Windows.Forms.Panel
+    Friend WithEvents pnlLeftBorder As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopBorder As DoubleBufferedPanel
+    Friend WithEvents pnlBackFill As System.Windows.Forms.Panel
+    Friend WithEvents FilePropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilePropertiesToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeDatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeFileDatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectAllToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenamePictureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangePositionInPlaylistToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddTagsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddTagsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents wbFolderVids As EZFP_Webbrowser
+    Friend WithEvents OpenFolderInExplorerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents wbFolderPics As EZFP_Webbrowser
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents SavePlaylistTom3uToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefreshFolderCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents bgwFolderListing As System.ComponentModel.BackgroundWorker
+    Friend WithEvents splitVideoFolderTags As System.Windows.Forms.SplitContainer
+    Friend WithEvents wbTagsVids As EZFP_Webbrowser
+    Friend WithEvents splitPictureFolderTags As System.Windows.Forms.SplitContainer
+    Friend WithEvents wbTagsPics As EZFP_Webbrowser
+    Friend WithEvents pnlVidTagsHeader As DoubleBufferedPanel
+    Friend WithEvents lblVidTagsHeaderEC As System.Windows.Forms.Label
+    Friend WithEvents pnlVidFoldersHeader As DoubleBufferedPanel
+    Friend WithEvents lblVidFoldersHeaderEC As System.Windows.Forms.Label
+    Friend WithEvents pnlPicTagsHeader As DoubleBufferedPanel
+End Class

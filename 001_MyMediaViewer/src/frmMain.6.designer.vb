@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits EZFPExtendedForm
+
+    Friend WithEvents bgwLoadImagePage As System.ComponentModel.BackgroundWorker
+    Friend WithEvents FindDuplicateVideosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolBarStrip2 As CustomizableToolStrip
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tbProgramOptionsDropDown As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SlideshowDropDownButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents UpdateVideoPathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateImagePathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewImageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bgwImageProps As System.ComponentModel.BackgroundWorker
+    Friend WithEvents bgwVideoProps As System.ComponentModel.BackgroundWorker
+    Friend WithEvents optVidOptions5 As System.Windows.Forms.RadioButton
+    Friend WithEvents AddToWatchLaterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsBackgroundProcessStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsBackgroundProgress As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents DeleteCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents MoveFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrOpenURL As System.Windows.Forms.Timer
+    Friend WithEvents tbBrowser As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PurchaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents splitVideoWeb As System.Windows.Forms.SplitContainer
+    Friend WithEvents wbVideoScenes As EZFP_Webbrowser
+    Friend WithEvents pnlVideoLeftHeader As DoubleBufferedPanel
+    Friend WithEvents lblVideoLeftPanel As System.Windows.Forms.Label
+    Friend WithEvents pnlPictureLeftHeader As DoubleBufferedPanel
+    Friend WithEvents lblPictureLeftPanel As System.Windows.Forms.Label
+    Friend WithEvents pnlVidScenesHeader As DoubleBufferedPanel
+    Friend WithEvents pbVidScenesHeaderOptions As System.Windows.Forms.PictureBox
+    Friend WithEvents lblVidScenesHeaderEC As System.Windows.Forms.Label
+    Friend WithEvents pnlVideoScenes As DoubleBufferedPanel
+    Friend WithEvents pnlVideoWeb As DoubleBufferedPanel
+    Friend WithEvents pnlPictureWeb As DoubleBufferedPanel
+    Friend WithEvents ShowScenesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowScenesToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenContainingFolderToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlSpacer1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSpacer2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSpacer4 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSpacer3 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSpacer5 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSpacer6 As System.Windows.Forms.Panel
+End Class

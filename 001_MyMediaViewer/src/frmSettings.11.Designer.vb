@@ -1,0 +1,57 @@
+Partial Class frmSettings
+    Inherits MyMediaViewer.EZFPManagedContainer
+
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbThumbDirCustom As System.Windows.Forms.RadioButton
+    Friend WithEvents rbThumbDirSame As System.Windows.Forms.RadioButton
+    Friend WithEvents cbThumbnailDirPrompt As EZFP_Button
+    Friend WithEvents txtThumbDir As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkMouseMoveActions As System.Windows.Forms.CheckBox
+    Friend WithEvents btnMovePlayerSelect As EZFP_Button
+    Friend WithEvents txtCustomVideoPlayer As System.Windows.Forms.TextBox
+    Friend WithEvents rbMoviePlayerCustom As System.Windows.Forms.RadioButton
+    Friend WithEvents rbMoviePlayerWMP As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkAlwaysFullscreen As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboRefreshPrompt As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents cmboFavRating As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkSearchPictureMovies As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents lstSavedSlideShows As System.Windows.Forms.ListBox
+    Friend WithEvents cbPlaySlideshow As EZFP_Button
+    Friend WithEvents cbRemoveSlideshow As EZFP_Button
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbApplyPassword As EZFP_Button
+    Friend WithEvents txtOldPassword As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtConfirmPassword As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtNewPassword As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbDisplayContent As EZFP_Button
+    Friend WithEvents chkSaveFormSettings As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMinimizeTaskbar As System.Windows.Forms.CheckBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtVideoFileTypes As System.Windows.Forms.TextBox
+    Friend WithEvents txtThumbName As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents chkVidContScroll As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPicContScroll As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboSlideshowDisplay As System.Windows.Forms.ComboBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents cmboSlideShowSpeed As System.Windows.Forms.ComboBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents chkSlideshowBorder As System.Windows.Forms.CheckBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cbDeleteUserContent As EZFP_Button
+    Friend WithEvents cmboPicFavRating As System.Windows.Forms.ComboBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cbDeleteThumbs As EZFP_Button
+    Friend WithEvents cmboClickThumbnail As System.Windows.Forms.ComboBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents cbViewAppLog As EZFP_Button
+    Friend WithEvents chkAppLog As System.Windows.Forms.CheckBox
+    Friend WithEvents cbClearAppLog As EZFP_Button
+    Friend WithEvents txtPictureFilter As System.Windows.Forms.TextBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents cmboPictureSort As System.Windows.Forms.ComboBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents panelTagValues As System.Windows.Forms.Panel
+    Friend WithEvents lstMovieTagValues As System.Windows.Forms.ListBox
+    Friend WithEvents cbDeleteMovieTagValue As EZFP_Button
+    Friend WithEvents cbAddMovieTagValue As EZFP_Button
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents panelTagCategories As System.Windows.Forms.Panel
+    Friend WithEvents cbDeleteMovieTagCategory As EZFP_Button
+    Friend WithEvents cbAddMovieTagCategory As EZFP_Button
+    Friend WithEvents txtMovieTagImgSize As System.Windows.Forms.DomainUpDown
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cbImportMovieCategories As EZFP_Button
+    Friend WithEvents OpenFileDialog2 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents chkSlideThumbPick As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboSlideShowSpeed1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents cmboVTTimeStamp As System.Windows.Forms.ComboBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents txtDefaultFolderThumb As System.Windows.Forms.TextBox
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents chkShowPicOptions As System.Windows.Forms.CheckBox
+    Friend WithEvents chkThumbView As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseThumbSpawnProcess As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowMovieName As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoUpdate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkmmFFwd As System.Windows.Forms.CheckBox
+    Friend WithEvents chkmmAddFavorite As System.Windows.Forms.CheckBox
+    Friend WithEvents chkmmFavorite As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents chkmmRandom As CheckBox
+    Friend WithEvents chkmmRwnd As CheckBox
+    Friend WithEvents Label54 As Label
+    Friend WithEvents cmboNumVideoThumbProcesses As ComboBox
+    Friend WithEvents cbRenameMovieTagValue As EZFP_Button
+    Friend WithEvents chkSortFolders As CheckBox
+    Friend WithEvents cbRenameMovieTagCategory As EZFP_Button
+    Friend WithEvents chkEnableKeyboardShortcuts As CheckBox
+    Friend WithEvents TabPage11 As TabPage
+    Friend WithEvents wbColorPicker As EZFP_Webbrowser
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents chkToggleMovieListToolbar As CheckBox
+    Friend WithEvents cmboIEVersion As ComboBox
+    Friend WithEvents tmrUpdateColors As Timer
+    Friend WithEvents txtTagExclusion As TextBox
+    Friend WithEvents Label57 As Label
+    Friend WithEvents hkFullScreenHotKey As EZFP_HotKey
+    Friend WithEvents Label56 As Label
+    Friend WithEvents Panel11 As Panel
+    Friend WithEvents TabControl3 As EZFP_TabControl
+    Friend WithEvents TabPage12 As TabPage
+    Friend WithEvents TabPage13 As TabPage
+    Friend WithEvents chkExcludeCapStart As CheckBox
+    Friend WithEvents chkExcludeCapAll As CheckBox
+    Friend WithEvents Label58 As Label
+    Friend WithEvents Panel12 As Panel
+    Friend WithEvents txtTagExclusionBypass As TextBox
+    Friend WithEvents Label61 As Label
+    Friend WithEvents chkPictureFullPath As CheckBox
+    Friend WithEvents cmboDropShadow As ComboBox
+    Friend WithEvents Label62 As Label
+    Friend WithEvents cbOptimizePicPerformance As EZFP_Button
+    Friend WithEvents cbOptimizePicGUI As EZFP_Button
+    Friend WithEvents cmboVidScrollRefresh As ComboBox
+    Friend WithEvents Label63 As Label
+    Friend WithEvents FontDialog1 As FontDialog
+    Friend WithEvents txtThumbFont As TextBox
+    Friend WithEvents cbSelectThumbFont As EZFP_Button
+    Friend WithEvents cbSelectTimestampFont As EZFP_Button
+    Friend WithEvents txtTimestampFont As TextBox
+    Friend WithEvents txtThumbFont1 As TextBox
+    Friend WithEvents txtTimestampFont1 As TextBox
+    Friend WithEvents cbRenameSlideshow As EZFP_Button
+    Friend WithEvents chkForcePicDimensions As CheckBox
+    Friend WithEvents chkEnableMenuIcons As CheckBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cmboImportPreset As ComboBox
+    Friend WithEvents cbDeleteThumbs2 As EZFP_Button
+    Friend WithEvents cbDeleteThumbs1 As EZFP_Button
+End Class

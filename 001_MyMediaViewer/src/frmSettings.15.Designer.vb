@@ -1,0 +1,51 @@
+Partial Class frmSettings
+    Inherits MyMediaViewer.EZFPManagedContainer
+
+    Friend WithEvents PopupTreeMenu As MyMediaViewer.CustomizableContextMenuStrip
+    Friend WithEvents AddCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddPicturePathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeletePicturePathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdatePicturePathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolsepPictures As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cbNewPictureCategory As System.Windows.Forms.LinkLabel
+    Friend WithEvents toolsepPictures2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chkEmulateBrowserVersion As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboNumPicThumbGens As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmboHeaderMenuItems As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents chkMouseOverPreview As System.Windows.Forms.CheckBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents txtRecentlyWatchedDays As System.Windows.Forms.TextBox
+    Friend WithEvents btnSlideShowScreenSaver As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbCloseSettings As MyMediaViewer.EZFP_Button
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtShowMeHotKey As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents txtHideMeHotkey As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents txtCloseWindowsHotKey As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents chkSlideshowSingle As System.Windows.Forms.CheckBox
+    Friend WithEvents TabControl1 As MyMediaViewer.DotNetBarTabcontrol
+    Friend WithEvents pnlPaintIt As MyMediaViewer.DoubleBufferedPanel
+    Friend WithEvents chkHoverMovieListThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox15 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbThumbnailGenerator2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbThumbnailGenerator3 As System.Windows.Forms.RadioButton
+    Friend WithEvents chkDisplayThumbHeader As System.Windows.Forms.CheckBox
+    Friend WithEvents txtVidThumbCols As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtVidThumbRows As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents txtVidThumbWidth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtVidThumbHeight As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtVideoThumbBorderWidth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents ColorDialog1 As ColorDialog
+    Friend WithEvents cbPreviewVideoThumbnail As EZFP_Button
+    Friend WithEvents rbEZFPMediaPlayer2 As System.Windows.Forms.RadioButton
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents rbEZFPMediaPlayer3 As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox16 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbResetVideoFiletypes As EZFP_Button
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel17 As System.Windows.Forms.Panel
+    Friend WithEvents Panel16 As System.Windows.Forms.Panel
+    Friend WithEvents cbAdvancedVideoSettings As EZFP_Button
+    Friend WithEvents Panel18 As System.Windows.Forms.Panel
+    Friend WithEvents Panel19 As System.Windows.Forms.Panel
+    Friend WithEvents Panel21 As System.Windows.Forms.Panel
+    Friend WithEvents Panel20 As System.Windows.Forms.Panel
+    Friend WithEvents chkBackNavigation As System.Windows.Forms.CheckBox
+    Friend WithEvents cbMovieThumbnailer As EZFP_Button
+    Friend WithEvents cbAddVideoFolder As EZFP_Button
+    Friend WithEvents cbAddNewPictureCategory As EZFP_Button
+    Friend WithEvents cbAddNewPictureFolder As EZFP_Button
+    Friend WithEvents cbExpandAllPictureNodes As EZFP_Button
+    Friend WithEvents cbCollapseAllPictureNodes As EZFP_Button
+    Friend WithEvents GroupBox17 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkScaleLightbox As System.Windows.Forms.CheckBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents nLightBoxImageScale As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkMoviesPageDivider As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPicturesPageDivider As System.Windows.Forms.CheckBox
+    Friend WithEvents chkVideoThumbnailMaxSize As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSmoothScrolling As System.Windows.Forms.CheckBox
+    Friend WithEvents cbSmoothScrollSettings As EZFP_Button
+    Friend WithEvents cbPatchContentCasing As EZFP_Button
+    Friend WithEvents cbApplyThumbname As EZFP_Button
+    Friend WithEvents chkFolderOnlyLastSubfolder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoRefreshPictures As System.Windows.Forms.CheckBox
+    Friend WithEvents cbDisableLongRuningScriptMsg As EZFP_Button
+    Friend WithEvents chkFolderTagSearchClearsOptions As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowMouseoverFolderThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDisplayVideoTitle As System.Windows.Forms.CheckBox
+    Friend WithEvents cbImportTitleFromVideos As EZFP_Button
+    Friend WithEvents cbRefreshImageTotals As EZFP_Button
+    Friend WithEvents thumbforecolor As System.Windows.Forms.Label
+    Friend WithEvents thumbbackcolor As System.Windows.Forms.Label
+    Friend WithEvents Panel22 As System.Windows.Forms.Panel
+    Friend WithEvents lblTheme As System.Windows.Forms.Label
+    Friend WithEvents cbSaveTheme As EZFP_Button
+    Friend WithEvents GroupBox19 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkImageFolderRefreshSchedule As System.Windows.Forms.CheckBox
+    Friend WithEvents dtEZFPRefreshSchedule As System.Windows.Forms.DateTimePicker
+End Class

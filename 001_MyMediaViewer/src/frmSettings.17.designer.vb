@@ -1,0 +1,61 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents chkVideoFolderRefreshSchedule As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox20 As System.Windows.Forms.GroupBox
+    Friend WithEvents grpMiscSettings As System.Windows.Forms.GroupBox
+
+    Friend WithEvents chkUseOldFolderView As System.Windows.Forms.CheckBox
+    Friend WithEvents cbClearVCache As EZFP_Button
+    Friend WithEvents lblPicCache3 As System.Windows.Forms.Label
+    Friend WithEvents bgwImageCacheCount As System.ComponentModel.BackgroundWorker
+    Friend WithEvents chkRefreshImageThumbnails As System.Windows.Forms.CheckBox
+    Friend WithEvents cbRefreshImageCacheCount As EZFP_Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents hkForwardSmall As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents nhkForwardSmall As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nhkForwardLarge As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents hkForwardLarge As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents nhkBackwardLarge As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents hkBackwardLarge As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents nhkBackwardSmall As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents hkBackwardSmall As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents hkNext As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents hkPrevious As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents hkPlayPause As MyMediaViewer.EZFP_HotKey
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkEZFPMediaKeys As System.Windows.Forms.CheckBox
+    Friend WithEvents chkVideoFileAssociations As System.Windows.Forms.CheckBox
+    Friend WithEvents OpenFileDialog3 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents nNavigationHistorySavedObjects As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents chkMainPanelSlide As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel23 As System.Windows.Forms.Panel
+    Friend WithEvents tabCustomMediaPlayer As MyMediaViewer.EZFP_TabControl
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents lstvCustomMediaPlayer As MyMediaViewer.ListViewCheckBoxes.MyListView
+    Friend WithEvents mediaplayername As System.Windows.Forms.ColumnHeader
+    Friend WithEvents commandline As System.Windows.Forms.ColumnHeader
+    Friend WithEvents instancetype As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Panel24 As System.Windows.Forms.Panel
+    Friend WithEvents exename As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cbDeleteCustomPlayer As EZFP_Button
+    Friend WithEvents cbAddNewCustomPlayer As EZFP_Button
+    Friend WithEvents Panel25 As System.Windows.Forms.Panel
+    Friend WithEvents pnlVideoFoldersBottom As System.Windows.Forms.Panel
+    Friend WithEvents hotkey As System.Windows.Forms.ColumnHeader
+    Friend WithEvents clipcommandline As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkAlwaysMakeCustomPlayerDefault As System.Windows.Forms.CheckBox
+    Friend WithEvents lblPreview As System.Windows.Forms.Label
+    Friend WithEvents chkNoGifAnimations As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage28 As System.Windows.Forms.TabPage
+End Class

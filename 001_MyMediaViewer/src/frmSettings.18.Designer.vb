@@ -1,0 +1,57 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents TabPage29 As System.Windows.Forms.TabPage
+    Friend WithEvents pnlFontCSSbottom As System.Windows.Forms.Panel
+    Friend WithEvents cbApplyCustomCSS As EZFP_Button
+    Friend WithEvents pnlFontCSS As System.Windows.Forms.Panel
+    Friend WithEvents cbSwitchDB As EZFP_Button
+    Friend WithEvents Panel29 As System.Windows.Forms.Panel
+    Friend WithEvents Panel30 As System.Windows.Forms.Panel
+    Friend WithEvents Panel32 As System.Windows.Forms.Panel
+    Friend WithEvents Panel33 As System.Windows.Forms.Panel
+    Friend WithEvents Panel34 As System.Windows.Forms.Panel
+    Friend WithEvents Panel35 As System.Windows.Forms.Panel
+    Friend WithEvents cbMoveTagToCategory As EZFP_Button
+    Friend WithEvents imlVideoPlayers As System.Windows.Forms.ImageList
+    Friend WithEvents cbEditCustomPlayer As EZFP_Button
+    Friend WithEvents cbFontHelp As EZFP_Button
+    Friend WithEvents txtUserStats As System.Windows.Forms.TextBox
+    Friend WithEvents cbShowUserStats As EZFP_Button
+    Friend WithEvents chkLoadLastVideoView As System.Windows.Forms.CheckBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Panel26 As System.Windows.Forms.Panel
+    Friend WithEvents lblWMPErrorMsg As System.Windows.Forms.Label
+    Friend WithEvents chkDontMakeThumbnailsForCustom As System.Windows.Forms.CheckBox
+    Friend WithEvents cbExportTagCategory As EZFP_Button
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents GroupBox22 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbHoverPreview2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbHoverPreview1 As System.Windows.Forms.RadioButton
+    Friend WithEvents cmboHoverPreviewThumbnails As System.Windows.Forms.ComboBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents cmboHoverPreviewSpeed As System.Windows.Forms.ComboBox
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents chkHoverPreviewTimeStamp As System.Windows.Forms.CheckBox
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents txtExistingVideoThumbnail As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox23 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkHoverThumbnailsDelay As System.Windows.Forms.CheckBox
+    Friend WithEvents cbKeywordFix As EZFP_Button
+    Friend WithEvents gbDatabaseFixes As System.Windows.Forms.GroupBox
+    Friend WithEvents cbUndoKeywordFix As EZFP_Button
+    Friend WithEvents chkSearchForMatchingContent As System.Windows.Forms.CheckBox
+    Friend WithEvents chkHighlightVideoNotFound As System.Windows.Forms.CheckBox
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents txtImageFileTypes As System.Windows.Forms.TextBox
+    Friend WithEvents cbResetImageFiletypes As EZFP_Button
+    Friend WithEvents cbAddTagImage As EZFP_Button
+    Friend WithEvents picTagImage As System.Windows.Forms.PictureBox
+    Friend WithEvents SelectTagImageDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents lstvTagCategories As EZFP_Listview
+    Friend WithEvents colTagCategory As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colVideos As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colImages As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkVideoPageCaching As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImagePageCaching As System.Windows.Forms.CheckBox
+End Class

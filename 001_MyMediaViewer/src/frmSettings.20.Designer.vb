@@ -1,0 +1,51 @@
+Partial Public Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents lblPluginDescription As System.Windows.Forms.Label
+    Friend WithEvents colKey As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Panel13 As System.Windows.Forms.Panel
+    Friend WithEvents cbInstallPlugin As EZFP_Button
+    Friend WithEvents Panel14 As System.Windows.Forms.Panel
+    Friend WithEvents cbSetDefaultCustomPlayer As EZFP_Button
+    Friend WithEvents imlPlugins As System.Windows.Forms.ImageList
+    Friend WithEvents wbSettingsFolderVids As EZFP_Webbrowser
+    Friend WithEvents pnlVideoFoldersExpandCollapse As System.Windows.Forms.Panel
+    Friend WithEvents cbCollapseAllVideoNodes As EZFP_Button
+    Friend WithEvents cbExpandAllVideoNodes As EZFP_Button
+    Friend WithEvents cbUncheckAllVideoFolders As EZFP_Button
+    Friend WithEvents cbCheckAllVideoFolders As EZFP_Button
+    Friend WithEvents pnlVideoFolderDragDropTarget As TransparentPanel
+    Friend WithEvents wbSettingsFolderPics As EZFP_Webbrowser
+    Friend WithEvents pnlImageFolderDragDropTarget As TransparentPanel
+    Friend WithEvents ShowFolderInExplorerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbRefreshVideoFolders As EZFP_Button
+    Friend WithEvents cbRefreshImageFolders As EZFP_Button
+    Friend WithEvents cbEZFPSetDefaultFileAssociations As EZFP_Button
+    Friend WithEvents chkEZFPSetDefaultFileAssociations As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBackgroundRefreshCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents colDescription As System.Windows.Forms.ColumnHeader
+    Friend WithEvents linkPlugin As System.Windows.Forms.LinkLabel
+    Friend WithEvents colWebsite As System.Windows.Forms.ColumnHeader
+    Friend WithEvents MoveToDifferentCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbToggleShowPassword As EZFP_Button
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents chkPageSelectionControls As System.Windows.Forms.CheckBox
+    Friend WithEvents cbAddNewVideoCategory As EZFP_Button
+    Friend WithEvents chkClipVideoCategoryThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkClipVideoFolderThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkVideoFullPath As System.Windows.Forms.CheckBox
+    Friend WithEvents cbDeleteVideoCache4 As EZFP_Button
+    Friend WithEvents cbDeleteVideoCache5 As EZFP_Button
+    Friend WithEvents lblPicCache8 As System.Windows.Forms.Label
+    Friend WithEvents lblPicCache9 As System.Windows.Forms.Label
+    Friend WithEvents btnClearVideoCategoryFolderCountCache As EZFP_Button
+    Friend WithEvents lblPicCache10 As System.Windows.Forms.Label
+    Friend WithEvents cbClearAllCache As EZFP_Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents hkClipStart As EZFP_HotKey
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents hkClipEnd As EZFP_HotKey
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents hkClipCreate As EZFP_HotKey
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents hkBookmarkCreate As EZFP_HotKey
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents hkBookmarkToggle As EZFP_HotKey
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents hkBookmarkPrevious As EZFP_HotKey
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents hkBookmarkNext As EZFP_HotKey
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents cmboOptionMiddleClick As System.Windows.Forms.ComboBox
+    Friend WithEvents popupTagImage As MyMediaViewer.CustomizableContextMenuStrip
+    Friend WithEvents TagImage_FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TagImage_FromQuickAccessToolStripMenuItem As EZFP_ToolStripMenuItem
+    Friend WithEvents TabPage14 As System.Windows.Forms.TabPage
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents pnlFolderMaintenance As System.Windows.Forms.Panel
+    Friend WithEvents folderMaintenanceOldPath As System.Windows.Forms.ComboBox
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents folderMaintenanceSelectNewPath As MyMediaViewer.EZFP_Button
+    Friend WithEvents folderMaintenanceNewPath As System.Windows.Forms.ComboBox
+    Friend WithEvents folderMaintenanceSelectOldPath As MyMediaViewer.EZFP_Button
+    Friend WithEvents folderMaintenanceUpdateVideos As System.Windows.Forms.CheckBox
+    Friend WithEvents folderMaintenanceUpdateImages As System.Windows.Forms.CheckBox
+    Friend WithEvents folderMaintenanceRunUpdate As MyMediaViewer.EZFP_Button
+    Friend WithEvents ImportFileToDirectoryRatio As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents chkUseOldImportProcess As System.Windows.Forms.CheckBox
+    Friend WithEvents cbMPlayerFix As MyMediaViewer.EZFP_Button
+    Friend WithEvents chkShowVideoCategoryCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowVideoFolderCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowImageFolderCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowImageCategoryCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkChangeApplicationTitle As System.Windows.Forms.CheckBox
+    Friend WithEvents cbBackupDatabase As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbBackupDatabase1 As MyMediaViewer.EZFP_Button
+    Friend WithEvents grpImportConfiguration As System.Windows.Forms.GroupBox
+    Friend WithEvents Label91 As System.Windows.Forms.Label
+    Friend WithEvents ImportTimeout As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cbDeletePlugin As EZFP_Button
+    Friend WithEvents chkClipVideoTagCategoryThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowVideoTagCategoryCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowImageTagCategoryCounts As System.Windows.Forms.CheckBox
+    Friend WithEvents chkClipImageTagCategoryThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoGenTagThumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAlwaysShowMediaExtension As System.Windows.Forms.CheckBox
+    Friend WithEvents UrlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label92 As System.Windows.Forms.Label
+    Friend WithEvents hkToggleSlowMoHotKey As EZFP_HotKey
+    Friend WithEvents chkSaveCustomImageCacheToDB As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboSelectTheme As EZFP_ComboBoxIcon
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents ImageListThemes As System.Windows.Forms.ImageList
+    Friend WithEvents wbFonts As MyMediaViewer.EZFP_Webbrowser
+    Friend WithEvents chkBypassFFMPEG As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseOldStripCharacters As System.Windows.Forms.CheckBox
+    Friend WithEvents cbImageFilesizeFix As MyMediaViewer.EZFP_Button
+    Friend WithEvents nImageFilesizeFix As System.Windows.Forms.NumericUpDown
+    Friend WithEvents rbThumbDirDatabase As System.Windows.Forms.RadioButton
+    Friend WithEvents cbApplyThumbLocation As MyMediaViewer.EZFP_Button
+    Friend WithEvents bgwMoveVideoThumbnails As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cbResetTagCategoryPresets As MyMediaViewer.EZFP_Button
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PasteThumbnailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkWatchLaterSort As System.Windows.Forms.CheckBox
+    Friend WithEvents picPluginLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents chkUseOldMediaDetailsProcess As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBypassFormMoveTimerToggle As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBypassRememberFolderSort As System.Windows.Forms.CheckBox
+    Friend WithEvents panelHidden1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlHidden2 As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox14 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbRestoreCustomImages As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbBackupCustomImages As MyMediaViewer.EZFP_Button
+    Friend WithEvents pnlHidden3 As System.Windows.Forms.Panel
+    Friend WithEvents rbThumbnailHoverPreview0 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbThumbnailHoverPreview1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbThumbnailHoverPreview2 As System.Windows.Forms.RadioButton
+    Friend WithEvents cmboHoverPreviewThumbnailsVideoDuration As System.Windows.Forms.ComboBox
+    Friend WithEvents Label96 As System.Windows.Forms.Label
+    Friend WithEvents lblVideoPreviewCache As System.Windows.Forms.Label
+    Friend WithEvents cbDeleteVideoCache6 As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbDeleteVideoCache7 As MyMediaViewer.EZFP_Button
+    Friend WithEvents lblTotalDBSize As System.Windows.Forms.Label
+    Friend WithEvents cbCompactDatabase As MyMediaViewer.EZFP_Button
+    Friend WithEvents chkBackgroundGenerateVideoPreviewGif As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBackgroundGenerateVideoPreviewHighQuality As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowEazyflixpixTips As System.Windows.Forms.CheckBox
+    Friend WithEvents lblHideShowHotkey As System.Windows.Forms.Label
+    Friend WithEvents chkEnablePerformanceLog As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkNewPerformanceLog As System.Windows.Forms.CheckBox
+    Friend WithEvents cmboPerformanceLogTime As System.Windows.Forms.ComboBox
+    Friend WithEvents Label97 As System.Windows.Forms.Label
+    Friend WithEvents cbViewPerformanceLog As MyMediaViewer.EZFP_Button
+    Friend WithEvents GroupBox25 As System.Windows.Forms.GroupBox
+    Friend WithEvents gbImportNFOData As System.Windows.Forms.GroupBox
+End Class

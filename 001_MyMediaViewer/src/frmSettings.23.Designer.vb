@@ -1,0 +1,49 @@
+Partial Class frmSettings
+    Inherits EZFPManagedContainer
+
+    Friend WithEvents txtImportNFOData_description As System.Windows.Forms.TextBox
+    Friend WithEvents txtImportNFOData_tags As System.Windows.Forms.TextBox
+    Friend WithEvents chkImportNFOData_description As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportNFOData_tags As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportNFOData_title As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportNFOData_thumbnail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportNFOData_fanart As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBypassUnionSQL As System.Windows.Forms.CheckBox
+    Private WithEvents gbImageCache As System.Windows.Forms.GroupBox
+    Friend WithEvents splitContainerTagSettingsMain As DoubleBufferedSplitContainer
+    Friend WithEvents chkCustomDPI As System.Windows.Forms.CheckBox
+    Friend WithEvents nCustomDPIScaling As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label98 As System.Windows.Forms.Label
+    Friend WithEvents cbApplyCustomDPIScaling As MyMediaViewer.EZFP_Button
+    Friend WithEvents lblCurrentDPI As System.Windows.Forms.Label
+    Friend WithEvents chkEnableTagImages As System.Windows.Forms.CheckBox
+    Friend WithEvents groupTagValues As System.Windows.Forms.GroupBox
+    Friend WithEvents groupTagCategories As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents cbVideoScreenshotSettings As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbResetFolderSort As MyMediaViewer.EZFP_Button
+    Friend WithEvents chkUnhideMediaFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseOldImageMetadataProcess As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportMetadataForVideos As System.Windows.Forms.CheckBox
+    Friend WithEvents chkImportMetadataForImages As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEnableSelectable As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGenerateThumbnailInVideoFolder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEnablePremiumPlugins As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox26 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbImageArchive1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbImageArchive4 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbImageArchive3 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbImageArchive2 As System.Windows.Forms.RadioButton
+    Friend WithEvents cbDeleteImageArchive As MyMediaViewer.EZFP_Button
+    Friend WithEvents chkImageArchiveCreateFolder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowMenuBackgroundOverlay As System.Windows.Forms.CheckBox
+    Friend WithEvents cbNotificationTest As MyMediaViewer.EZFP_Button
+    Friend WithEvents chkProperCaseFolderNames As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEnableMouseHoverFocus As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseOldFolderLogic As System.Windows.Forms.CheckBox
+    Friend WithEvents Label94 As System.Windows.Forms.Label
+    Friend WithEvents cbRunThumbnailFix As MyMediaViewer.EZFP_Button
+    Friend WithEvents cbShowMiscSettings As EZFP_Button
+    Friend WithEvents lblExistingVideoThumbnailMessage As Label
+End Class

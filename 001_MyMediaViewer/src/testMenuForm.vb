@@ -1,0 +1,7 @@
+''' <summary>
+''' All controls and styling come from InitializeComponent in the designer half.
+''' </summary>
+Public Class testMenuForm
+    Inherits EZFPExtendedForm
+
+End Class
