@@ -27,6 +27,79 @@ Public Class EZFPManagedContainer : Inherits EZFPExtendedForm : Implements FormS
     Public Sub doToggleFullScreen() Implements FormSnapToggleFullScreen.doToggleFullScreen
         Me.toggleFullScreen
     End Sub
+    ' The library calls of the interface belong to the main window.
+    Public Sub initFormProps() Implements FormSnapToggleFullScreen.initFormProps
+        frmMain.initFormProps()
+    End Sub
+    Public Sub saveFormProps() Implements FormSnapToggleFullScreen.saveFormProps
+        frmMain.saveFormProps()
+    End Sub
+    Public Sub doFindVidInaccessible() Implements FormSnapToggleFullScreen.doFindVidInaccessible
+        frmMain.doFindVidInaccessible()
+    End Sub
+    Public Sub toggleDetailsField(ByVal typ As Integer, ByVal field As String) Implements FormSnapToggleFullScreen.toggleDetailsField
+        frmMain.toggleDetailsField(typ, field)
+    End Sub
+    Public Sub toggleGridField(ByVal typ As Integer, ByVal field As String) Implements FormSnapToggleFullScreen.toggleGridField
+        frmMain.toggleGridField(typ, field)
+    End Sub
+    Public Sub doGenerateBackgroundVideoPreview(position As Integer, id As String) Implements FormSnapToggleFullScreen.doGenerateBackgroundVideoPreview
+        frmMain.doGenerateBackgroundVideoPreview(position, id)
+    End Sub
+    Public Sub showSearchOptions(ByVal i As Integer, ByVal ismodal As Boolean) Implements FormSnapToggleFullScreen.showSearchOptions
+        frmMain.showSearchOptions(i, ismodal)
+    End Sub
+    Public Sub doImageFilter(ByVal cmd As Integer) Implements FormSnapToggleFullScreen.doImageFilter
+        frmMain.doImageFilter(cmd)
+    End Sub
+    Public Sub doGotoImagePage(ByVal currentpage As Integer, ByVal totalpages As Integer, ByVal cmd As Integer, Optional ByVal idx As Integer = -1) Implements FormSnapToggleFullScreen.doGotoImagePage
+        frmMain.doGotoImagePage(currentpage, totalpages, cmd, idx)
+    End Sub
+    Public Sub doGotoVideoPage(ByVal currentpage As Integer, ByVal totalpages As Integer, ByVal cmd As Integer, Optional ByVal idx As Integer = -1) Implements FormSnapToggleFullScreen.doGotoVideoPage
+        frmMain.doGotoVideoPage(currentpage, totalpages, cmd, idx)
+    End Sub
+    Public Sub doRefreshMediaContent(ByVal typ As Integer) Implements FormSnapToggleFullScreen.doRefreshMediaContent
+        frmMain.doRefreshMediaContent(typ)
+    End Sub
+    Public Sub doMovieNavigate(ByVal cmd As Integer, Optional ByVal navigate As String = "") Implements FormSnapToggleFullScreen.doMovieNavigate
+        frmMain.doMovieNavigate(cmd, navigate)
+    End Sub
+    Public Sub doShowHelp(ByVal tipid As Integer) Implements FormSnapToggleFullScreen.doShowHelp
+        frmMain.doShowHelp(tipid)
+    End Sub
+    Public Sub doHomePictures() Implements FormSnapToggleFullScreen.doHomePictures
+        frmMain.doHomePictures()
+    End Sub
+    Public Sub doShowTagImage(ByVal VideoTags As Integer, ByVal itm As Integer, ByVal tpath As String) Implements FormSnapToggleFullScreen.doShowTagImage
+        frmMain.doShowTagImage(VideoTags, itm, tpath)
+    End Sub
+    Public Sub doHideTagImage() Implements FormSnapToggleFullScreen.doHideTagImage
+        frmMain.doHideTagImage()
+    End Sub
+    Public Sub doNavMediaItemByID(ByVal ID As Integer) Implements FormSnapToggleFullScreen.doNavMediaItemByID
+        frmMain.doNavMediaItemByID(ID)
+    End Sub
+    Public Sub doFolderNodeSubfolders() Implements FormSnapToggleFullScreen.doFolderNodeSubfolders
+        frmMain.doFolderNodeSubfolders()
+    End Sub
+    Public Sub picturegrid_doUpdateData(ByVal id As Integer, ByVal columnName As String, ByVal columnValue As String, Optional ByVal bypassWebUpdate As Boolean = False) Implements FormSnapToggleFullScreen.picturegrid_doUpdateData
+        frmMain.picturegrid_doUpdateData(id, columnName, columnValue, bypassWebUpdate)
+    End Sub
+    Public Sub picturegrid_doToggleRowSelection(idx As Integer, selected As Boolean, Optional ByVal toggleit As Boolean = False, Optional ByVal scrollintoview As Boolean = True) Implements FormSnapToggleFullScreen.picturegrid_doToggleRowSelection
+        frmMain.picturegrid_doToggleRowSelection(idx, selected, toggleit, scrollintoview)
+    End Sub
+    Public Function picturegrid_doGetTitle(pfullpath As String, pfilename As String, pid As String, idx As Integer, Optional forceget As Boolean = False, Optional rawonly As Boolean = False, Optional bypassUIUpdate As Boolean = False) As String Implements FormSnapToggleFullScreen.picturegrid_doGetTitle
+        Return frmMain.picturegrid_doGetTitle(pfullpath, pfilename, pid, idx, forceget, rawonly, bypassUIUpdate)
+    End Function
+    Public Function picturegrid_doGetTagInfo(pfullpath As String, pfilename As String, pid As String, idx As Integer, typ As Integer, Optional highlightpicture As Boolean = False, Optional bypassRecordUpdate As Boolean = False) As String Implements FormSnapToggleFullScreen.picturegrid_doGetTagInfo
+        Return frmMain.picturegrid_doGetTagInfo(pfullpath, pfilename, pid, idx, typ, highlightpicture, bypassRecordUpdate)
+    End Function
+    Public Sub doLogFolderEvent(e As String) Implements FormSnapToggleFullScreen.doLogFolderEvent
+        frmMain.doLogFolderEvent(e)
+    End Sub
+    Public Sub doToggleTagPageBackground(mtype As Integer) Implements FormSnapToggleFullScreen.doToggleTagPageBackground
+        frmMain.doToggleTagPageBackground(mtype)
+    End Sub
 
     Private Sub pnlTopBorder_DoubleClick(sender As Object, e As EventArgs) Handles pnlTopBorder.DoubleClick
         ' Raised before toggling so the mouse up that ends this double-click reaches

@@ -15,7 +15,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
 #Region "Custom ToolBar Stuff"
 

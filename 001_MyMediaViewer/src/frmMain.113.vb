@@ -4,7 +4,6 @@ Imports System.Text
 Partial Public Class frmMain
     Inherits EZFPExtendedForm
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     '#########################################################################################
     '#####                     PROGRAM VIDEO SUN SCENES REGENERATION                     ######

@@ -291,7 +291,7 @@ Partial Public Class frmMain
         End If
 
     End Sub
-    Public Sub doToggleFullScreen()
+    Public Sub doToggleFullScreen() Implements FormSnapToggleFullScreen.doToggleFullScreen
         doBorderLessContainer(False)
     End Sub
 

@@ -13,7 +13,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen 'Used for full screen SnapMode
 
-    Private Const SEE_MASK_NOCLOSEPROCESS = &H40
 
     Public Sub doShowAllImagesByTag(ByVal tagcategoryidx As Integer)
         Dim searchKey As String = ""

@@ -13,7 +13,6 @@ Partial Public Class frmMain
 #Region "Interop"
 
     Const SEE_MASK_INVOKEIDLIST As Int32 = &HC
-    Const SEE_MASK_NOCLOSEPROCESS As Int32 = &H40
 #End Region
 
     ''' <summary>

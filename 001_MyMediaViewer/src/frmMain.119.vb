@@ -9,7 +9,6 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Const SEE_MASK_INVOKEIDLIST As Integer = &HC
 
 #Region "user-defined folder operations"
 

@@ -10,7 +10,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     'for playing tags
 #Region "Media Tag Count Retrieval"

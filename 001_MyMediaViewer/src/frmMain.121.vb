@@ -16,7 +16,6 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This is the ShellExecuteEx flag that keeps the launched process handle in hProcess.
     ''' </summary>
-    Const SEE_MASK_NOCLOSEPROCESS = &H40
 
     Friend WithEvents RenameTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DeleteTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -24,8 +24,6 @@ Partial Public Class frmMain
     ''' <summary>
     ''' These values match the Win32 SHELLEXECUTEINFO fMask flags of the same names.
     ''' </summary>
-    Const SEE_MASK_INVOKEIDLIST = &HC
-    Const SEE_MASK_NOCLOSEPROCESS = &H40
 
     Private Sub doExportVideoThumbnails(cmd As Integer)
         If videogrid_getSelectedGridRowsCount() > 0 Then

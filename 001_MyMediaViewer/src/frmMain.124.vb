@@ -15,7 +15,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_INVOKEIDLIST As Integer = &HC
 
     'Required by the Windows Form Designer
 

@@ -16,7 +16,6 @@ Partial Public Class frmMain
 
 #Region "Private Const"
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
 #End Region
 

@@ -24,7 +24,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     Private g_videoThumbPreviewData As videoThumbPreviewData
 

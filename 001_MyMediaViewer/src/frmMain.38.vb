@@ -14,7 +14,6 @@ Partial Public Class frmMain
 #Region "Declares"
 
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     Dim currentFolderName As String
 

@@ -18,7 +18,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     Private Sub doGetSlideShowPosition(ByRef lrandomcnt As Integer, ByRef picposition As Integer, ByRef totalSlideShowPics As Integer)
         Static lastcmd As String = ""

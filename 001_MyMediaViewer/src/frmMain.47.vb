@@ -19,7 +19,6 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This is the ShellExecuteEx flag that keeps the started process's handle open in hProcess.
     ''' </summary>
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
 
     Public Sub PictureOpenWith_OnClick(ByVal sender As Object, ByVal e As System.EventArgs)

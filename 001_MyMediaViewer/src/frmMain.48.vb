@@ -5,7 +5,6 @@ Imports System.Drawing
 Partial Public Class frmMain
     Inherits EZFPExtendedForm
 
-    Private Const SEE_MASK_INVOKEIDLIST = &HC
 
 #Region "Update Media Type Keywords"
 

@@ -2,7 +2,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements module2.FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = 64
 
     Private Sub doExportPictureDataToJson()
         Try

@@ -302,7 +302,6 @@ Partial Public Class frmMain
 
 #Region " Windows Form Designer generated code "
 
-    Private Const SEE_MASK_INVOKEIDLIST As Integer = &HC&
 
 
 #End Region

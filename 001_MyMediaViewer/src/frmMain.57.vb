@@ -62,7 +62,7 @@ Partial Class frmMain
     Public bMouseTopDockedBorder As Boolean = False
     Public bMouseTopBorder As Boolean = False
 
-    Public BS As New BuildString
+    Public WithEvents BS As New BuildString
 
     Public hasVideoTransitionImage As Boolean = False
     Public hasImageTransitionImage As Boolean = False

@@ -6,7 +6,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS = &H40
     Private currentFolderIdx As Integer
     Public Sub setFolderContext(ByVal sfolder As String, ByVal rpos As Integer, Optional ByVal skipSelection As Boolean = False)
         currentFolderIdx = rpos

@@ -15,7 +15,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private EZFPBypassTimerPleaseWait As Boolean
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     Private bThumbnailViewerVisible As Boolean
 

@@ -12,7 +12,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_INVOKEIDLIST As Integer = 12
 
     Public Sub doMovieSavedSearch(ByVal opt As String, Optional page As Integer = 1)
         displayStatus("Loading " & IIf(opt = "{EZFPLASTVIDSEARCH}", "Last Search", opt) & "...")

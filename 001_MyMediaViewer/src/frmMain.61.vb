@@ -6,7 +6,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     ''' <summary>
     ''' Runs one video-page option by name, case-insensitively. Names not listed here go to

@@ -27,7 +27,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Int32 = &H40
 
 
 #Region "videoplaylists"

@@ -16,7 +16,6 @@ Imports SharpCompress.Writer
 Partial Public Class frmMain
     Inherits EZFPExtendedForm
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     ''' <summary>
     ''' Builds two layouts at once: pagehtml1 is one flat list and pagehtml2 splits saved searches

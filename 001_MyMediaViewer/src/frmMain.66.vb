@@ -8,7 +8,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
 #Region " Find Duplicate Images "
     ''' <summary>

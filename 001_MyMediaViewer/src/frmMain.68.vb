@@ -22,7 +22,6 @@ Partial Public Class frmMain
 #Region "Webbrowser Navigation Handler"
 #Region "Video Navigation Methods"
 
-    Private Const SEE_MASK_NOCLOSEPROCESS = &H40
     ''' <summary>
     ''' Runs the navigation command stored in ezfpVideoNavigationData.key, deferred to a timer tick.
     ''' Keys with no case only refresh the status line.

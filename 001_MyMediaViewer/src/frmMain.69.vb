@@ -28,8 +28,6 @@ Partial Public Class frmMain
     Implements FormSnapToggleFullScreen
 
 #Region " Private Constants "
-    Private Const SEE_MASK_INVOKEIDLIST = 12 ' Invokes IContextMenu
-    Private Const SEE_MASK_NOCLOSEPROCESS = &H40
 #End Region
 
     Friend WithEvents wbICB As EZFP_Webbrowser

@@ -19,7 +19,6 @@ Partial Public Class frmMain
     Implements module2.FormSnapToggleFullScreen
 
 
-    Const SEE_MASK_NOCLOSEPROCESS = &H40
 
 #Region "Variables"
 

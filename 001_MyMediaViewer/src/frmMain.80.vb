@@ -4,7 +4,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
-    Private Const SEE_MASK_INVOKEIDLIST As Integer = 12
 
     Public newpoint As Point
 

@@ -9,7 +9,6 @@ Partial Public Class frmMain
     ''' Lets ShellExecuteEx run a context-menu verb such as "properties", which has no plain file
     ''' association.
     ''' </summary>
-    Private Const SEE_MASK_INVOKEIDLIST = &HC
 
     Public Sub doOpenFilePropertiesDialog(ByVal filename As String)
         Dim sei As New SHELLEXECUTEINFO()

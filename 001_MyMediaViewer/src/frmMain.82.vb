@@ -4,7 +4,6 @@ Partial Public Class frmMain
 
 #Region "Windows Declarations"
 
-    Private Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
 #End Region
 

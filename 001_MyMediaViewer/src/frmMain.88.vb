@@ -1,7 +1,6 @@
 Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
-    Const SEE_MASK_NOCLOSEPROCESS As Integer = &H40
 
     ' **************************** WebBrowser1 notifications to the project ************************************************
 

@@ -14,8 +14,6 @@ Partial Public Class frmMain
 
 #Region "Fields"
 
-    Private Const SEE_MASK_INVOKEIDLIST = &HC
-    Private Const SEE_MASK_NOCLOSEPROCESS = &H40
 
 #End Region
 

@@ -11,7 +11,6 @@ Imports System.Runtime.InteropServices
 Imports System.Data.SqlServerCe
 Imports WMPLib
 Imports Ionic.Zip
-Imports Interop
 Imports SharpCompress
 Imports HtmlAgilityPack
 Imports System.Drawing.Drawing2D

@@ -64,7 +64,6 @@ Partial Public Class frmMain
         setConfigValueByParam("containerleft", Me.Left, Nothing, False, False)
         setConfigValueByParam("containertop", Me.Top, Nothing, False, False)
     End Sub
-    Private WithEvents BS As BuildString
     Private WithEvents Tray As NotifyIcon
     Public WithEvents MainMenu As CustomizableContextMenuStrip
     Private WithEvents mnuDisplayForm As ToolStripMenuItem

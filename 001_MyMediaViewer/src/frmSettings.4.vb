@@ -1,13 +1,6 @@
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
 
-    ''' <summary>
-    ''' This is the ANSI entry point, and TVITEM is passed ByRef so the tree view receives a pointer
-    ''' to the structure.
-    ''' </summary>
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" _
-                          (ByVal hWnd As IntPtr, ByVal Msg As Integer, _
-                          ByVal wParam As IntPtr, ByRef lParam As TVITEM) As IntPtr
 
     ''' <summary>
     ''' Clears the node's state image through TVM_SETITEM, which removes its checkbox. Reading

@@ -16,7 +16,6 @@ Partial Public Class frmMain
     ''' Used below only as a column width, giving "col-xs-12", the full width of the Bootstrap
     ''' 12-column grid.
     ''' </summary>
-    Private Const SEE_MASK_INVOKEIDLIST = 12
 
 #End Region
 
