@@ -212,7 +212,7 @@ Public Class ImageArchiveTools
 
                     Using reader As SqlCeDataReader = sqlce_command.ExecuteResultSet(ResultSetOptions.Scrollable)
                         While reader.Read
-                            Dim archivepath As String = IO.Path.GetDirectoryName(reader("archivename"))
+                            Dim archivepath As String = System.IO.Path.GetDirectoryName(reader("archivename"))
 
                             If LCase(path).Contains(LCase(archivepath)) Then
                                 If Not coll.Contains(reader("archivename")) Then coll.Add(reader("archivename"), reader("archivename"))

@@ -272,7 +272,7 @@ Partial Public Class frmMain
 
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
-    Public Function getExpandCollapseImage(cmd As Integer, Optional _rFlip As RotateFlipType = RotateFlipType.RotateNoneFlipNone) As Bitmap
+    Public Function getExpandCollapseImage(Optional cmd As Integer = 0, Optional _rFlip As RotateFlipType = RotateFlipType.RotateNoneFlipNone) As Bitmap
         Dim _sz As Integer = getDPIElementValue(27)
 
         ' A cmd of 0 picks the down arrow and any other value picks the up arrow. White in the

@@ -326,7 +326,7 @@ Partial Public Class frmMain
         ' The current position moves to the first item of the batch on a full build and when
         ' prepending. Appending the next page leaves it unchanged.
         If Not loadmore Or loadmoreType = 2 Then
-            g_CurrentImageTagPosition = itagcategory_idx - 1
+            currentImageTagPosition = itagcategory_idx - 1
         End If
 
         iImageCntr = 0

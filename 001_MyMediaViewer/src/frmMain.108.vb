@@ -290,7 +290,7 @@ Partial Public Class frmMain
         ' Prepending a page moves the first shown tile earlier, so the current position is reset.
         ' Appending leaves it unchanged. With no tags this stores -1.
         If Not loadmore Or loadmoreType = 2 Then
-            g_CurrentVideoTagPosition = startTagPosition - 1
+            currentVideoTagPosition = startTagPosition - 1
         End If
         ClearDebugInfo()
         lcnt = 0

@@ -104,7 +104,7 @@ Partial Public Class frmMain
         handlePictureContextMenu(contextMenuMaxPicCommands.DuplicatePic)
     End Sub
 
-    Public Sub doUpdateMyTaskbarProgress(isOn As Boolean, perc As Integer, total As Integer, title As String)
+    Public Sub doUpdateMyTaskbarProgress(isOn As Boolean, perc As Integer, total As Integer, Optional title As String = "")
         Try
             ' Whenever GetOSVersion() is above 2, nothing here runs, and that includes restoring
             ' the title.

@@ -27,7 +27,7 @@ Partial Public Class frmMain
                         If gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList.Count > 0 Then
                             sb.Append("<div class=""wizard-font6 wizard-final"">Folders:</div>")
                             sb.Append("<div class=""ezfp-wizard-folders"">")
-                            For Each tag In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
+                            For Each tag As KeyValuePair(Of String, List(Of ezfpCategoryPathNode)) In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
                                 For Each f In tag.Value
                                     ' folderCount runs across all tag groups and starts at 1.
                                     ' This keeps the remove and folder ids and the data-idx
@@ -283,7 +283,7 @@ Partial Public Class frmMain
                             sb.Append("<div class=""wizard-font6-bold wizard-final"">Folders:</div>")
                             sb.Append("<div class=""ezfp-wizard-folders wizard-final-section"">")
                             'shows the list of folders that will be imported
-                            For Each tag In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
+                            For Each tag As KeyValuePair(Of String, List(Of ezfpCategoryPathNode)) In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
                                 For Each f In tag.Value
                                     sb.Append("<div class=""wizard-folder-display""><span style=""display:inline;"" id=""folder" & folderCount & """ class=""glyphicon glyphicon-folder-close ezfp-wizard-folder-icon""></span>" & f.path & "</div>")
                                 Next
@@ -349,7 +349,7 @@ Partial Public Class frmMain
                             'images folder list
                             sb.Append("<div class=""wizard-font6 wizard-final"">Folders:</div>")
                             sb.Append("<div class=""ezfp-wizard-folders"">")
-                            For Each tag In gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList
+                            For Each tag As KeyValuePair(Of String, List(Of ezfpCategoryPathNode)) In gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList
                                 For Each f In tag.Value
                                     ' Same numbering as the video list: one running index
                                     ' across all image tag groups, starting at 1.
@@ -423,7 +423,7 @@ Partial Public Class frmMain
                             sb.Append("<div class=""wizard-font6-bold wizard-final"">Folders:</div>")
                             sb.Append("<div class=""ezfp-wizard-folders wizard-final-section"">")
                             'shows the list of folders that will be imported
-                            For Each tag In gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList
+                            For Each tag As KeyValuePair(Of String, List(Of ezfpCategoryPathNode)) In gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList
                                 For Each f In tag.Value
                                     sb.Append("<div class=""wizard-folder-display""><span style=""display:inline;"" id=""folder" & folderCount & """ class=""glyphicon glyphicon-folder-close ezfp-wizard-folder-icon""></span>" & f.path & "</div>")
                                 Next

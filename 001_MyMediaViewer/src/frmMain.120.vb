@@ -197,7 +197,7 @@ Partial Public Class frmMain
                                         fileOperation = ezfpFileOperations.cut  'reset because this is a cut operation
                                         clipboardFileCount = cliparray.mediafiles.Count
                                         didListFilesComplete = False
-                                        Dim targetcategory As String = doGetCategoryFromMediaPath(targetdirectory)
+                                        Dim targetcategory As String = doGetCategoryFromMediaPath(targetdirectory, 0)
                                         Dim targetcategoryid As Integer = getCategoryIdByName(targetcategory)
                                         ' A cut into the favorites folder or an unknown category
                                         ' is not processed. didListFilesComplete stays False, so
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                         getMediaContentByDirectory(targetdirectory, 2)
                         getMediaContentStats(2)
 
-                        If Not noReload Then doReloadVideoObject()
+                        If Not noReload Then doReloadVideoObject(True)
                         If clipboardFileCount > 0 Then
                             ' With 1 copied file this reads "1 file copied", with 3 it reads "3
                             ' files copied".

@@ -233,7 +233,7 @@ Partial Public Class frmMain
                         currval = If(EZFPMediaPlayerVersion = 3 Or Not EZFP_WMP_INSTALLED, EZFPMPlayer, EZFPDefaultPlayer)
 
                     Case 1
-                        currval = Format(frmEmbeddedWMP.playbackrate, "0.00")
+                        currval = Strings.Format(frmEmbeddedWMP.playbackrate, "0.00")
                     Case 2
                         currval = If(frmEmbeddedWMP.tbAutoPlay.Checked, "X", "")
                     Case 3

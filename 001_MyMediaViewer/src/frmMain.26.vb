@@ -163,7 +163,7 @@ Partial Public Class frmMain
                             bListSelectionAllEvent = True
                         End If
 
-                        PictureGrid_DoToggleRowSelection(t1)
+                        PictureGrid_DoToggleRowSelection(t1, True, True)
                     End If
                 Next
 
@@ -171,7 +171,7 @@ Partial Public Class frmMain
                 ' the anchor itself.
                 execJSScript(WebBrowser2, "doSetBypassSelectEvent(0);")
             Else
-                PictureGrid_DoToggleRowSelection(idx)
+                PictureGrid_DoToggleRowSelection(idx, True, True)
             End If
             bListSelectionAllEvent = False
 
@@ -206,7 +206,7 @@ Partial Public Class frmMain
             clearSearchFilters()
         ElseIf (InStr(1, UCase(t), "SEARCHMOVIES:")) Then
             e.Cancel = True
-            showSearchOptions(2)
+            showSearchOptions(2, False)
         ElseIf (InStr(1, UCase(t), "SHOWALL:")) Then
             e.Cancel = True
             'Need to set the radio button to move it to the front

@@ -239,7 +239,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub doUserSelectSlideshow(ByVal idx As Integer)
-        execSlideshow(5, ezfpUserMediaCollection(3).Item(idx))
+        execSlideshow(5, ezfpUserMediaCollection(3).Item(idx), 0, 0)
     End Sub
 
     Public Sub doUserSelectVideoSearch(ByVal idx As Integer, ByVal bypassfoldernodeclear As Integer, ByVal typ As Integer)

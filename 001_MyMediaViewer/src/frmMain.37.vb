@@ -354,7 +354,7 @@ Partial Public Class frmMain
                 mediaType = 1
                 If isVideoThumbnailPreview() Then
                     Call doStopVideoThumbnailHoverPreviewBackgroundGenerationProcess()
-                    doMovieThumbPreview()
+                    doMovieThumbPreview(0, 0, 0)
                 End If
 
                 doToggleImageDisplaySettings()

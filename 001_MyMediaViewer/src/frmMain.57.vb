@@ -656,8 +656,8 @@ Partial Class frmMain
         bCancelVideoThumbnails = False
         g_CurrentImageFolderPosition = -1
         g_CurrentVideoFolderPosition = -1
-        g_CurrentImageTagPosition = -1
-        g_CurrentVideoTagPosition = -1
+        currentImageTagPosition = -1
+        currentVideoTagPosition = -1
         g_SelectedVideoIndex = -1
         bCancelMetaDataImport = False
         bThumbnailViewerVisible = False

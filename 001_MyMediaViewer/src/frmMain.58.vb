@@ -62,7 +62,7 @@ Partial Public Class frmMain
                 Case 2 ' Remake Thumbnail 
                     remakePicThumbnail("", gFolder)
                 Case 3 ' Remake thumbnails for entire category 
-                    remakePicThumbnail(gCategory)
+                    remakePicThumbnail(gCategory, "")
                 Case 4 ' Delete Image(s)
                     deleteImage()
                 Case 5 ' Open Image(s) using default system Application 
@@ -116,7 +116,7 @@ Partial Public Class frmMain
                         If singleRemake = True Then doClearSelectedImages()
                         ' Starts the generator only when something was queued for remake.
                         If thumbWorker.Count > 0 Then
-                            doLaunchImageThumbnailProcess()
+                            doLaunchImageThumbnailProcess(False)
                         End If
                     End If
                 Case 10

@@ -35,7 +35,7 @@ Partial Public Class frmMain
         ' after the KEYWORDS row joins a comma list. For example, "SELECT ... WHERE ", "x = ?",
         ' SSPARAMS, "5", KEYWORDS, "cat", "dog" gives ar(0) = "SELECT ... WHERE x = ?", ar(1) =
         ' "5" and keywords "cat,dog".
-        For Each filter In searchRecs
+        For Each filter As searchcriteria In searchRecs
             Select Case filter.value1
                 Case "SSPARAMS"
                     ' video search doesn't require any of the parameters to be set
@@ -102,7 +102,7 @@ Partial Public Class frmMain
                 PopulateVideoSaveSearchSettings(g_VideoSearchSettingsID)
             End If
 
-            doGenerateVideoPage(page:=page)
+            doGenerateVideoPage("", page)
         End If
         displayStatus()
     End Sub
@@ -146,7 +146,7 @@ Partial Public Class frmMain
         arctr = 0
         ' Same row layout as the video saved search: SQL text before SSPARAMS, positional
         ' parameters after it, keywords after KEYWORDS.
-        For Each filter In searchRecs
+        For Each filter As searchcriteria In searchRecs
             Select Case filter.value1
                 Case "SSPARAMS"
                     ar(0) = filterParams
@@ -179,7 +179,7 @@ Partial Public Class frmMain
             g_ImageSearchSettingsID = 0
             ' clear quick filters unless this is slideshow related (in which our parameter overrides this)
             If bSlideShowOn = False Then
-                doClearImageFilters()
+                doClearImageFilters(0)
             End If
 
 

@@ -174,7 +174,7 @@ Partial Public Class frmMain
         Select Case cmd
             Case imageNavData_e.filter
                 Dim filterfor As String = frmEZFPMessageBox.showEZFPInputBox("Filter by filename:", "Filter images", doMakeImageFilterReadable())
-                If frmEZFPMessageBox.UserCancel() Then Exit Sub
+                If frmEZFPMessageBox.UserCancel Then Exit Sub
                 g_QuickImagefilter = filterfor.Trim
                 If g_QuickImagefilter.Length > 0 Then
                     ' Single quotes are doubled for the SQL literal. The trailing AND lets the
@@ -200,7 +200,7 @@ Partial Public Class frmMain
         Try
             frmEZFPMessageBox.doSetNumberSelectionCriteria(currentpage, totalpages, 1, 0, 1, True)
             frmEZFPMessageBox.showEZFPInputBox("Goto page?", "EazyFlixPix", "", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "", True)
-            If Not frmEZFPMessageBox.UserCancel() Then
+            If Not frmEZFPMessageBox.UserCancel Then
                 toimg = CInt(frmEZFPMessageBox.nClipPosition.Value)
             Else
                 Exit Sub
@@ -227,7 +227,7 @@ Partial Public Class frmMain
         Try
             frmEZFPMessageBox.doSetNumberSelectionCriteria(currentpage, totalpages, 1, 0, 1, True)
             frmEZFPMessageBox.showEZFPInputBox("Goto page?", "EazyFlixPix", "", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "", True)
-            If Not frmEZFPMessageBox.UserCancel() Then
+            If Not frmEZFPMessageBox.UserCancel Then
                 tomov = CInt(frmEZFPMessageBox.nClipPosition.Value)
             Else
                 Exit Sub

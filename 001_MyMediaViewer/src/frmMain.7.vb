@@ -22,7 +22,7 @@ Partial Public Class frmMain
         Dim blnAddLineFeed As Boolean = True
         ' The container is always emitted but shown only in grid view, so switching views can
         ' toggle it without rebuilding the page.
-        appendToStringBuilder(blnAddLineFeed, pageHTML, "<div style='position:absolute; top:70px; display:" & IIf(videoPageView = VideoPageView.GridView, "inline", "none") & ";' id=""gridcontainer"" class='gridcontainer-border'></div> ")
+        appendToStringBuilder(blnAddLineFeed, pageHTML, "<div style='position:absolute; top:70px; display:" & IIf(videoPageView = EZFPVideoPageView.GridView, "inline", "none") & ";' id=""gridcontainer"" class='gridcontainer-border'></div> ")
 
 
         blnAddLineFeed = True

@@ -71,8 +71,8 @@ Partial Public Class frmMain
             ' otherwise the full thumbnail is used.
             If updateVCache Then
                 Dim vcacheFile As String = ezfpCacheFolder + "\vcache\" + CStr(movieID) + ".jpg"
-                If IO.File.Exists(vcacheFile) Then
-                    IO.File.Delete(vcacheFile)
+                If System.IO.File.Exists(vcacheFile) Then
+                    System.IO.File.Delete(vcacheFile)
                 End If
                 If thumbScale < 1 Then
                     ResizeImage(thumbname, vcacheFile, 0, False, movieThumbWidth, movieThumbHeight, 0, False, 0, 0, False, Nothing, CInt(movieThumbWidth * thumbScale), CInt(movieThumbHeight * thumbScale), False, False, True, False, -1, False, False)
@@ -370,7 +370,7 @@ Partial Public Class frmMain
         If refreshPanel Then pnlTopBorder.Refresh()
     End Sub
     Private Sub ShowPicturesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowPicturesToolStripMenuItem.Click
-        toggleMainPanel()
+        toggleMainPanel(False)
     End Sub
 
     Private Sub OptionsMouseEnter(sender As Object, e As EventArgs)

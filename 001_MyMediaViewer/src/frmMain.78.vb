@@ -158,7 +158,7 @@ Partial Public Class frmMain
         Try
 
             If Len(EZFPThumbnailPreviewPath.Trim) > 0 Then
-                If IO.File.Exists(EZFPThumbnailPreviewPath) = False Then action = 0
+                If System.IO.File.Exists(EZFPThumbnailPreviewPath) = False Then action = 0
             Else
                 action = 0
 

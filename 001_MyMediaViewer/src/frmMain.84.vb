@@ -53,7 +53,7 @@ Partial Public Class frmMain : Inherits EZFPExtendedForm : Implements FormSnapTo
     ''' tags, 3 for scenes, 4 for player info and 5 for player scenes or clips. The player cases 3
     ''' to 5 exist only for video.
     ''' </summary>
-    Public Sub doExpandCollapseTree(mtype As Integer, dType As Integer)
+    Public Sub doExpandCollapseTree(mtype As Integer, Optional dType As Integer = 0)
         Select Case mtype
             Case 0 'video
                 Select Case dType

@@ -458,7 +458,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
             Else
                 Select Case loopidx
                     Case 1
-                        ezfp_subFolderArr = Directory.GetDirectories(ezfp_folder_list(0)).ToList
+                        ezfp_subFolderArr = System.IO.Directory.GetDirectories(ezfp_folder_list(0)).ToList
 
                         Select Case ezfp_subFolderArr.Count
                             Case 0

@@ -137,7 +137,7 @@ Partial Public Class frmMain
         If Not frmSettings.Visible Then
             settingsTab = t
             If IsNothing(frm) Then
-                frm = frmMain
+                frm = Me
             End If
 
             CenterForm(frm)
@@ -378,10 +378,10 @@ Partial Public Class frmMain
                     .onlyIfNeeded = True
                     .customThumbnails = False
                     .rbMakeThumbsSelection2.Checked = True
-                    initVideoThumbMaker(frmMain, 0, 0)
+                    initVideoThumbMaker(Me, 0, 0)
                 End With
                 showCursor(CurrentCursor.NORMAL)
-                frmDidYouKnow.showTips(2, frmMain, False, False, False, False, Nothing, "")
+                frmDidYouKnow.showTips(2, Me, False, False, False, False, Nothing, "")
                 doGenerateVideoPage("ALL", 1, "", False, False, "", 0, False)
             End If
         End If
@@ -405,7 +405,7 @@ Partial Public Class frmMain
             doToggleScenesVideoPanel(True)
         End If
     End Sub
-    Public Sub doAddVideoFolderIfItDoesntExist(folder As String, validateFolderExistsBothWays As Boolean, Optional categoryid As Integer = -1)
+    Public Sub doAddVideoFolderIfItDoesntExist(folder As String, Optional validateFolderExistsBothWays As Boolean = True, Optional categoryid As Integer = -1)
 
         folder = addSlash(folder)
 
@@ -479,10 +479,10 @@ Partial Public Class frmMain
                 .onlyIfNeeded = True
                 .customThumbnails = False
                 .rbMakeThumbsSelection2.Checked = True
-                initVideoThumbMaker(frmMain, 0, 0)
+                initVideoThumbMaker(Me, 0, 0)
             End With
             showCursor(CurrentCursor.NORMAL)
-            frmDidYouKnow.showTips(2, frmMain, False, False, False, False, Nothing, "")
+            frmDidYouKnow.showTips(2, Me, False, False, False, False, Nothing, "")
 
             doGenerateVideoPage("ALL", 1, "", False, False, "", 0, False)
         End If

@@ -576,7 +576,7 @@ Partial Public Class frmMaxPic
 
                 Using myEncoderParameters As New EncoderParameters(1)
 
-                    myEncoderParameters.Param(0) = New EncoderParameter(Encoder.Quality, 100L)
+                    myEncoderParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Quality, 100L)
 
                     ZoomPictureBox1.Image.Save(rotatedImageFile, jgpEncoder, myEncoderParameters)
 
@@ -873,7 +873,7 @@ Partial Public Class frmMaxPic
 
             Using myEncoderParameters As New EncoderParameters(1)
 
-                myEncoderParameters.Param(0) = New EncoderParameter(Encoder.Quality, 100L)
+                myEncoderParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Quality, 100L)
 
                 ' Always JPEG data at quality 100, whatever extension filename has.
                 croppedImage.Save(filename, jgpEncoder, myEncoderParameters)

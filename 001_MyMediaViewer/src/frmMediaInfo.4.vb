@@ -19,7 +19,7 @@ Partial Public Class frmMediaInfo
 
         If currentContentInfo <> "" Then
             'simple -- update one movie file
-            Dim doMediaArt As Boolean = Me.Visible And isValidVideoItem()
+            Dim doMediaArt As Boolean = Me.Visible And frmMain.isValidVideoItem()
             If doMediaArt Then
                 Try
                     ' CInt throws when currentContentID is not numeric. The error is swallowed,

@@ -398,7 +398,7 @@ Partial Public Class frmMediaInfo
                         ' the download that just finished.
                         KillFiles(artpath, False)
                         downloadfile(url, artpath, "", "", "boxcover", True, isbackgroundprocess, "", False, False, False, False, "", False)
-                        If IO.File.Exists(artpath) Then
+                        If System.IO.File.Exists(artpath) Then
                             ' currentContentID must parse as an integer. Otherwise CInt throws and
                             ' the outer Catch ends the whole import here.
                             insertImageAsMediaArt(CInt(currentContentID), artpath, mediaArtType.Backcover, True, Not isbackgroundprocess, False, "", "", "", "", "", False, True)
@@ -416,7 +416,7 @@ Partial Public Class frmMediaInfo
                         ' be saved as the thumbnail and poster.
                         KillFiles(artpath, False)
                         downloadfile(url, artpath, "", "", "boxcover", True, isbackgroundprocess, "", False, False, False, False, "", False)
-                        If IO.File.Exists(artpath) Then
+                        If System.IO.File.Exists(artpath) Then
                             updateMediaThumbnail(artpath, True)
                             insertImageAsMediaArt(CInt(currentContentID), artpath, mediaArtType.Poster, True, Not isbackgroundprocess, False, "", "", "", "", "", False, True)
                         End If

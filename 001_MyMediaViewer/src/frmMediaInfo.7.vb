@@ -466,7 +466,7 @@ Partial Public Class frmMediaInfo
                             ' Portraits are attached as media art only for valid video items. When
                             ' currentContentInfo is empty, they go to every selected video instead
                             ' of the current one.
-                            If isValidVideoItem() AndAlso newtagimg.Length > 0 Then
+                            If frmMain.isValidVideoItem() AndAlso newtagimg.Length > 0 Then
                                 newtagimg = LocalAppTagImageFolder & "\" & tagCategory & "\" & newtagimg
                                 If File.Exists(newtagimg) Then
                                     If currentContentInfo <> "" Then

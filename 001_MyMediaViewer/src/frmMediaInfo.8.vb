@@ -248,7 +248,7 @@ Partial Public Class frmMediaInfo
     Public Sub doCastOptions(ByVal _ID As Integer, _cmd As Integer)
         Try
 
-            Dim isFanArt = isValidVideoItem()
+            Dim isFanArt = frmMain.isValidVideoItem()
 
             If Not isFanArt Then
                 Dim tmpTag = ""
@@ -349,7 +349,7 @@ Partial Public Class frmMediaInfo
 
     Public Sub showCastImage(ByVal _ID As Integer)
         Dim tmpFilename = ""
-        Dim isFanArt = isValidVideoItem()
+        Dim isFanArt = frmMain.isValidVideoItem()
 
         Select Case isFanArt
             Case True

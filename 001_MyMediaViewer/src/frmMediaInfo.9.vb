@@ -531,7 +531,7 @@ Partial Public Class frmMediaInfo
         If mediaType = 0 Then
             '- Check if tmdb button is currently selected
             If lblShowTMDB.IsChecked Then
-                If isValidVideoItem() Then
+                If frmMain.isValidVideoItem() Then
                     Dim _str As String = getWebsiteSearchText()
 
                     If Not _prevState.Equals(_str) Then

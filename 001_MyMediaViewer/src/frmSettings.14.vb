@@ -255,9 +255,9 @@ Partial Public Class frmSettings
             rebuildVideoPage()
             rebuildPicturePage()
 
-            frmMain.doCreateEZFPFancyTreeCustomCSS()
-            frmMain.doCreateEZFPGridCustomCSS(, 1)
-            frmMain.doCreateEZFPGridCustomCSS(, 2)
+            frmMain.doCreateEZFPFancyTreeCustomCSS(True)
+            frmMain.doCreateEZFPGridCustomCSS(True, 1)
+            frmMain.doCreateEZFPGridCustomCSS(True, 2)
             frmMain.updateBookmarkPlaylistDisplay()
 
             frmEmbeddedWMP.wbVideoScenes.Tag = 0

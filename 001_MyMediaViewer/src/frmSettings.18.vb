@@ -552,7 +552,7 @@ Partial Public Class frmSettings
         End If
     End Sub
 
-    Private Function getFolderCategoryNoteMessage(ByRef deleteContent As Boolean) As String
+    Private Function getFolderCategoryNoteMessage(Optional ByRef deleteContent As Boolean = False) As String
 
         ' The global delete flag is set only when content is to be deleted. The returned text is
         ' the same in both cases.

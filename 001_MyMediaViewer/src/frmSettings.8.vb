@@ -528,7 +528,7 @@ Partial Public Class frmSettings
 
         Call validateCmboUpdateConfig(cmboClickThumbnail, "clickvidthumb")
 
-        frmMain.doGenerateVideoPage(force:=True)
+        frmMain.doGenerateVideoPage("ALL", 1, "", True, False, "FORCE")
 
     End Sub
 
