@@ -8,6 +8,7 @@ Public Class RequestState ' Information about the request
         downloading = 1
         done = 2
         connecting = 3
+        resuming = 4
         ''' <summary>
         ''' The values are not contiguous, so a new member must not reuse 99 or 100.
         ''' </summary>

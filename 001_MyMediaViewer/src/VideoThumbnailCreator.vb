@@ -214,7 +214,6 @@ Public Class VideoThumbnailCreator
         Dim destinationRectangle As New Rectangle
         Dim bThumb As Boolean
 
-        Dim jgpEncoder As New System.Windows.Media.Imaging.JpegBitmapEncoder
 
         backcolorobj = calcHighlightBorder(vtc.headerbackcolor, Nothing, 40, True)
         calcHighlightBorder(vtc.headerbackcolor, Nothing, 70, True)

@@ -83,7 +83,7 @@ Public Class Form1
 
     Private Function IsProcessRunning(ByVal name As String) As Boolean
         IsProcessRunning = False
-        For Each clsProcess As Process In Process.GetProcesses()
+        For Each clsProcess As Process In Process.GetProcessesByName(name)
             If clsProcess.ProcessName.Equals(name) Then
                 If Not clsProcess.Id.ToString.Equals(Process.GetCurrentProcess.Id.ToString) Then
                     IsProcessRunning = True
@@ -209,7 +209,7 @@ Public Class Form1
             'Kill any errant download file
             KillFiles(zipFile)
             'Download update from EZFP main server
-            downloadRequiredUpdate("https://www.flixpix-updates.example/eazyflixpix/ezfpclient_updates.zip", zipFile)
+            downloadRequiredUpdate(My.Settings.UpdateServerURL & "eazyflixpix/ezfpclient_updates.zip", zipFile)
             doValidateUpdateFile(zipFile)
             'If failed to download the zip file, attempt backup server download
             If System.IO.File.Exists(zipFile) = False Then
@@ -221,7 +221,7 @@ Public Class Form1
                 End If
             End If
         Else
-            downloadRequiredUpdate("https://www.flixpix-updates.example/eazyflixpix/ezfpclient_updates.zip", LocalAppDataFolder & "\tmpezfpclient_updates.zip")
+            downloadRequiredUpdate(My.Settings.UpdateServerURL & "eazyflixpix/ezfpclient_updates.zip", LocalAppDataFolder & "\tmpezfpclient_updates.zip")
             KillFiles(LocalAppDataFolder & "\tmpezfpclient_updates.zip")
         End If
 
@@ -313,7 +313,7 @@ Public Class Form1
             Dim formParameters As String = Now.ToString
             formParameters = Uri.EscapeDataString(formParameters)
             formParameters = "token=" & formParameters
-            Dim encodedURL As String = ("https://www.flixpix-updates.example/adminphp/get_backup_update_url")
+            Dim encodedURL As String = (My.Settings.UpdateServerURL & "adminphp/get_backup_update_url")
             Dim httpRequest As System.Net.HttpWebRequest = DirectCast(WebRequest.Create(encodedURL), System.Net.HttpWebRequest)
             httpRequest.Referer = EZFPReferer
             httpRequest.UserAgent = EZFPUserAgent
