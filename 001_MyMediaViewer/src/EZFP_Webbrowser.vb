@@ -119,6 +119,13 @@ Public Class EZFP_Webbrowser
         End If
     End Sub
 
+    ''' <summary>
+    ''' Runs a script in this browser's page (module2.execJSScript).
+    ''' </summary>
+    Public Sub execJSScript(ByVal script As String, Optional ByVal noErrorHandling As Boolean = False)
+        module2.execJSScript(Me, script, noErrorHandling)
+    End Sub
+
     Public Sub doSetMyWebZoom()
         Try
 

@@ -1,4 +1,4 @@
-Partial Module module2
+Partial Public Module module2
 
     ''' <summary>
     ''' What the page scripts and the snap window call on a window: frmMain implements all of it,
