@@ -505,20 +505,7 @@ Public Class VideoThumbnailTools
     Private Function _ExecSQL(ByVal commandText As String, ByRef _conn As SqlCeConnection, ParamArray parameters() As Object) As Integer
         ensureConnection()
         SyncLock _mySyncLock
-            Dim bRecords As Integer = 0
-            Try
-                Using conn As SqlCeCommand = New SqlCeCommand(commandText, _conn)
-                    For i As Integer = 0 To parameters.Length - 1
-                        conn.Parameters.AddWithValue("@" & i, parameters(i))
-                    Next
-                    bRecords = conn.ExecuteNonQuery()
-                End Using
-
-                If bRecords < 0 Then bRecords = 0
-            Catch ex As Exception
-                bRecords = 0
-            End Try
-            Return bRecords
+            Return execSQLOnConnection(commandText, _conn, parameters)
         End SyncLock
     End Function
     Private Sub doGetTotalCacheDBs()
@@ -571,7 +558,7 @@ Public Class VideoThumbnailTools
     ''' Overwrites the file unless append is set. Writes UTF-8 with or without a BOM, and retries
     ''' with the system default encoding on an EncoderFallbackException. Other errors are ignored.
     ''' </summary>
-    Public Sub _QuickWriteFile(sfile As String, data As String, Optional append As Boolean = False, Optional noBOM As Boolean = False)
+    Public Shared Sub _QuickWriteFile(sfile As String, data As String, Optional append As Boolean = False, Optional noBOM As Boolean = False)
         Try
             If append = False Then
                 If Dir(sfile, FileAttribute.Normal) <> "" Then

@@ -194,6 +194,8 @@ Partial Public Class frmClipCreator
         Loop
     End Sub
 
+    Private er As Boolean
+
     Private Sub refreshCommandLine()
         If bLoadInitComplete AndAlso Not bypassCommandLineRefresh AndAlso Not er Then
             ' Only while idle before any pass, so a running job's status text is not overwritten.

@@ -652,6 +652,8 @@ Public Class frmEZFPMessageBox
         cbOption2.Text = option2
     End Sub
 
+    Private MessageTitleEZFPWindow As String = "EazyFlixPix Features"
+
     Private Sub showEZFPFeatures(Optional ByVal msg As String = "")
         If bSlideShowOn Then
             frmMaxPic.unloadme()

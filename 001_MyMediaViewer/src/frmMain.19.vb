@@ -181,7 +181,7 @@ Partial Public Class frmMain
         ' The CSS class uses the lower-cased field name, so the stored list may keep its own
         ' casing. Isotope must re-layout after show or hide, or the tiles keep their old positions
         ' and sizes.
-        Dim jsScript As String = "$("".ezfp-d" & module2.LCase(field) & """)" & If(toggleIsOff, ".show();", ".hide();") & " $('#container').isotope( 'reLayout' );"
+        Dim jsScript As String = "$("".ezfp-d" & LCase(field) & """)" & If(toggleIsOff, ".show();", ".hide();") & " $('#container').isotope( 'reLayout' );"
         module2.execJSScript(wb, jsScript, False)
 
         ' Saved only after the page is updated. The changed flag below tells other code that the

@@ -266,6 +266,8 @@ Partial Public Class frmMain
 #Region "initEditableFieldEvents"
 
 
+    Private disableEditableFields As Boolean = False
+
     Private Sub doAddEditableFieldEvents(ByRef vPageHTML As System.Text.StringBuilder, ByVal typ As Integer, Optional ByVal bypassScriptTag As Boolean = False)
 
         ' When editing is disabled nothing is appended, not even the script wrapper.
@@ -609,6 +611,15 @@ Partial Public Class frmMain
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Folders of the category shown, with their counts, offered by the folder filter of the page.
+    ''' </summary>
+    Private Structure categoryFolderFilter
+        Dim folders As Dictionary(Of String, CategoryFolderFilterCount)
+    End Structure
+    Private EZFPFilterCategoryFolder_Videos As categoryFolderFilter
+    Private EZFPFilterCategoryFolder_Images As categoryFolderFilter
 
     Public Sub initFilterFolderOption(ByVal mtype As Integer)
         Dim result As System.Text.StringBuilder = New System.Text.StringBuilder

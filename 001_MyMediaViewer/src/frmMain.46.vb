@@ -300,6 +300,9 @@ Partial Public Class frmMain
     End Sub
 
 
+    ' Scripts for the picture page waiting until it has loaded; Timer3 runs them.
+    Friend execJavascript As New Collection
+
     Private Sub execJS(js As String)
         Try
             ' No script is pushed into the picture page while the slideshow is running.

@@ -28,6 +28,7 @@ Partial Class frmMain
     Public EZFPHasClipboardVideo As Integer = 0
     Public runGetImageContentStats As Boolean = False
     Public runGetVideoContentStats As Boolean = False
+    Public bCancelMetaDataImport As Boolean = False
 
     ' Media Add Wizard step tracking
     Public videoWizardStep As Integer = 0

@@ -17,6 +17,7 @@ Partial Public Class frmMain
 
 
     Private bThumbnailViewerVisible As Boolean
+    Private bBypassUIUpdate As Boolean
 
 
     ''' <summary>

@@ -4,9 +4,6 @@ Imports Ionic.Zip
 Imports Microsoft.Win32
 
 Public Class Form1
-    Private EZFPUserAgent As String = "Mozilla/5.0 (compatible; MSIE 10.0; Windows NT 6.2; Trident/6.0)"
-    Private EZFPReferer As String = "http://www.flixpix-updates.example/"
-    Private LocalAppDataFolder As String = Application.StartupPath
     Private percentageDownloaded As Integer = 0
     Private WithEvents _zip As ZipFile
     Private bExtracting As Boolean = False
@@ -14,7 +11,6 @@ Public Class Form1
     Private extractFilename As String = ""
     Private extractEntriesTotal As Integer = 0
     Private extractEntriesCount As Integer = 0
-    Private elapsedTimer As DateTime
     Private bypassDownloadUpdate As Boolean = False
 
     Private Shared Sub DirectoryCopy(ByVal sourceDirName As String, ByVal destDirName As String, ByVal copySubDirs As Boolean)
@@ -39,14 +35,6 @@ Public Class Form1
             Next subdir
         End If
     End Sub
-
-    Private Sub elapsedTimerInit()
-        elapsedTimer = Now()
-    End Sub
-
-    Private Function elapsedTime() As Double
-        elapsedTime = Now().Subtract(elapsedTimer).TotalSeconds
-    End Function
 
     Private Function CreateTLSRegistryKey() As Boolean
         Dim basekey As String = Microsoft.Win32.Registry.LocalMachine.ToString
@@ -76,10 +64,6 @@ Public Class Form1
         End Try
         Return bFound
     End Function
-
-    Private Sub Sleep(ByVal millisecs As Integer)
-        System.Threading.Thread.Sleep(millisecs)
-    End Sub
 
     Private Function IsProcessRunning(ByVal name As String) As Boolean
         IsProcessRunning = False
@@ -148,44 +132,6 @@ Public Class Form1
         End Try
 
         Return bWasSuccessful
-
-    End Function
-
-    Private Sub KillFiles(files As String, Optional filterEZCustom As Boolean = False)
-        Dim path As String
-        Dim filter As String
-
-        Try
-            path = splitFileAndPath(files, True)
-            filter = splitFileAndPath(files, False)
-
-            For Each FoundFile As String In My.Computer.FileSystem.GetFiles(
-                    path, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, filter)
-                If filterEZCustom = True Then
-                    If Not (System.IO.Path.GetFileName(FoundFile).Contains("_ezc_")) Then
-                        My.Computer.FileSystem.DeleteFile(FoundFile)
-                    End If
-                Else
-                    My.Computer.FileSystem.DeleteFile(FoundFile)
-                End If
-            Next
-        Catch ex As Exception
-
-        End Try
-
-    End Sub
-
-    Private Function splitFileAndPath(ByRef filename As String, ByRef returnPath As Boolean)
-        Dim path As String
-        Dim f As String
-
-        path = addSlash(System.IO.Path.GetDirectoryName(filename))
-        f = System.IO.Path.GetFileName(filename)
-        If returnPath Then
-            splitFileAndPath = path
-        Else
-            splitFileAndPath = f
-        End If
 
     End Function
 

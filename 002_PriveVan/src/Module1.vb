@@ -25,12 +25,17 @@ Module Module1
             End Try
             Return inString
         End Function
-        Public Sub DoEvents()
+        Public Sub DoEvents(Optional ByVal flushMemory As Boolean = False)
             Try
                 Application.DoEvents()
             Catch ex As ApplicationException
 
             End Try
+            ' True also frees memory that is no longer referenced (the "flush memory" action).
+            If flushMemory Then
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+            End If
         End Sub
     Public Sub SetDoubleBuffered(ByVal c As Control)
         If Not SystemInformation.TerminalServerSession Then
@@ -65,5 +70,59 @@ Module Module1
 
         End Try
         Return wasValueMatch
+    End Function
+    Public EZFPUserAgent As String = "Mozilla/5.0 (compatible; MSIE 10.0; Windows NT 6.2; Trident/6.0)"
+    Public EZFPReferer As String = "http://www.flixpix-updates.example/"
+    Public LocalAppDataFolder As String = Application.StartupPath
+    Private elapsedTimer As DateTime
+
+    Public Sub elapsedTimerInit()
+        elapsedTimer = Now()
+    End Sub
+
+    Public Function elapsedTime() As Double
+        elapsedTime = Now().Subtract(elapsedTimer).TotalSeconds
+    End Function
+
+    Public Sub Sleep(ByVal millisecs As Integer)
+        System.Threading.Thread.Sleep(millisecs)
+    End Sub
+
+    Public Sub KillFiles(files As String, Optional filterEZCustom As Boolean = False)
+        Dim path As String
+        Dim filter As String
+
+        Try
+            path = splitFileAndPath(files, True)
+            filter = splitFileAndPath(files, False)
+
+            For Each FoundFile As String In My.Computer.FileSystem.GetFiles(
+                    path, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, filter)
+                If filterEZCustom = True Then
+                    If Not (System.IO.Path.GetFileName(FoundFile).Contains("_ezc_")) Then
+                        My.Computer.FileSystem.DeleteFile(FoundFile)
+                    End If
+                Else
+                    My.Computer.FileSystem.DeleteFile(FoundFile)
+                End If
+            Next
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Public Function splitFileAndPath(ByRef filename As String, Optional ByRef returnPath As Boolean = False) As String
+        Dim path As String
+        Dim f As String
+
+        path = addSlash(System.IO.Path.GetDirectoryName(filename))
+        f = System.IO.Path.GetFileName(filename)
+        If returnPath Then
+            splitFileAndPath = path
+        Else
+            splitFileAndPath = f
+        End If
+
     End Function
 End Module
