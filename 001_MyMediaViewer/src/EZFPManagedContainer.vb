@@ -389,7 +389,7 @@ Public Class EZFPManagedContainer : Inherits EZFPExtendedForm : Implements FormS
     ''' 0..255; the result is always opaque. Hex input works with or without '#', and an empty
     ''' string falls back to inColor.
     ''' </summary>
-    Private Function calcHighlightBorder(ByRef sColor As String, Optional ByRef inColor As Color = Nothing, Optional incr As Integer = 40, Optional calcOpposite As Boolean = False) As Color
+    Public Shared Function calcHighlightBorder(ByRef sColor As String, Optional ByRef inColor As Color = Nothing, Optional incr As Integer = 40, Optional calcOpposite As Boolean = False) As Color
         Dim mColor As Color
         If sColor.Length > 0 Then
             If InStr(sColor, "#") > 0 Then

@@ -365,6 +365,7 @@ Partial Public Class frmMain
 
 
 #Region "Pop out search panel"
+    Private _headerRect As Rectangle
     ''' <summary>
     ''' Returning False stops the enumeration, so only the first window passed in is measured. RECT
     ''' holds edges rather than a size, so Left 100 and Right 400 give a width of 300. If
