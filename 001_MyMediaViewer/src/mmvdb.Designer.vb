@@ -9,6 +9,189 @@ Imports System.Data.EntityClient
 Imports System.Runtime.Serialization
 Imports System.Xml.Serialization
 
+<Assembly: EdmSchemaAttribute("3f6b2a91-6c1e-4d8a-9b57-0e4c2d7a5f13")>
+
+'''<summary>
+'''No Metadata Documentation available.
+'''</summary>
+Public Partial Class mmvdbEntities
+    Inherits ObjectContext
+    
+    '''<summary>
+    '''Initializes a new mmvdbEntities object for the database chosen at run time (ezfpDBName).
+    '''</summary>
+    Public Sub New()
+        MyBase.New(getEntityConnectionString(), "mmvdbEntities")
+        MyBase.ContextOptions.LazyLoadingEnabled = true
+        OnContextCreated()
+    End Sub
+    
+    '''<summary>
+    '''Initialize a new mmvdbEntities object.
+    '''</summary>
+    Public Sub New(ByVal connectionString As String)
+        MyBase.New(connectionString, "mmvdbEntities")
+        MyBase.ContextOptions.LazyLoadingEnabled = true
+        OnContextCreated()
+    End Sub
+    
+    '''<summary>
+    '''Initialize a new mmvdbEntities object.
+    '''</summary>
+    Public Sub New(ByVal connection As EntityConnection)
+        MyBase.New(connection, "mmvdbEntities")
+        MyBase.ContextOptions.LazyLoadingEnabled = true
+        OnContextCreated()
+    End Sub
+    
+    Partial Private Sub OnContextCreated()
+    End Sub
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property configsettings() As ObjectSet(Of configsettings)
+        Get
+            If (_configsettings Is Nothing) Then
+                _configsettings = MyBase.CreateObjectSet(Of configsettings)("configsettings")
+            End If
+            Return _configsettings
+        End Get
+    End Property
+    Private _configsettings As ObjectSet(Of configsettings)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property keyword() As ObjectSet(Of keyword)
+        Get
+            If (_keyword Is Nothing) Then
+                _keyword = MyBase.CreateObjectSet(Of keyword)("keyword")
+            End If
+            Return _keyword
+        End Get
+    End Property
+    Private _keyword As ObjectSet(Of keyword)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property movies() As ObjectSet(Of movies)
+        Get
+            If (_movies Is Nothing) Then
+                _movies = MyBase.CreateObjectSet(Of movies)("movies")
+            End If
+            Return _movies
+        End Get
+    End Property
+    Private _movies As ObjectSet(Of movies)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property pictures() As ObjectSet(Of pictures)
+        Get
+            If (_pictures Is Nothing) Then
+                _pictures = MyBase.CreateObjectSet(Of pictures)("pictures")
+            End If
+            Return _pictures
+        End Get
+    End Property
+    Private _pictures As ObjectSet(Of pictures)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property savedsearches() As ObjectSet(Of savedsearches)
+        Get
+            If (_savedsearches Is Nothing) Then
+                _savedsearches = MyBase.CreateObjectSet(Of savedsearches)("savedsearches")
+            End If
+            Return _savedsearches
+        End Get
+    End Property
+    Private _savedsearches As ObjectSet(Of savedsearches)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property searchcriteria() As ObjectSet(Of searchcriteria)
+        Get
+            If (_searchcriteria Is Nothing) Then
+                _searchcriteria = MyBase.CreateObjectSet(Of searchcriteria)("searchcriteria")
+            End If
+            Return _searchcriteria
+        End Get
+    End Property
+    Private _searchcriteria As ObjectSet(Of searchcriteria)
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    Public ReadOnly Property Slideshow() As ObjectSet(Of Slideshow)
+        Get
+            If (_Slideshow Is Nothing) Then
+                _Slideshow = MyBase.CreateObjectSet(Of Slideshow)("Slideshow")
+            End If
+            Return _Slideshow
+        End Get
+    End Property
+    Private _Slideshow As ObjectSet(Of Slideshow)
+End Class
+
+<Serializable(),  _
+ EdmEntityTypeAttribute(NamespaceName:="mmvdbModel", Name:="configsettings"),  _
+ DataContract(IsReference:=true)>  _
+Public Class configsettings
+    Inherits EntityObject
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property parameter() As String
+        Get
+            Return Me._parameter
+        End Get
+        Set
+            If (Me._parameter <> value) Then
+                Me.ReportPropertyChanging("parameter")
+                Me._parameter = StructuralObject.SetValidValue(value, false)
+                Me.ReportPropertyChanged("parameter")
+            End If
+        End Set
+    End Property
+    Private _parameter As String
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=true),  _
+     DataMemberAttribute()>  _
+    Public Property value1() As String
+        Get
+            Return Me._value1
+        End Get
+        Set
+            Me.ReportPropertyChanging("value1")
+            Me._value1 = StructuralObject.SetValidValue(value, true)
+            Me.ReportPropertyChanged("value1")
+        End Set
+    End Property
+    Private _value1 As String
+  
+    '''<summary>
+    '''Create a new configsettings object.
+    '''</summary>
+    '''<param name="parameter">Initial value of the parameter property.</param>
+    Public Shared Function Createconfigsettings(parameter As String) As configsettings
+        Dim configsettings As New configsettings()
+        configsettings.parameter = parameter
+        Return configsettings
+    End Function
+End Class
+
 
 <Serializable(),  _
  EdmEntityTypeAttribute(NamespaceName:="mmvdbModel", Name:="keyword"),  _
@@ -1082,5 +1265,225 @@ Public Class pictures
         Dim pictures As New pictures()
         pictures.ID = id
         Return pictures
+    End Function
+End Class
+
+<Serializable(),  _
+ EdmEntityTypeAttribute(NamespaceName:="mmvdbModel", Name:="savedsearches"),  _
+ DataContract(IsReference:=true)>  _
+Public Class savedsearches
+    Inherits EntityObject
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property ID() As Integer
+        Get
+            Return Me._ID
+        End Get
+        Set
+            If (Me._ID <> value) Then
+                Me.ReportPropertyChanging("ID")
+                Me._ID = StructuralObject.SetValidValue(value)
+                Me.ReportPropertyChanged("ID")
+            End If
+        End Set
+    End Property
+    Private _ID As Integer
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property searchname() As String
+        Get
+            Return Me._searchname
+        End Get
+        Set
+            Me.ReportPropertyChanging("searchname")
+            Me._searchname = StructuralObject.SetValidValue(value, false)
+            Me.ReportPropertyChanged("searchname")
+        End Set
+    End Property
+    Private _searchname As String
+  
+    '''<summary>
+    '''Create a new savedsearches object.
+    '''</summary>
+    '''<param name="id">Initial value of the ID property.</param>
+    '''<param name="searchname">Initial value of the searchname property.</param>
+    Public Shared Function Createsavedsearches(id As Integer, searchname As String) As savedsearches
+        Dim savedsearches As New savedsearches()
+        savedsearches.ID = id
+        savedsearches.searchname = searchname
+        Return savedsearches
+    End Function
+End Class
+
+<Serializable(),  _
+ EdmEntityTypeAttribute(NamespaceName:="mmvdbModel", Name:="searchcriteria"),  _
+ DataContract(IsReference:=true)>  _
+Public Class searchcriteria
+    Inherits EntityObject
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property ID() As Integer
+        Get
+            Return Me._ID
+        End Get
+        Set
+            If (Me._ID <> value) Then
+                Me.ReportPropertyChanging("ID")
+                Me._ID = StructuralObject.SetValidValue(value)
+                Me.ReportPropertyChanged("ID")
+            End If
+        End Set
+    End Property
+    Private _ID As Integer
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property movie() As String
+        Get
+            Return Me._movie
+        End Get
+        Set
+            Me.ReportPropertyChanging("movie")
+            Me._movie = StructuralObject.SetValidValue(value, false)
+            Me.ReportPropertyChanged("movie")
+        End Set
+    End Property
+    Private _movie As String
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property category() As String
+        Get
+            Return Me._category
+        End Get
+        Set
+            Me.ReportPropertyChanging("category")
+            Me._category = StructuralObject.SetValidValue(value, false)
+            Me.ReportPropertyChanged("category")
+        End Set
+    End Property
+    Private _category As String
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=true),  _
+     DataMemberAttribute()>  _
+    Public Property value1() As String
+        Get
+            Return Me._value1
+        End Get
+        Set
+            Me.ReportPropertyChanging("value1")
+            Me._value1 = StructuralObject.SetValidValue(value, true)
+            Me.ReportPropertyChanged("value1")
+        End Set
+    End Property
+    Private _value1 As String
+  
+    '''<summary>
+    '''Create a new searchcriteria object.
+    '''</summary>
+    '''<param name="id">Initial value of the ID property.</param>
+    '''<param name="movie">Initial value of the movie property.</param>
+    '''<param name="category">Initial value of the category property.</param>
+    Public Shared Function Createsearchcriteria(id As Integer, movie As String, category As String) As searchcriteria
+        Dim searchcriteria As New searchcriteria()
+        searchcriteria.ID = id
+        searchcriteria.movie = movie
+        searchcriteria.category = category
+        Return searchcriteria
+    End Function
+End Class
+
+<Serializable(),  _
+ EdmEntityTypeAttribute(NamespaceName:="mmvdbModel", Name:="Slideshow"),  _
+ DataContract(IsReference:=true)>  _
+Public Class Slideshow
+    Inherits EntityObject
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property ID() As Integer
+        Get
+            Return Me._ID
+        End Get
+        Set
+            If (Me._ID <> value) Then
+                Me.ReportPropertyChanging("ID")
+                Me._ID = StructuralObject.SetValidValue(value)
+                Me.ReportPropertyChanged("ID")
+            End If
+        End Set
+    End Property
+    Private _ID As Integer
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property name1() As String
+        Get
+            Return Me._name1
+        End Get
+        Set
+            Me.ReportPropertyChanging("name1")
+            Me._name1 = StructuralObject.SetValidValue(value, false)
+            Me.ReportPropertyChanged("name1")
+        End Set
+    End Property
+    Private _name1 As String
+    
+    '''<summary>
+    '''No Metadata Documentation available.
+    '''</summary>
+    <EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),  _
+     DataMemberAttribute()>  _
+    Public Property value1() As String
+        Get
+            Return Me._value1
+        End Get
+        Set
+            Me.ReportPropertyChanging("value1")
+            Me._value1 = StructuralObject.SetValidValue(value, false)
+            Me.ReportPropertyChanged("value1")
+        End Set
+    End Property
+    Private _value1 As String
+  
+    '''<summary>
+    '''Create a new Slideshow object.
+    '''</summary>
+    '''<param name="id">Initial value of the ID property.</param>
+    '''<param name="name1">Initial value of the name1 property.</param>
+    '''<param name="value1">Initial value of the value1 property.</param>
+    Public Shared Function CreateSlideshow(id As Integer, name1 As String, value1 As String) As Slideshow
+        Dim slideshow As New Slideshow()
+        slideshow.ID = id
+        slideshow.name1 = name1
+        slideshow.value1 = value1
+        Return slideshow
     End Function
 End Class
