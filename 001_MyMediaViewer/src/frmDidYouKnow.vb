@@ -2,6 +2,8 @@ Imports System.IO
 
 Public Class frmDidYouKnow
     Inherits EZFPManagedContainer
+    ''' <summary>Cleared when the player tip is closed with "don't show" checked.</summary>
+    Public EZFP_SHOW_PLAYER_TIP As Boolean = True
 
     Structure tips
         Dim tip_header As String

@@ -17,6 +17,8 @@ Imports Microsoft.WindowsAPICodePack.Taskbar
 Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements module2.FormSnapToggleFullScreen
+    ''' <summary>Filled by doPopulateMetaDataNFOImportParams.</summary>
+    Public g_ezfpMetaDataImportParams As New ezfpMetaDataImportParams
 
 
 

@@ -3,6 +3,15 @@ Imports System.Text
 
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
+    Private ReadOnly Property g_AppIsElevated As Boolean
+        Get
+            Try
+                Return New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent()).IsInRole(Security.Principal.WindowsBuiltInRole.Administrator)
+            Catch ex As Exception
+                Return False
+            End Try
+        End Get
+    End Property
 
 
     ''' <summary>

@@ -8,6 +8,12 @@ Imports Microsoft.WindowsAPICodePack.Dialogs.Controls
 
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
+    ''' <summary>File written by doAddToPerformanceLog.</summary>
+    Friend Shared ReadOnly Property PerformanceLogFile As String
+        Get
+            Return LocalAppDataFolder & "\performancelog.txt"
+        End Get
+    End Property
 
     Private Sub lblHideShowHotkey_Click(sender As Object, e As EventArgs) Handles lblHideShowHotkey.Click
         Dim sMsg As String = "To enable the Hide/Show hotkeys, EazyFlixPix must be run as administrator:"

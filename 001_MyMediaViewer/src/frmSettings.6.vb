@@ -3,6 +3,10 @@ Imports System.Data.SqlServerCe
 
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
+    ''' <summary>Set when the "newversion" row is "1".</summary>
+    Private isNewVersion As Boolean = False
+    ''' <summary>While set, configuration() leaves the refresh schedule toggles as they are.</summary>
+    Private g_DisableRefreshSchedule As Boolean = False
 
 #Region "Load Configuration"
     ''' <summary>

@@ -1,5 +1,6 @@
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
+    Private IsLoadedBefore As Boolean = False
 
     Private Sub frmSettings_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 

@@ -6,6 +6,8 @@ Imports System.IO
 
 Public NotInheritable Class frmSplash
     Inherits EZFPExtendedForm
+    ''' <summary>Set by -logupdate: LogIt also writes the start-up messages.</summary>
+    Public Shared gEZFP_LogUpdate As Boolean = False
 
     Private Const CS_DROPSHADOW = &H20000
     Private WithEvents BS As New BuildString
