@@ -16,6 +16,8 @@ Public Class EZFP_Listview
     Private checkboxPositionX As Integer
     Public IsMouseOver As Boolean
     Public IsLoadingItems As Boolean
+    ' Height of the column headers as last painted, shared by every list.
+    Public Shared MovieListColumnHeaderHeight As Integer = 0
 
 #Region "Properties"
     Property CheckboxIdx() As Integer

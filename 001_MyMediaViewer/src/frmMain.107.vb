@@ -54,6 +54,7 @@ Partial Public Class frmMain
         Dim rcl As Integer
         Dim actDivHeight As Integer
         Dim actDivTop As Integer
+        Static lk As Integer = 0, ll As Integer = 0, lm As Integer = 0
 
         ' A tagcategoryidx of -1 or a page of 0 or less reuses the values from the last call, kept
         ' in ll and lk. If lk is also 0, the page falls back to 1.

@@ -299,6 +299,11 @@ Partial Public Class frmMain
     End Function
 
 
+    ' doMovieNavigate command that shows the watch later list again from its first page.
+    Private Enum g_x_PageView
+        changePage = 26
+    End Enum
+
     Public Sub doAddToWatchLater(typ As Integer, Optional removeall As Boolean = False)
         Dim p As videoSelectedParams
         Dim x As Integer

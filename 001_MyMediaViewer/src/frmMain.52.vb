@@ -50,6 +50,9 @@ Partial Public Class frmMain
     End Function
 
 
+    ' Header height when addHdrDiv is given none; addPictureHeaderInfo places its text below it at top:35px.
+    Private pageHeaderHeight As Integer = 35
+
     ''==============================================================================
     Public Function addHdrDiv(Optional additionalStyle As String = "",
                               Optional height As Integer = 0) As String

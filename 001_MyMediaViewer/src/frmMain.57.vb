@@ -645,6 +645,9 @@ Partial Class frmMain
 
     End Function
 
+    ' -1 while no splitter is being resized.
+    Private SplitterResize As Integer = -1
+
     Public Sub New()
         lastMovieItemHoverIndex = -1
         bNoSearchPrompt = False

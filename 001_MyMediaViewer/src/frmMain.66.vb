@@ -432,7 +432,7 @@ Partial Public Class frmMain
 
                         ' The header skips the same four column ids as the data rows, so header
                         ' names and values stay aligned.
-                        For Each li In g_pictureGridColumnParams.Values
+                        For Each li As ezfpGridColumnParams In g_pictureGridColumnParams.Values
 
                             Select Case li.columnId
                                 Case "thumb", "id", "checksum", "thumbnail"
@@ -467,7 +467,7 @@ Partial Public Class frmMain
                             'Loop through all 
                             i = 0
 
-                            For Each li In g_pictureGridColumnParams.Values
+                            For Each li As ezfpGridColumnParams In g_pictureGridColumnParams.Values
 
                                 Dim s As String = li.columnId
                                 v = ""
