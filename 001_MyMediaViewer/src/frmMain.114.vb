@@ -315,7 +315,7 @@ Partial Public Class frmMain
         End Select
 
     End Sub
-    Private Function doPanelClickEvent(ByVal sender As System.Object, ByVal e As System.EventArgs, ByVal cmd As Integer) As Boolean
+    Public Function doPanelClickEvent(ByVal sender As System.Object, ByVal e As System.EventArgs, ByVal cmd As Integer) As Boolean
 
         Select Case cmd
             Case Is = 1

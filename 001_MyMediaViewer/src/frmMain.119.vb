@@ -12,7 +12,7 @@ Partial Public Class frmMain
 
 #Region "user-defined folder operations"
 
-    Private Function doQAFolderClickEvent(sender As Object, e As EventArgs, path As String) As Boolean
+    Public Function doQAFolderClickEvent(sender As Object, e As EventArgs, path As String) As Boolean
         ' The owner's tag selects the action; the SETTINGS path overrides it, so that entry always
         ' opens settings whatever its menu's tag says.
         Dim cmd As Integer = sender.owner.tag

@@ -15,6 +15,8 @@ Imports Newtonsoft.Json
 Partial Public Class frmMain
 
 #Region "Video Folder Page "
+    Private current_vid_category As String = ""
+
     ''' <summary>
     ''' Renders the video-folder grid for one page, or with loadmore adds one more page to the grid
     ''' already shown. loadmoreType 1 appends the next page and 2 prepends the previous one. Fresh

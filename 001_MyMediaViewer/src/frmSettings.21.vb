@@ -117,6 +117,10 @@ Partial Public Class frmSettings
         bRunEZFPAutoRefresh = False
     End Sub
 
+    ''' <summary>
+    ''' Folder pages visited in the old image folder view.
+    ''' </summary>
+    Private inavHistory As New Microsoft.VisualBasic.Collection
     Private Sub chkUseOldFolderView_CheckedChanged(sender As Object, e As EventArgs) Handles chkUseOldFolderView.CheckedChanged
         If Not bypassUpdateConfig Then
 
