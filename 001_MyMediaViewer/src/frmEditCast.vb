@@ -816,7 +816,7 @@ Partial Public Class frmEditCast
     ''' Uses the mediaart ID to find the image element in the info window.
     ''' </summary>
     Private Sub doUpdateMediaInfoCast(ByVal imgfile As String)
-        If IsCast AndAlso mediaType = mediaTypes.movie AndAlso frmMediaInfo.Visible Then
+        If IsCast AndAlso mediaType = mediaTypes.movies AndAlso frmMediaInfo.Visible Then
             ' The ticks query makes the info window reload an image whose file name may not have
             ' changed. Only cast images of movies are refreshed, and only while that window is
             ' visible.
@@ -912,7 +912,7 @@ Partial Public Class frmEditCast
                             frmSettings.doGlobalRenameTagValue(_EZFPMediaArtData.Category, _EZFPMediaArtData.Tag, txtName.Text.Trim, True)
 
                             'if the media info screen is visible, refresh it if media type is movie
-                            If frmMediaInfo.Visible AndAlso mediaType = mediaTypes.movie Then
+                            If frmMediaInfo.Visible AndAlso mediaType = mediaTypes.movies Then
                                 loadAssignedKeywords(frmMediaInfo.currentContentInfo, g_movieInfoKeywords, searchCrit, frmMediaInfo.wbMediaInfo, 2, False, False, frmMediaInfo.currentContentID, False)
                             End If
                         End If

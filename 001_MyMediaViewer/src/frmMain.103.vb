@@ -453,7 +453,7 @@ Partial Public Class frmMain
                         countparams.count = doGetContentCountByDirectory(EZFPCurrentMediaInfo_Videos.Values(0).path, mediaTypes.picture, CStr(e.Argument))
                         countparams.path = EZFPCurrentMediaInfo_Videos.Values(0).path
                     End If
-                Case mediaTypes.picture
+                Case mediaTypes.pictures
                     If EZFPCurrentMediaInfo_Images.Count = 1 Then
                         countparams.count = doGetContentCountByDirectory(EZFPCurrentMediaInfo_Images.Values(0).path, mediaTypes.movie, CStr(e.Argument))
                         countparams.path = EZFPCurrentMediaInfo_Images.Values(0).path
@@ -493,7 +493,7 @@ Partial Public Class frmMain
                 End If
                 g_searchMatchingContent.videoFolder = countresult.path
                 doToggleMediaContentLink(mediaTypes.video, g_searchMatchingContent.videoMessage, WebBrowser1, True)
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 ' ******
                 ' check if image folder/tag info is showing, if not, process it
                 ' ******
@@ -506,7 +506,7 @@ Partial Public Class frmMain
                     g_searchMatchingContent.hasimageFolderMsg = True
                 End If
                 g_searchMatchingContent.imageFolder = countresult.path
-                doToggleMediaContentLink(mediaTypes.picture, g_searchMatchingContent.imageMessage, WebBrowser2, True)
+                doToggleMediaContentLink(mediaTypes.pictures, g_searchMatchingContent.imageMessage, WebBrowser2, True)
         End Select
 
     End Sub

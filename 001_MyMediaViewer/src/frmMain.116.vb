@@ -73,7 +73,7 @@ Partial Public Class frmMain
                 Select Case mediaType
                     Case mediaTypes.video
                         getThumbType = "folder_vthumb_"
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         getThumbType = "folder_thumb_"
                 End Select
 
@@ -190,7 +190,7 @@ Partial Public Class frmMain
                         Catch ex As Exception
                         End Try
                     Next
-                Case mediaTypes.picture
+                Case mediaTypes.pictures
                     For Each m As FileMoveObject.mediaObject In filemoveobj.mediaCollection
 
                         Try
@@ -318,7 +318,7 @@ Partial Public Class frmMain
                     doReloadVideoObject(True, True)
                 End If
                 If filemoveobj.moveerrors.Trim.Length > 0 Then frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", filemoveobj.moveerrors, False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 doClearCategoryCache()
                 ' Moved pictures were already removed one by one through code 300, so a recordset
                 ' refresh is enough here. In every other case the whole picture page is rebuilt.

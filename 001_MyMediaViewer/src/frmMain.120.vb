@@ -284,7 +284,7 @@ Partial Public Class frmMain
         displayStatus("Shuffling...")
         bShuffleMedia = True
         Select Case mtype
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 Call doMovieNavigate(TagNavKey.random)
             Case mediaTypes.image
                 ezfpImageNavigationData.key = TagNavKey.random
@@ -296,7 +296,7 @@ Partial Public Class frmMain
 
     Private Sub tbCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbCancel.Click
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 backgroundMediaWorkerObject.cancel = True
             Case mediaTypes.image
                 backgroundMediaWorkerObject.cancel = True
@@ -344,7 +344,7 @@ Partial Public Class frmMain
         Dim result As Boolean = False
         Dim checkScript As String = "$('#td-refresh-content').hasClass('ezfp-hover')"
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 If Not bShowingVideoClips And Not bShowingPlaylist Then
                     ' The page signals an available refresh with the ezfp-hover class on the
                     ' refresh cell. Video clips and playlists never report a refresh.
@@ -361,7 +361,7 @@ Partial Public Class frmMain
     Public Sub doTriggerRefreshContentEvent()
         Dim trigScript As String = "$('#td-refresh-content').click();"
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 If Not bShowingVideoClips And Not bShowingPlaylist Then
                     Call execJSScript(WebBrowser1, trigScript)
                 End If
@@ -567,7 +567,7 @@ Partial Public Class frmMain
 #Region "Context Menu Operations"
     Private Sub RenameTagToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameTagToolStripMenuItem.Click
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 ' -1 means no tag is selected.
                 If currentVideoTagPosition > -1 Then
                     Dim g As String = g_VideoTagCategory.Item(Me.currentVideoTagPosition)
@@ -591,7 +591,7 @@ Partial Public Class frmMain
         If frmSettings.doGlobalRenameTagValue(tagcategory, oldtag, newtag, True) Then
             If Not bypassNavigate Then
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         ' Stored so the rebuilt tag page can select the renamed tag by its new
                         ' element id.
                         selectVideoTagByID = stripCharacters(newtag) & "_td"

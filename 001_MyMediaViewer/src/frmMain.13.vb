@@ -294,14 +294,14 @@ Partial Public Class frmMain
         ' to the bare program name.
         Try
             Select Case mediaType
-                Case mediaTypes.movie
+                Case mediaTypes.movies
                     If bShowingPlaylist Or bShowingVideoClips Then
                         ' Playlists and video clips are shown in WebBrowser3, not WebBrowser1.
                         vrs = WebBrowser3.Document.InvokeScript("eval", {doGetText})
                     Else
                         vrs = WebBrowser1.Document.InvokeScript("eval", {doGetText})
                     End If
-                Case mediaTypes.picture
+                Case mediaTypes.pictures
                     vrs = WebBrowser2.Document.InvokeScript("eval", {doGetText})
             End Select
         Catch ex As Exception

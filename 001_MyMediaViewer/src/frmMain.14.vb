@@ -1230,7 +1230,7 @@ Partial Public Class frmMain
 
 
             ' The tip worker starts only when it is idle and the current media type is movies.
-            If mediaType = mediaTypes.movie Then
+            If mediaType = mediaTypes.movies Then
                 If Not bgwDidYYouKnow.IsBusy Then
                     bgwDidYYouKnow.RunWorkerAsync(1)
                 End If

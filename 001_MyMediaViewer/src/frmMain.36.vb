@@ -192,7 +192,7 @@ Partial Public Class frmMain
             End If
 
             '-- enable the thumbnail preview when hovered
-            If mediaType = mediaTypes.movie AndAlso iVideoPage = VideoPages.vThumbsPage1 Then
+            If mediaType = mediaTypes.movies AndAlso iVideoPage = VideoPages.vThumbsPage1 Then
                 If isVideoThumbnailPreview() Then
                     ' Counting starts only once enablecnt is above zero. A count of 1 reaches 6
                     ' after five more ticks, and then the preview is enabled.

@@ -321,9 +321,9 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub openSearch()
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 showSearchOptions(2, False)
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 showSearchOptions(3, False)
         End Select
     End Sub

@@ -493,11 +493,11 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub doEditMenuCommandWrapper(ByVal cmd As Integer)
         Select Case mediaType
-            Case mediaTypes.movie 'videos
+            Case mediaTypes.movies 'videos
                 ezfpVideoNavigationData.key = VideoHeaderLinkType.EDIT_MENU
                 ezfpVideoNavigationData.cmd = cmd
                 tmrNavMovies.Enabled = True
-            Case mediaTypes.picture 'images
+            Case mediaTypes.pictures 'images
                 ezfpImageNavigationData.key = VideoHeaderLinkType.EDIT_MENU
                 ezfpImageNavigationData.cmd = cmd
                 tmrNavImages.Enabled = True
@@ -511,7 +511,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub doEditMenuCommand(ByVal cmd As Integer)
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 Select Case cmd
                     Case EditMenuCmd.CUT
                         If videogrid_getSelectedGridRowsCount() <= 0 Then Exit Select

@@ -259,7 +259,7 @@ Partial Public Class frmMain
             curMediaPath = inMediaFile
         Else
             Select Case mediaType
-                Case mediaTypes.picture
+                Case mediaTypes.pictures
                     frmEZFPMessageBox.showEZFPMsgBox("", 3999, MsgBoxStyle.OkCancel, "EazyFlixPix", "", False, False, Nothing, 0, curMediaPath, False, 1, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
                 Case Else
                     ' With no input file, only pictures are handled. Other types leave before the
@@ -278,7 +278,7 @@ Partial Public Class frmMain
 
             Try
 
-                If mediaType = mediaTypes.picture Then
+                If mediaType = mediaTypes.pictures Then
 
                     ' URLs are downloaded first, and curMediaPath then refers to the local copy.
                     If LCase(curMediaPath).StartsWith("http") Then
@@ -311,7 +311,7 @@ Partial Public Class frmMain
 
                         Select Case mediaType
 
-                            Case mediaTypes.movie
+                            Case mediaTypes.movies
 
                                 If inFolder.Trim.Length > 0 Then
                                     targetFolder = inFolder
@@ -349,7 +349,7 @@ Partial Public Class frmMain
                                     End If
                                 End If
 
-                            Case mediaTypes.picture
+                            Case mediaTypes.pictures
 
                                 If inFolder.Trim.Length > 0 Then
                                     targetFolder = inFolder
@@ -400,12 +400,12 @@ Partial Public Class frmMain
 
                                 Select Case mediaType
 
-                                    Case mediaTypes.movie
+                                    Case mediaTypes.movies
 
                                         Call processMediaFile(curMediaPath, fullpath, _ezfpFileOperations, fileOpsPrompt & Path.GetFileName(curMediaPath), False, False)
                                         doCopyMoveMedia = True
 
-                                    Case mediaTypes.picture
+                                    Case mediaTypes.pictures
 
                                         Call processMediaFile(curMediaPath, fullpath, _ezfpFileOperations, fileOpsPrompt & Path.GetFileName(curMediaPath), False, False)
 

@@ -291,11 +291,11 @@ Partial Public Class frmMain
         Select Case cmd
             Case 2
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         ezfpVideoNavigationData.key = 51
                         tmrNavMovies.Enabled = True
 
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         ezfpImageNavigationData.key = 51
                         tmrNavImages.Enabled = True
                 End Select
@@ -411,10 +411,10 @@ Partial Public Class frmMain
 
     Private Sub FolderRefreshlMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolderRefreshlMenuItem.Click
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 ' 2 refreshes video paths and 3 refreshes picture paths.
                 Call refreshPaths(2, False)
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 Call refreshPaths(3, False)
         End Select
     End Sub

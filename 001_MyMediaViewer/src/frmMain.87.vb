@@ -443,9 +443,9 @@ Partial Public Class frmMain
         ' Only the pane matching the current media type receives the script; other media types do
         ' nothing.
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("doOpenFolderNodeInExplorer();"))
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("doOpenFolderNodeInExplorer();"))
         End Select
 

@@ -457,13 +457,13 @@ Partial Public Class frmMain
 
             'update the selected count item
             Select Case mediaType
-                Case mediaTypes.movie
+                Case mediaTypes.movies
                     tsSelectedImageItems.Visible = False
                     tsSelectedVideoItems.Text = modStr
                     ' The Integer converts to Boolean: 0 hides the label when nothing is
                     ' selected and 1 shows it.
                     tsSelectedVideoItems.Visible = If(tsSelectedVideoItems.Text = "", 0, 1)
-                Case mediaTypes.picture
+                Case mediaTypes.pictures
                     tsSelectedVideoItems.Visible = False
                     tsSelectedImageItems.Text = modStr
                     tsSelectedImageItems.Visible = If(tsSelectedImageItems.Text = "", 0, 1)

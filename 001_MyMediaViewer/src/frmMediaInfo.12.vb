@@ -456,7 +456,7 @@ Partial Public Class frmMediaInfo
         Try
             If System.IO.File.Exists(imageFile) Then
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         Select Case iVideoPage
                             Case 0, 1
                                 frmMain.doUpdateCategoryFolderThumbnailWithLocalImage(imageFile)

@@ -106,7 +106,7 @@ Partial Public Class frmMediaInfo
         btnImportNFO.Visible = True
         ' Media types other than movie and pictures leave btnImportNFO.Enabled as it was.
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 btnImportNFO.Enabled = True
             Case mediaTypes.pictures
                 btnImportNFO.Enabled = False
@@ -123,7 +123,7 @@ Partial Public Class frmMediaInfo
             btnNavPrevious.Visible = False
             btnNavNext.Visible = False
             Select Case mediaType
-                Case mediaTypes.movie
+                Case mediaTypes.movies
                     TMDBAllowedOptions = "0123"
                     If bShowingPlaylist Or bShowingVideoClips Then
                         TMDBAllowedOptions = "012"
@@ -141,7 +141,7 @@ Partial Public Class frmMediaInfo
         End If
 
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 btnLoadPreset.Visible = True
                 ' A multiple selection hides the overview and media art, and restricts the options
                 ' to "12".
@@ -229,7 +229,7 @@ Partial Public Class frmMediaInfo
             End Select
 
             'additional logic on double-click to play video if right button pressed & category's association is set to playable
-            If mediaType = mediaTypes.movie Then
+            If mediaType = mediaTypes.movies Then
                 If currentContentInfo <> "" Then
                     Select Case currentContentType
                         Case mediaTypes.movie
@@ -247,7 +247,7 @@ Partial Public Class frmMediaInfo
     End Sub
     Public Sub getMediaInfoTitle(id As Integer, filename As String)
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 doInitMediaTitle(getMediaDataByID(id, "title", 0, ""))
             Case mediaTypes.pictures
                 Dim picindex = tblPictures.FindIndex(Function(p As pictures) p.pictureid = id)
@@ -399,7 +399,7 @@ Partial Public Class frmMediaInfo
             btnImportTags.Text = btnImportTags.Text & " *"
         End If
         lblTagsAppliedFileLevel.Visible = _show
-        lblTagsAppliedFileLevel.Text = "* updates will apply at the " & If(mediaType = mediaTypes.movie, "video", "image") & " level"
+        lblTagsAppliedFileLevel.Text = "* updates will apply at the " & If(mediaType = mediaTypes.movies, "video", "image") & " level"
     End Sub
     Private Sub wbTagCategories_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles wbTagCategories.DocumentCompleted
         attachWebBrowserMouseOverEvent(Me, wbTagCategories)
@@ -416,7 +416,7 @@ Partial Public Class frmMediaInfo
 
     Private Sub btnLoadPreset_Click(sender As Object, e As EventArgs) Handles btnLoadPreset.Click
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 frmMain.showSearchOptions(4, True)
             Case mediaTypes.pictures
                 frmMain.showSearchOptions(5, True)
@@ -479,7 +479,7 @@ Partial Public Class frmMediaInfo
             inHTML = Replace(inHTML, "<td nowrap>", "<td class='tdfbold' width='30%'>")
             inHTML = Replace(inHTML, "<td>", "<td class='tdf' width='70%'>")
 
-            If mediaType = mediaTypes.movie Or (mediaType = mediaTypes.pictures And iImagePage = 2) Then
+            If mediaType = mediaTypes.movies Or (mediaType = mediaTypes.pictures And iImagePage = 2) Then
                 'meadiainfo has logic to return nothing if user hides "do not....
                 inHTML = Replace(inHTML, "&nbsp;General", "<div style='position:relative;'>&nbsp;General<span class='hh10small' title='open file properties dialog' style='position:absolute; top:0px; right:10px; cursor:pointer; text-decoration:underline;' onclick='window.external.doShowFileProperties();'>file properties</span></div>")
             End If

@@ -132,7 +132,7 @@ Partial Public Class frmSettings
     Private Sub moveFolderThumbnailToCategory(path As String, newcategoryid As Integer)
         Dim thumbPrefix As String = ""
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 thumbPrefix = "folder_vthumb_"
             Case mediaTypes.pic
                 thumbPrefix = "folder_thumb_"

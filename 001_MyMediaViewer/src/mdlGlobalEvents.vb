@@ -171,12 +171,12 @@ Module mdlGlobalEvents
         recentTags = Nothing
         ' Sorting by counts applies only when the multiple-tag indicator is off and
         ' showSortedByCounts is set.
-        buildTagCategoryContent("", catIdx, IIf(mediaType = mediaTypes.movie, "M", "P"), 0, (isMultple = False AndAlso showSortedByCounts = True))
+        buildTagCategoryContent("", catIdx, IIf(mediaType = mediaTypes.movies, "M", "P"), 0, (isMultple = False AndAlso showSortedByCounts = True))
 
     End Sub
     Public Sub doGlobalFilterTagCategory(f As String, catIdx As Integer, webbrowserKey As Integer)
 
-        buildTagCategoryContent(f, catIdx, IIf(mediaType = mediaTypes.movie, "M", "P"), webbrowserKey)
+        buildTagCategoryContent(f, catIdx, IIf(mediaType = mediaTypes.movies, "M", "P"), webbrowserKey)
 
     End Sub
     Public Sub doGlobalShowTagImage(ByVal d As Integer, ByVal itm As Integer, ByVal tpath As String, ByRef frm As Form)
@@ -246,26 +246,26 @@ Module mdlGlobalEvents
             Select Case medType
                 Case 1
                     Select Case mediaType
-                        Case mediaTypes.movie
+                        Case mediaTypes.movies
                             frmMediaInfo.addTagsToMovie(newcategories, rebuildCatList)
-                        Case mediaTypes.picture
+                        Case mediaTypes.pictures
                             frmMediaInfo.addTagsToPicture(newcategories, rebuildCatList)
                     End Select
                 Case 2
                     ' add tags to search page
                     With VideoSearch
                         Select Case mediaType
-                            Case mediaTypes.movie
+                            Case mediaTypes.movies
                                 addToAssignedKeywords(g_Keywords, .appendPreset & Trim(.currentContentTagPreset), 4, False, newcategories, wb, True, False, True, False, False, False, False, -1, -1, False)
-                            Case mediaTypes.picture
+                            Case mediaTypes.pictures
                                 addToAssignedKeywords(g_Keywords, .appendPreset & Trim(.currentContentTagPreset), 5, False, newcategories, wb, True, False, True, False, False, False, False, -1, -1, False)
                         End Select
                     End With
                 Case 3
                     Select Case mediaType
-                        Case mediaTypes.movie
+                        Case mediaTypes.movies
                             addToAssignedKeywords(g_Keywords, "EZFPUTIL", 2, False, newcategories, wb, True, False, True, False, False, rebuildCatList, False, -1, -1, False)
-                        Case mediaTypes.picture
+                        Case mediaTypes.pictures
                             addToAssignedKeywords(g_Keywords, "EZFPUTIL", 3, False, newcategories, wb, True, False, True, False, False, rebuildCatList, False, -1, -1, False)
                     End Select
             End Select
@@ -291,7 +291,7 @@ Module mdlGlobalEvents
         'NULL=1
         If flag > 1 Then
             Select Case mediaType
-                Case mediaTypes.movie
+                Case mediaTypes.movies
                     lstKeywords = g_movieSearchKeywords.Keys.ToList
                     lstKeywords.Sort()
 
@@ -350,12 +350,12 @@ Module mdlGlobalEvents
             Exit Sub
         End If
         Select Case mediaType
-            Case mediaTypes.movie
+            Case mediaTypes.movies
                 With frmMediaInfo
                     ' Only flag 1 passes True; flag 0 or below passes False.
                     quickSearchByKeyword(g_movieInfoKeywords, "EZFPUTIL", 2, id, .wbMediaInfo, IIf(flag = 1, True, False))
                 End With
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 With frmMediaInfo
                     quickSearchByKeyword(g_pictureInfoKeywords, "EZFPUTIL", 3, id, .wbMediaInfo, IIf(flag = 1, True, False))
                 End With
@@ -378,7 +378,7 @@ Module mdlGlobalEvents
         Select Case medType
             Case 1
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         lstKeywords = g_movieInfoKeywords.Keys.ToList
                         lstKeywords.Sort()
 
@@ -487,7 +487,7 @@ Module mdlGlobalEvents
             Case 2
                 ' deleting tag from search page
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         With VideoSearch
                             deleteAssignedKeywords(g_moviePresetKeywords,
                                              .appendPreset & Trim(.currentContentTagPreset),
@@ -498,7 +498,7 @@ Module mdlGlobalEvents
                                              -1)
 
                         End With
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         With VideoSearch
                             deleteAssignedKeywords(g_picturePresetKeywords,
                                                    .appendPreset & Trim(.currentContentTagPreset),
@@ -513,7 +513,7 @@ Module mdlGlobalEvents
 
             Case 3
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         With VideoSearch
                             deleteAssignedKeywords(g_movieSearchKeywords,
                                                    "EZFPUTIL",
@@ -523,7 +523,7 @@ Module mdlGlobalEvents
                                                    -1,
                                                    -1)
                         End With
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         With VideoSearch
                             deleteAssignedKeywords(g_pictureSearchKeywords,
                                                    "EZFPUTIL",
@@ -580,7 +580,7 @@ Module mdlGlobalEvents
                 ' to clear keywords
 
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         If frmEZFPMessageBox.showEZFPMsgBox("Are you sure you want to clear all " & If(clearCast, "cast", "tags") & "?", MsgBoxStyle.Question, MsgBoxStyle.YesNo, "EazyFlixPix") <> MsgBoxResult.Yes Then
                             Exit Sub
                         End If
@@ -682,7 +682,7 @@ Module mdlGlobalEvents
             Case 2
                 'if deleting from preset form (searchService)
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         If frmEZFPMessageBox.showEZFPMsgBox("Are you sure you want to clear all tags for this tag group?", MsgBoxStyle.Question, MsgBoxStyle.YesNo, "EazyFlixPix") <> MsgBoxResult.Yes Then
                             Exit Sub
                         End If
@@ -693,7 +693,7 @@ Module mdlGlobalEvents
                         End With
 
 
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
 
                         If frmEZFPMessageBox.showEZFPMsgBox("Are you sure you want to clear all tags for this tag group?", MsgBoxStyle.Question, MsgBoxStyle.YesNo, "EazyFlixPix") <> MsgBoxResult.Yes Then
                             Exit Sub
@@ -708,13 +708,13 @@ Module mdlGlobalEvents
             Case 3
                 ' to clear the search page - here we want the search result to finish and reload the page with no search criteria
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         g_movieSearchKeywords.Clear()
                         With VideoSearch
                             addToAssignedKeywords(g_movieSearchKeywords, "EZFPUTIL", 2, True, g_movieSearchKeywords, .wbMediaInfo, True, False, False, False, False, True, False, -1, -1, False)
                             loadAssignedKeywords("EZFPUTIL", g_movieSearchKeywords, searchCrit, .wbMediaInfo, 2, True, False, "", False)
                         End With
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         g_pictureSearchKeywords.Clear()
                         With VideoSearch
                             addToAssignedKeywords(g_pictureSearchKeywords, "EZFPUTIL", 3, True, g_pictureSearchKeywords, .wbMediaInfo, True, False, False, False, False, True, False, -1, -1, False)
@@ -755,9 +755,9 @@ Module mdlGlobalEvents
         Select Case medType
             Case 1
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         frmMediaInfo.addTagsToMovie(newkeywords, True)
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         frmMediaInfo.addTagsToPicture(newkeywords, True)
                 End Select
                 For k = 0 To newkeywords.Count - 1
@@ -768,22 +768,22 @@ Module mdlGlobalEvents
 
             Case 2
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         With VideoSearch
                             addToAssignedKeywords(g_moviePresetKeywords, .appendPreset & Trim(.currentContentTagPreset), 4, False, newkeywords, .wbMediaInfo, True, False, True, False, False, False, False, -1, -1, False)
                         End With
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         With VideoSearch
                             addToAssignedKeywords(g_picturePresetKeywords, .appendPreset & Trim(.currentContentTagPreset), 5, False, newkeywords, .wbMediaInfo, True, False, True, False, False, False, False, -1, -1, False)
                         End With
                 End Select
             Case 3
                 Select Case mediaType
-                    Case mediaTypes.movie
+                    Case mediaTypes.movies
                         With VideoSearch
                             addToAssignedKeywords(g_movieSearchKeywords, "EZFPUTIL", 2, False, newkeywords, .wbMediaInfo, True, False, True, False, False, True, False, -1, -1, False)
                         End With
-                    Case mediaTypes.picture
+                    Case mediaTypes.pictures
                         With VideoSearch
                             addToAssignedKeywords(g_pictureSearchKeywords, "EZFPUTIL", 3, False, newkeywords, .wbMediaInfo, True, False, True, False, False, True, False, -1, -1, False)
                         End With
