@@ -436,21 +436,6 @@ Public Class EZFPManagedContainer : Inherits EZFPExtendedForm : Implements FormS
         Me.pnlRightBorder.Refresh()
         Me.pnlBottomBorder.Refresh()
     End Sub
-    Private Sub resizeBitmapByRef(ByRef bmp As Bitmap, width As Integer, height As Integer)
-        Using nB As New Bitmap(width, height)
-            Using g As Graphics = Graphics.FromImage(nB)
-                g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
-                g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-                g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-
-                g.DrawImage(bmp, New Rectangle(0, 0, width, height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel)
-
-                ' The clone is what survives, because nB is disposed when the Using block ends.
-                bmp = DirectCast(nB.Clone(), Bitmap)
-            End Using
-        End Using
-    End Sub
-
     Private Sub doMyMouseMoveEvent()
         newpoint = MousePosition
         newpoint.X -= xpos1

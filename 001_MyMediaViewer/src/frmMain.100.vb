@@ -14,6 +14,10 @@ Partial Public Class frmMain
 
 #Region "Global Variables - GUI Controls"
 
+    ' Sizes of the image category and folder thumbnails at 100%: 180, kept by the thumb size menus.
+    Private ezfpImageCategoriesThumbnailSize As Integer = 180
+    Private ezfpImageFoldersThumbnailSize As Integer = 180
+
 #End Region
 
 

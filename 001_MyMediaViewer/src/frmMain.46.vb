@@ -443,6 +443,37 @@ Partial Public Class frmMain
     End Sub
 
 
+    Private Sub pictureThumbnailWorkers_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+        processPictureThumbnailGen(sender, False, e.Argument, LQThumbnailWorkers + 1)
+    End Sub
+
+    Private Sub pictureThumbnailWorkers_ProgressChanged(sender As System.Object, e As System.ComponentModel.ProgressChangedEventArgs)
+        doImageThumbnailWorker_ProgressChanged(e.ProgressPercentage, e.UserState)
+    End Sub
+
+    Private Sub pictureThumbnailWorkers_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        thumbworkerCompleted(False)
+    End Sub
+
+    ' A thumbnail is done (UserState is its pictureThumbnailWork): shown at once and counted.
+    Private Sub doImageThumbnailWorker_ProgressChanged(progress As Integer, userState As Object)
+        Try
+            Dim tWorker As pictureThumbnailWork = CType(userState, pictureThumbnailWork)
+            If tWorker.updatepage Then doUpdateImageThumbnailOnPage(tWorker)
+        Catch ex As Exception
+        End Try
+        thumbworkerProcessChanged()
+    End Sub
+
+    ' Points the picture's image (and its gallery copy) at the new thumbnail in newfileName.
+    Private Sub doUpdateImageThumbnailOnPage(ByRef tWorker As pictureThumbnailWork)
+        Dim src As String = tWorker.newfileName
+        If src.StartsWith(ezfpImageThumbURIFolder) Then src &= "?" & DateTime.Now.Ticks.ToString
+        Dim id As String = CStr(tWorker.imgID)
+        execJSScript(WebBrowser2, "if($(""#" & id & """).length != 0){$(""#" & id & """).attr(""data-thumbnail"",""1"").removeClass(""ezfp-lazy"").attr(""src"",""" & src & """);} " &
+                     "if($(""#g" & id & "_img"").length != 0){$(""#g" & id & "_img"").attr(""src"",""" & src & """);}", False)
+    End Sub
+
     Private Sub doLaunchImageThumbnailProcess(HQ As Boolean)
         Dim alreadyRunning As Boolean = False
         bCancelPictureThumbnails = False

@@ -17,6 +17,8 @@ Partial Public Class frmSettings
 
 #Region "Declarations"
 
+    Private highqualitythumbs As Boolean
+
 #End Region
 
 
@@ -154,7 +156,7 @@ Partial Public Class frmSettings
         Dim picturesrs As List(Of pictures)
 
         Dim dbCheckSumConnection As New mmvdbEntities
-        e5nBqEqistUJKHCb6Rg4(dbCheckSumConnection, False)
+        doOpenDBEntities(dbCheckSumConnection, False)
 
         For tabidx = 1 To 2
 
