@@ -260,6 +260,9 @@ Partial Public Class frmMain
         gradientFillControl(ToolBarStrip2, e.Graphics, True, g_programColors.cPageHdrBackcolor, 30)
     End Sub
 
+    ''' <summary>Inaccessible videos are listed directly (powerSearchShowOrphans) instead of through the navigation timer.</summary>
+    Private g_powerSearch As Boolean = False
+
     Public Sub doFindVidInaccessible() Implements FormSnapToggleFullScreen.doFindVidInaccessible
         If g_powerSearch Then
             powerSearchShowOrphans()

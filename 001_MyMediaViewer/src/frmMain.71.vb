@@ -432,6 +432,17 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>Videos (by checksum or ID) the all-clips view is restricted to; empty shows every clip.</summary>
+    Private g_VideoClipSearchParams As New Dictionary(Of String, videoClipParams)
+
+    ''' <summary>Condition of the all-clips view: the clips of the videos in g_VideoClipSearchParams, else all.</summary>
+    Private ReadOnly Property videoClipSearchWhereSQL As String
+        Get
+            If g_VideoClipSearchParams.Count = 0 Then Return "1 = 1"
+            Return If(bEZFPChecksum, "v.checksum", "v.videoid") & " IN ('" & concatenateVideoClipSearchParams() & "')"
+        End Get
+    End Property
+
     ''' <summary>
     ''' Values are joined with "','" so the result fits inside single quotes as an IN list. For
     ''' example, a, b, c give a','b','c. Values are not escaped.

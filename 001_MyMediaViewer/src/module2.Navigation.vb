@@ -1728,6 +1728,7 @@ Partial Module module2
 
         End Try
         addImageHistoryEntry(h)
+        If isSearch Then addRecentImageSearch(h)
     End Sub
 
     Private Function isSameVideoHistoryView(ByVal last As VideoHistoryObj, ByVal h As VideoHistoryObj) As Boolean

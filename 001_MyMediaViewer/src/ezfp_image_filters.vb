@@ -1,0 +1,19 @@
+''' <summary>
+''' The filter panel of the picture page (setImageFilterValue). As ezfp_video_filters, with the
+''' image size option instead of length, width and bitrate.
+''' </summary>
+Public Class ezfp_image_filters
+    Public hasFilters As Boolean
+    Public ezfp_filter_category_option As Integer
+    Public ezfp_filter_folder_option As Integer
+    Public ezfp_filter_filename As String = ""
+    Public ezfp_filter_tags As String = ""
+    ''' <summary>IDs of the tags matching ezfp_filter_tags; Nothing until they are looked up.</summary>
+    Public ezfp_filter_tagids As List(Of Integer)
+    Public ezfp_filter_imagesize_option As Integer
+    Public ezfp_filter_size_option As Integer
+    Public ezfp_filter_rating_option As Integer
+    Public ezfp_filter_type_option As Integer
+    Public ezfp_filter_orientation_option As Integer
+    Public originalCount As Integer
+End Class
