@@ -231,6 +231,7 @@ Partial Public Class frmMain
         Process.Start(Chr(34) & exefile & Chr(34), Chr(34) & videofilename & Chr(34) & customparams)
     End Sub
     Private Sub doVideoClipResizeThumbnails(ByVal newThumbnailSize As Integer)
+        Static ezfpvideoclipbasethumbnail As Integer = CInt(Val(getConfigValueByParam("videoclipbasethumbnail")))
         ' The size is saved only when it moves a full EZFP_VIDEOCLIP_BASETHUMBSIZE step from the
         ' stored value. With a stored 200 and a step of 20, 220 or 180 is saved and 205 is
         ' ignored.

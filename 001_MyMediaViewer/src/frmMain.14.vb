@@ -23,6 +23,8 @@ Partial Public Class frmMain
         Dim sb As New StringBuilder
         Dim hdrsb As New StringBuilder
         Dim dOpts As New Dictionary(Of String, String)
+        Static lastVideoPage As Integer
+        Static g_EZFPFindLastVideo As Boolean
         ' Resets page state before anything is built. The previous page kind is saved into
         ' iLastVideoPage before iVideoPage is overwritten, because the display mask near the end
         ' reads it.

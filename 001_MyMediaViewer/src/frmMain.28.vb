@@ -6,6 +6,8 @@ Partial Public Class frmMain
     Implements FormSnapToggleFullScreen
 
     Public Sub Playit(ByVal movieID As String, ByVal videoname As String, Optional bypassaddtoplaylist As Boolean = False, Optional ByVal bypasslistscroll As Boolean = False, Optional ByVal isPicMovie As Boolean = False, Optional ByVal bnoplay As Boolean = False, Optional ByVal bChapter As Boolean = False, Optional ByVal starttime As Integer = -1, Optional ByVal endtime As Integer = -1, Optional ByVal isVideoScene As Boolean = False)
+        Static EZFPGlobalMovieTitle As String = ""
+        Static bPlayingLargeFile As Boolean = False
         If g_ApplicationExit = 99 Then Exit Sub
         bPlayingLargeFile = False
 

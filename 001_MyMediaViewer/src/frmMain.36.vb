@@ -43,6 +43,9 @@ Partial Public Class frmMain
         Static vidTimeDrsintervalCounter As Integer = 0
         Static vidSeekIntervalInProgressCount As Integer = 0
         Static vidSkipIntervalEventDelay As Integer = 0
+        Static ezfpPlayerCommand As ezfpPlayerCommands = ezfpPlayerCommands.none
+        ' Play states of frmEmbeddedWMP.getPlayState (WMPPlayState: 1 stopped, 2 paused, 3 playing).
+        Const ayStops As Integer = 1, ayPaused As Integer = 2, ayPlaying As Integer = 3
 
         ' TopMost is kept only while the snap window is shown.
         If Me.TopMost Then

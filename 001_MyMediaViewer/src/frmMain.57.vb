@@ -647,6 +647,8 @@ Partial Class frmMain
 
     ' -1 while no splitter is being resized.
     Private SplitterResize As Integer = -1
+    ' Row of the video under the pointer; -1 when none.
+    Private lastMovieItemHoverIndex As Integer = -1
 
     Public Sub New()
         lastMovieItemHoverIndex = -1

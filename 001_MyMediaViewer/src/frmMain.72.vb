@@ -16,6 +16,7 @@ Partial Public Class frmMain
         Dim vPageContent As New Text.StringBuilder
         Dim bHasResults As Boolean = False
         Dim dupList As New Microsoft.VisualBasic.Collection
+        Static bLastVideoClipPageHasClips As Boolean = False
 
         Dim cBorder As Color = calcHighlightBorder(g_programColors.cPageBackcolor, Nothing, 70, True)
         Dim sBorderColor As String = ColorTranslator.ToHtml(cBorder)

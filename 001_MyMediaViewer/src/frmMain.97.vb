@@ -33,6 +33,9 @@ Partial Public Class frmMain
         Dim maxRecsPerPage As Integer
         Dim error_msg As String
         Dim mainheader As String
+        Static current_vid_pagenumber As Integer
+        Static totalPages As Integer
+        Static totalMedia As Integer
         ' Forces the folder view option on so the options UI matches the page being built.
         If Not optVidOptions7.Checked Then
             optVidOptions7.Checked = True

@@ -38,6 +38,10 @@ Partial Public Class frmMain
         Dim y As Integer
         Dim z As String
         Dim x As Integer
+        Static g_lastPicturePageLoaded As String = ""
+        Static g_lastPicturePageLoadPageNumber As Integer
+        Static pages As Integer
+        Static zpages As Integer
 
         Dim foldername As String = ""
         Dim folder As String

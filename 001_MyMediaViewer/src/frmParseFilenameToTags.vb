@@ -304,7 +304,7 @@ Public Class frmParseFilenameToTags
 
             Select Case mediaType
                 Case EZFPMediaType.eVideo
-                    If isValidVideoItem() Then
+                    If frmMain.isValidVideoItem() Then
                         doRefreshInfo = False
                     End If
                 Case EZFPMediaType.eImage
