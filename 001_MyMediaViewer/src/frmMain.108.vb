@@ -39,6 +39,7 @@ Partial Public Class frmMain
         Dim sTagName As String = ""
         Dim OLDActorImageWidth As Integer, OLDActorImageHeight As Integer, newActorImageWidth As Integer, newActorImageHeight As Integer
         Dim actorCropX As Integer, actorCropY As Integer, actorCropWidth As Integer, actorCropHeight As Integer, actorCropScaleX As Integer, actorCropScaleY As Integer
+        Static g_VideoTagCategoryPage As Integer = 0, g_VideoTagCategory_page_cnt As Integer = 0
 
         ' A category of -1 and a page of zero or less reuse the last shown values. Page falls back
         ' to 1 when no page was stored yet.

@@ -6,6 +6,9 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements module2.FormSnapToggleFullScreen
 
+    ' Categories the video search is narrowed to while a category path is shown.
+    Private vidsearchcategories As New Microsoft.VisualBasic.Collection
+
 #Region "EVENTS"
 #Region "SHOWING IMAGE FOLDERS"
     Public Sub doShowImageLibraryFolders(category As String, Optional fpath As String = "", Optional page As Integer = 0, Optional ismultifolder As Boolean = False, Optional selectedfolderid As String = "", Optional replaceLastImgNavObjectInCollection As Boolean = False)

@@ -177,6 +177,15 @@ Partial Public Class frmMediaInfo
         End Select
         doGlobalToggleKeyboardNav(i)
     End Sub
+    ''' <summary>
+    ''' Stops the tag update of the selected pictures after the picture in progress, as
+    ''' g_bFeatureLocked does for the selected videos in addTagsToMovie.
+    ''' </summary>
+    Private ReadOnly Property g_bCancelTagUpdate As Boolean
+        Get
+            Return g_bFeatureLocked
+        End Get
+    End Property
     Public Sub addTagsToPicture(ByVal keywords As Dictionary(Of String, String), Optional ByVal bAddToRecent As Boolean = True)
         ' A non-empty current item means one picture is shown. An empty one means the tags go to
         ' every selected picture.

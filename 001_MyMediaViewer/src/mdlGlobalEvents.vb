@@ -1,4 +1,7 @@
 Module mdlGlobalEvents
+    ' Lists the values of a rebuilt tag category by media count instead of by name.
+    Private showSortedByCounts As Boolean = False
+
     ''' <summary>
     ''' Prompts for tags separated by ";" and returns them deduplicated, with key and value equal.
     ''' Cancel or blank input returns an empty dictionary.

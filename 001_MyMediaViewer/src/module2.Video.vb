@@ -315,9 +315,9 @@ Partial Module module2
         Dim tagJoin As String = If(g_searchFlagOption = 1 OrElse g_searchFlagOption = 3, " OR ", " AND ")
         Dim tagCondition As String = If(included.Count > 0, "(" & String.Join(tagJoin, included) & ")", "")
 
-        If Not IsNothing(frmMain.vidcheckedtags) Then
+        If Not IsNothing(vidcheckedtags) Then
             Dim checkedTags As New List(Of String)
-            For Each t As Object In frmMain.vidcheckedtags
+            For Each t As Object In vidcheckedtags
                 checkedTags.Add(" keytags LIKE '%" & Replace(CStr(t), "'", "''") & "%' ")
             Next
             If checkedTags.Count > 0 Then
