@@ -58,7 +58,7 @@ Public Class frmAbout
         Else
             ' The stored license and its expiry feed doGetLicenseText, and its result replaces lic
             ' as the displayed text.
-            lic = "" : doReadStoredLicense(lic, exp) : lic = doGetLicenseText(lic, exp)
+            lic = "" : vGOszVx1QbMlkpfUGB8F(lic, exp) : lic = doGetLicenseText(lic, exp)
             content.Append("<tr><td width='30%'><span class='about-font'><b>License" & fld & "</b></span></td><td><span class='about-font'>" & lic & "</span></td></tr>")
         End If
 

@@ -322,7 +322,7 @@ Partial Public Class frmMain
 
     'the idx parameter is the searchSavedTerms key.  that info contains the tag category
     'info used to get image(s) to display
-    Public Sub doRaiseImageTagCategoryPageEvent(tagcategoryidx As Integer, page As Integer, Optional loadmore As Boolean = False, Optional loadmoreType As Integer = 0)
+    Public Sub doRaiseImageTagCategoryPageEvent(Optional tagcategoryidx As Integer = -1, Optional page As Integer = -1, Optional loadmore As Boolean = False, Optional loadmoreType As Integer = 0)
 
         ' History navigation, and runs with the test flag set, generate the page directly instead
         ' of going through the timer.
@@ -343,7 +343,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Public Sub doRaiseVideoTagCategoryPageEvent(tagcategoryidx As Integer, page As Integer, Optional loadmore As Boolean = False, Optional loadmoreType As Integer = 0)
+    Public Sub doRaiseVideoTagCategoryPageEvent(Optional tagcategoryidx As Integer = -1, Optional page As Integer = -1, Optional loadmore As Boolean = False, Optional loadmoreType As Integer = 0)
 
         If gIsNavigationHistoryEvent Or gEZFP_TestJQErrorEnabled Then
             doGenerateVideoTagCategoryPage(tagcategoryidx, page, loadmore, loadmoreType)

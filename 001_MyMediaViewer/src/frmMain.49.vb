@@ -206,7 +206,7 @@ Partial Public Class frmMain
         Tray.Visible = True
     End Sub
     Private Sub mnuCheckUpdates_Click(sender As Object, e As EventArgs) Handles mnuCheckUpdates.Click
-        checkForEZFPUpdates(True, True)
+        QwKSCCBioTljpLgpFZiGdZevj(True, True)
     End Sub
     Private Sub mnuDisplayForm_Click(sender As Object, e As EventArgs) Handles mnuDisplayForm.Click
         doTrayShowMeClick()

@@ -75,7 +75,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub TestDownloadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestDownloadToolStripMenuItem.Click
-        downloadfile("https://www.downloads.example/eazyflixpix/EazyFlixPix_Setup.zip?" & getRnd(1000, True), "c:\EazyFlixPix_Setup.zip", "", "", "", False, False, "", False, False, False, False, "", False)
+        downloadfile(My.Settings.SetupDownloadServerURL & "eazyflixpix/EazyFlixPix_Setup.zip?" & getRnd(1000, True), "c:\EazyFlixPix_Setup.zip", "", "", "", False, False, "", False, False, False, False, "", False)
     End Sub
 
     Private Sub genPictureThumbsHQ_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)

@@ -239,7 +239,7 @@ Partial Public Class frmMediaInfo
                                 Dim title As String = If(tmdb_media_type = "tv", item.GetValue("results")(x)("name").ToString, item.GetValue("results")(x)("title").ToString)
                                 Dim posterurl As String = item.GetValue("results")(x)("poster_path").ToString
                                 Dim released As String = ""
-                                Dim url As String = "https://www.themoviedb.org/" & LCase(tmdb_media_type) & "/" & Uri.EscapeDataString(ID) & "-" & Uri.EscapeDataString(title.Replace(" ", "-"))
+                                Dim url As String = TMDB_BASE_URL & LCase(tmdb_media_type) & "/" & Uri.EscapeDataString(ID) & "-" & Uri.EscapeDataString(title.Replace(" ", "-"))
                                 Dim description As String = WebUtility.HtmlEncode(If(item.GetValue("results")(x)("overview").ToString, ""))
                                 ' The link opens through the host's window.external.doHelpNav
                                 ' rather than its href. The URL sits in double quotes inside a

@@ -33,7 +33,7 @@ Partial Public Class frmMediaInfo
     ''' Keep this above the two URLs built from it, because instance fields initialize in
     ''' declaration order; moved below, they would be only "movie/" and "tv/".
     ''' </summary>
-    Private TMDB_BASE_API_URL As String = "https://api.themoviedb.org/3/"
+    Private TMDB_BASE_API_URL As String = My.Settings.TMDbAPIURL
     Private TMDB_MOVIE_API_URL As String = TMDB_BASE_API_URL & "movie/" 'example https://api.themoviedb.org/3/movie/5471?api_key=YOUR_TMDB_API_KEY
     Private TMDB_TV_API_URL As String = TMDB_BASE_API_URL & "tv/" 'example https://api.themoviedb.org/3/tv/1420?api_key=YOUR_TMDB_API_KEY
 

@@ -22,7 +22,7 @@ Partial Public Class frmMediaInfo
     ''' multiple folders, category or plain file) picks the branch.
     ''' </summary>
     Public Sub doBuildInfoPage(ByVal ID As String, Optional ByVal blankit As Boolean = False, Optional ByVal ratingonly As Boolean = False, Optional ByVal fcntid As String = "", Optional ByVal isFolderNode As Boolean = False, Optional ByRef _MediaInfoDetails As MediaInfoDetails = Nothing)
-        Dim sHTML As New Text.StringBuilder
+        Dim sHTML As New System.Text.StringBuilder
         ' A blank ID appends nothing at all, not even an empty string.
         If ID.Trim.Length = 0 Then
             Exit Sub
@@ -376,7 +376,7 @@ CLEANUP:
             If omovieURL.Trim.Length = 0 Then
                 ' TMDB_API_KEY is appended straight after '?', so it must hold the whole query
                 ' string, not just the key.
-                Dim request As HttpWebRequest = WebRequest.Create("https://api.themoviedb.org/3/configuration?" & TMDB_API_KEY)
+                Dim request As HttpWebRequest = WebRequest.Create(TMDB_BASE_API_URL & "configuration?" & TMDB_API_KEY)
                 request.UserAgent = EZFPUserAgent
                 request.Method = "GET"
 

@@ -100,7 +100,7 @@ Public Class frmRegistration
         cbValidateRegKey.Refresh()
 
         ' The key is sent as 25 characters without dashes; Copy adds them.
-        Call ValidateRegistrationKey(txtRegKey1.Text & txtRegKey2.Text & txtRegKey3.Text & txtRegKey4.Text & txtRegKey5.Text)
+        Call TprAEXzDAUFyepckUzvQlnKPr(txtRegKey1.Text & txtRegKey2.Text & txtRegKey3.Text & txtRegKey4.Text & txtRegKey5.Text)
 
         cbValidateRegKey.Enabled = True
         cbValidateRegKey.Refresh()

@@ -317,7 +317,7 @@ Partial Module module1
                 Dim _postData As String = CStr(BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, "kv=validate"))
                 _postData = Uri.EscapeDataString(_postData)
                 _postData = "token=" & _postData
-                Dim httpRequest As HttpWebRequest = DirectCast(WebRequest.Create("https://www.media-config.example/adminphp/eazyflixpix-configuration.php"), HttpWebRequest)
+                Dim httpRequest As HttpWebRequest = DirectCast(WebRequest.Create(My.Settings.MediaConfigServerURL & "adminphp/eazyflixpix-configuration.php"), HttpWebRequest)
                 httpRequest.Referer = EZFPReferer
                 httpRequest.UserAgent = EZFPUserAgent
                 httpRequest.Method = "POST"
@@ -415,7 +415,7 @@ Partial Module module1
                 Dim _postData As String = CStr(BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, "kv=validate"))
                 _postData = Uri.EscapeDataString(_postData)
                 _postData = "token=" & _postData
-                Dim httpRequest As HttpWebRequest = DirectCast(WebRequest.Create("https://www.media-config.example/adminphp/eazyflixpix-video-request.php"), HttpWebRequest)
+                Dim httpRequest As HttpWebRequest = DirectCast(WebRequest.Create(My.Settings.MediaConfigServerURL & "adminphp/eazyflixpix-video-request.php"), HttpWebRequest)
                 httpRequest.Referer = EZFPReferer
                 httpRequest.UserAgent = EZFPUserAgent
                 httpRequest.Method = "POST"

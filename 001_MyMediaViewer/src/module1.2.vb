@@ -48,7 +48,7 @@ Partial Module module1
                 ' that then throws and ends in the connection error message.
                 sResponse = doUnecryptJSONServerResponse(sResponse)
                 Dim enc As UnicodeEncoding = New UnicodeEncoding
-                Dim ser As New Json.DataContractJsonSerializer(GetType(EZCommToken))
+                Dim ser As New System.Runtime.Serialization.Json.DataContractJsonSerializer(GetType(EZCommToken))
                 Dim stream As System.IO.MemoryStream = New MemoryStream(enc.GetBytes(sResponse))
                 Dim obj As EZCommToken = CType(ser.ReadObject(stream), EZCommToken)
                 showCursor(0)
@@ -142,7 +142,7 @@ Partial Module module1
                     Dim token As String = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, "regkey=" & regkey)
                     token = Uri.EscapeDataString(token)
                     token = "token=" & token
-                    Dim request As HttpWebRequest = WebRequest.Create("https://www.vendor.example/adminphp/ezfpconfig.php")
+                    Dim request As HttpWebRequest = WebRequest.Create(My.Settings.VendorServerURL & "adminphp/ezfpconfig.php")
                     request.Referer = EZFPReferer
                     request.UserAgent = EZFPUserAgent
                     request.Method = "POST"
@@ -229,7 +229,7 @@ Partial Module module1
                 Dim token As String = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, "flag=" & flag)
                 token = Uri.EscapeDataString(token)
                 token = "token=" & token
-                Dim request As HttpWebRequest = WebRequest.Create("https://www.vendor.example/adminphp/ezfp-plugin-validation.php")
+                Dim request As HttpWebRequest = WebRequest.Create(My.Settings.VendorServerURL & "adminphp/ezfp-plugin-validation.php")
                 request.Referer = EZFPReferer
                 request.UserAgent = EZFPUserAgent
                 request.Method = "POST"
@@ -257,7 +257,7 @@ Partial Module module1
             Dim token As String = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, "validatenewuser")
             token = Uri.EscapeDataString(token)
             token = "token=" & token
-            Dim request As HttpWebRequest = WebRequest.Create("https://www.vendor.example/adminphp/ezfp_newuser_validation.php")
+            Dim request As HttpWebRequest = WebRequest.Create(My.Settings.VendorServerURL & "adminphp/ezfp_newuser_validation.php")
             request.Referer = EZFPReferer
             request.UserAgent = EZFPUserAgent
             request.Method = "POST"
@@ -274,7 +274,7 @@ Partial Module module1
             request.GetResponse.Close()
 
             Dim enc As UnicodeEncoding = New UnicodeEncoding
-            Dim ser As New Json.DataContractJsonSerializer(GetType(EZCommToken))
+            Dim ser As New System.Runtime.Serialization.Json.DataContractJsonSerializer(GetType(EZCommToken))
             Dim stream As System.IO.MemoryStream = New MemoryStream(enc.GetBytes(sResponse))
             Dim obj As EZCommToken = CType(ser.ReadObject(stream), EZCommToken)
             ' Only a successful reply changes settings. Failures of any kind are ignored silently.

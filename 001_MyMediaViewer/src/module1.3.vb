@@ -105,7 +105,7 @@ Partial Module module1
                 qs = "token=" & qs
 
 
-                Dim wrequest As HttpWebRequest = WebRequest.Create("https://www.mediaviewer.example/adminphp/ezfpcheckupdates.php")
+                Dim wrequest As HttpWebRequest = WebRequest.Create(My.Settings.UpdateCheckServerURL & "adminphp/ezfpcheckupdates.php")
                 wrequest.Referer = EZFPReferer
                 wrequest.UserAgent = EZFPUserAgent
                 wrequest.Method = "POST"
@@ -212,7 +212,7 @@ Partial Module module1
 #Region "Misc Useful Functions"
         Public Function IzBAKlvSprnzkrEFcyXzDQUPA(ByVal VUfMtEguNQkQc As String) As String
             BwojQvSdZpgRCijicGlFBCLZp()
-            Return UIyFKUPaSDnpnWeqCAEdpU(PtOAYhoxilRvkGGaFFfXyJJuq & BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, ZjcCiipGRQjlZFopvZBwgMgGF) & BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, VUfMtEguNQkQc))
+            Return GetSha1Hash(PtOAYhoxilRvkGGaFFfXyJJuq & BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, ZjcCiipGRQjlZFopvZBwgMgGF) & BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, VUfMtEguNQkQc))
         End Function
         ''' <summary>
         ''' The following function is used to encrypt strings before they are saved to the database.

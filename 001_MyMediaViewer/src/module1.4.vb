@@ -88,12 +88,12 @@ Partial Module module1
 
                 End If
 
-                If HCPdkJhWPbawgRsxrHPpGeWMw() = True Or getConfigValueByParam(V2b2WCunjKs5wa3aJD2SZt5aS) <> "" Then
+                If doesRegistrationDBExist() = True Or getConfigValueByParam(V2b2WCunjKs5wa3aJD2SZt5aS) <> "" Then
                     KfhuxjeNJ0n3h4TlG073KcCFG(isloading)
                 Else
                     If (getConfigValueByParam(LOb68XZ3Inokbw1PazGVc65lL) = "") Then
 
-                        UlOGavyBLQzuvymCGVrMkgtHL(LOb68XZ3Inokbw1PazGVc65lL, vdt)
+                        setEncryptedDateConfigValue(LOb68XZ3Inokbw1PazGVc65lL, vdt)
                         Etrg8FGSmngf97qfDFiebte9S = True
                     End If
 
@@ -391,17 +391,17 @@ Partial Module module1
             regfullenc = FHwWRMHxwkspGRWgAgPeJrdrb
             regnumber = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, ZjcCiipGRQjlZFopvZBwgMgGF)
 
-            If NjgCLRCGicjZogFiMGvppBQZl = UIyFKUPaSDnpnWeqCAEdpU(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc) Then
+            If NjgCLRCGicjZogFiMGvppBQZl = GetSha1Hash(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc) Then
                 'regular unregistered
                 lReturn = True
                 PFkhxoJXuFfqItiTyYGRAOvsJ()
 
             Else
                 regnumber = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, SyrIHmzayCuMOGGvLutVLQvkg())
-                If NjgCLRCGicjZogFiMGvppBQZl = UIyFKUPaSDnpnWeqCAEdpU(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc) Then
+                If NjgCLRCGicjZogFiMGvppBQZl = GetSha1Hash(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc) Then
                     'paid registration/licensing
                     regnumber = BVLtHgzIyfyukMGGvNmCrHuvL(Jl2ucGmkdKP3Y5l0tb9PkUkS9, GoHfUAq9Utf5g44F0oAMcvYld, ZjcCiipGRQjlZFopvZBwgMgGF)
-                    NjgCLRCGicjZogFiMGvppBQZl = UIyFKUPaSDnpnWeqCAEdpU(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc)
+                    NjgCLRCGicjZogFiMGvppBQZl = GetSha1Hash(PtOAYhoxilRvkGGaFFfXyJJuq & regnumber & regfullenc)
                     PFkhxoJXuFfqItiTyYGRAOvsJ()
                     lReturn = True
                 Else

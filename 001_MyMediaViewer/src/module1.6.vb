@@ -17,7 +17,7 @@ Partial Module module1
     End Function
 
     Public Function XLaBjHBSA9Gs9Pa4d7U2UMtkCXYQ(ByRef a As String) As String
-        Return REmnfndu9839jiowernewjnEEDE(a)
+        Return Gs9Pa4d7U2UMtkCXYQ(a)
     End Function
 
     Public Function Gs9Pa4d7U2UMtkCXYQ(a As String) As String

@@ -228,7 +228,7 @@ Partial Module module1
             data = "token=" & data
 
 
-            Dim request As HttpWebRequest = WebRequest.Create("https://downloads.vendor.example/adminphp/ezfpdownloadurl.php")
+            Dim request As HttpWebRequest = WebRequest.Create(My.Settings.DownloadParamsServerURL & "adminphp/ezfpdownloadurl.php")
             request.Referer = EZFPReferer
             request.UserAgent = EZFPUserAgent
 

@@ -245,6 +245,96 @@ Namespace My
                 Me("lconfig") = value
             End Set
         End Property
+        
+        'Registration server (S43R7UbwSynranbl81Us0MTNb); runs and tests point it at 127.0.0.1 in MyMediaViewer.exe.config.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.vendor.example/adminphp/ezfpregistration.php")>  _
+        Public ReadOnly Property RegistrationServerURL() As String
+            Get
+                Return CType(Me("RegistrationServerURL"),String)
+            End Get
+        End Property
+        
+        'Base address of ezfpconfig.php, ezfp-plugin-validation.php and ezfp_newuser_validation.php.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.vendor.example/")>  _
+        Public ReadOnly Property VendorServerURL() As String
+            Get
+                Return CType(Me("VendorServerURL"),String)
+            End Get
+        End Property
+        
+        'Base address of the update check (adminphp/ezfpcheckupdates.php).
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.mediaviewer.example/")>  _
+        Public ReadOnly Property UpdateCheckServerURL() As String
+            Get
+                Return CType(Me("UpdateCheckServerURL"),String)
+            End Get
+        End Property
+        
+        'Base address of adminphp/ezfpdownloadurl.php.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://downloads.vendor.example/")>  _
+        Public ReadOnly Property DownloadParamsServerURL() As String
+            Get
+                Return CType(Me("DownloadParamsServerURL"),String)
+            End Get
+        End Property
+        
+        'Base address of the website selector configuration (adminphp/eazyflixpix-configuration.php, -video-request.php).
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.media-config.example/")>  _
+        Public ReadOnly Property MediaConfigServerURL() As String
+            Get
+                Return CType(Me("MediaConfigServerURL"),String)
+            End Get
+        End Property
+        
+        'Base address of eazyflixpix/EazyFlixPix_Setup.zip.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.downloads.example/")>  _
+        Public ReadOnly Property SetupDownloadServerURL() As String
+            Get
+                Return CType(Me("SetupDownloadServerURL"),String)
+            End Get
+        End Property
+        
+        'TMDb API.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.themoviedb.org/3/")>  _
+        Public ReadOnly Property TMDbAPIURL() As String
+            Get
+                Return CType(Me("TMDbAPIURL"),String)
+            End Get
+        End Property
+        
+        'TMDb website (TMDB_BASE_URL).
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.themoviedb.org/")>  _
+        Public ReadOnly Property TMDbWebsiteURL() As String
+            Get
+                Return CType(Me("TMDbWebsiteURL"),String)
+            End Get
+        End Property
+        
+        'Video search service of the download fallback (frmMain step 1000); the code names no address.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property VideoSearchServiceURL() As String
+            Get
+                Return CType(Me("VideoSearchServiceURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
