@@ -70,6 +70,7 @@ Partial Public Class frmMain
     ''' _typ picks the content: 0 is a category, 1 is a folder and 2 is a picture in tblPictures. It
     ''' defaults to the current image page type.
     ''' </summary>
+    Private currentPicidx As Integer = -1
     Public Sub showPictureInfoDialog(ByVal idx As Integer, Optional ByVal _typ As Integer = -1, Optional ByVal selectTab As Integer = -1)
 
         Dim _currentPicture As String = ""

@@ -33,6 +33,8 @@ Partial Public Class frmMain
         Dim inversetagFilter As Boolean = False
         Dim imgobj As imagenavigationObj
         Dim snapClass As String
+        Static lastImagePath As String
+        Static lastImagePage As Integer
 
         g_isWizardImport = False
 

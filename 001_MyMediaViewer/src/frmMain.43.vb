@@ -378,6 +378,8 @@ Partial Public Class frmMain
         getMediaContentByDirectory(dir1, mediaTypes.picture)
         showEZFPMessage(1)
     End Sub
+    Private bRefreshingPictures As Boolean
+    Public g_NewImageFileDownloadInfo As String = ""
     Private Sub autoRefreshPicturesByPath(ByVal category As String, ByVal rootpath As String, ByVal fullpath As String, Optional ByVal nostatus As Boolean = False, Optional ByVal categoryid As Integer = -1)
         colImportErrors.Clear()
         If nostatus = False Then displayStatus("Refreshing images in: " & fullpath)

@@ -8,6 +8,7 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements FormSnapToggleFullScreen
 
+    Private slidethumbs(7) As String
     Public Sub doSlideshow()
         Dim x As pictures
         Dim autoSlideShowSpeed As Double

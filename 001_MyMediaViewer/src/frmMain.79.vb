@@ -580,6 +580,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
+    Private imagePathsRefreshed As Boolean
     Public Sub doAddNewMediaContent(ByVal mtype As Integer, Optional ByVal category As String = "")
 
         Select Case mtype

@@ -17,6 +17,7 @@ Partial Public Class frmMaxPic
     ''' Last screen cursor position seen during a slideshow; (0,0) means none recorded yet.
     ''' </summary>
     Private nv As POINTAPI
+    Private bBypassFavorite As Boolean
 
 #End Region
 
