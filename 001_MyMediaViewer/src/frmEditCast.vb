@@ -885,6 +885,17 @@ Partial Public Class frmEditCast
         MyBase.WndProc(m)
     End Sub
 
+    Private Sub frmEditCast_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The details and edit pages call this form through window.external.
+        wbTagInfo.ObjectForScripting = Me
+        wbEditTagCast.ObjectForScripting = Me
+        ' The site labels show their site, or "choose website" over the dropdown part.
+        For Each l As EZFP_Label In {lblShowTMDB, lblShowIMDB, lblShowIAFD, lblShowGoogle}
+            AddHandler l.MouseMove, AddressOf HelperWebLabel_MouseMove
+        Next
+        recolorMe()
+    End Sub
+
     Private Sub frmEditCast_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Only sources 1 and 2 write to the database. For tags, renames and images are applied

@@ -129,7 +129,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub initSelectedVideos(ByVal ownerType As Integer, ByRef videofiles As Collection)
+    Public Sub initSelectedVideos(ByVal ownerType As Integer, ByRef videofiles As Collection)
         ' Owner types other than 1 and 2 leave videofiles unchanged.
         Select Case ownerType
             ' Any selected .mp3 empties the collection and stops, so the caller gets an empty set

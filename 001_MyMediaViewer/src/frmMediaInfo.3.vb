@@ -39,6 +39,17 @@ Partial Public Class frmMediaInfo
         End If
     End Sub
 
+    Private Sub frmMediaInfo_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' The generated pages call this form through window.external.
+        For Each wb As WebBrowser In {wbMediaInfo, wbMediaDetails, wbTMDbImportControls, wbCast, wbTagCategories, wbMediaInfoMainDetails}
+            wb.ObjectForScripting = Me
+        Next
+        ' The site labels show their site, or "choose website" over the dropdown part.
+        For Each l As EZFP_Label In {lblShowTMDB, lblShowIMDB, lblShowIAFD, lblShowGoogle}
+            AddHandler l.MouseMove, AddressOf HelperWebLabel_MouseMove
+        Next
+    End Sub
+
     Private Sub refreshVideoLightbox()
         If frmMain.isShowingVideoLightBox Then
             With frmMain
