@@ -9,6 +9,11 @@ Public Class frmEZFPEditSettings
     Dim myWidth As Integer = 0
     Dim myHeight As Integer = 0
 
+    ''' <summary>typ of initMe: 4 the slideshows.</summary>
+    Public Enum cEZ_edit_settings
+        ss_menu = 4
+    End Enum
+
     Public Sub New()
         InitializeComponent()
     End Sub

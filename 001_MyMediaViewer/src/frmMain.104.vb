@@ -384,7 +384,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Public Sub doShowEZFPInformationMsg(ByVal msg As String, ByVal typ As Integer, Optional ByVal useEle As Boolean = False, Optional ByVal ID As String = "", Optional add As Boolean = False, Optional remove As Boolean = False)
+    Public Sub doShowEZFPInformationMsg(ByVal msg As String, Optional ByVal typ As Integer = 0, Optional ByVal useEle As Boolean = False, Optional ByVal ID As String = "", Optional add As Boolean = False, Optional remove As Boolean = False)
         Dim dest_ele As String = ""
         If useEle Then
             Select Case typ

@@ -612,15 +612,6 @@ Partial Public Class frmMain
 
     End Sub
 
-    ''' <summary>
-    ''' Folders of the category shown, with their counts, offered by the folder filter of the page.
-    ''' </summary>
-    Private Structure categoryFolderFilter
-        Dim folders As Dictionary(Of String, CategoryFolderFilterCount)
-    End Structure
-    Private EZFPFilterCategoryFolder_Videos As categoryFolderFilter
-    Private EZFPFilterCategoryFolder_Images As categoryFolderFilter
-
     Public Sub initFilterFolderOption(ByVal mtype As Integer)
         Dim result As System.Text.StringBuilder = New System.Text.StringBuilder
 

@@ -205,7 +205,7 @@ Partial Public Class frmMain
         ' The icon is made visible only after its menu and Opening handler are attached.
         Tray.Visible = True
     End Sub
-    Private Sub mnuCheckUpdates_Click(sender As Object, e As EventArgs) Handles mnuCheckUpdates.Click
+    Private Sub mnuCheckUpdates_Click(sender As Object, e As EventArgs) Handles mnuCheckUpdates.Click, CheckForUpdatesToolStripMenuItem.Click
         QwKSCCBioTljpLgpFZiGdZevj(True, True)
     End Sub
     Private Sub mnuDisplayForm_Click(sender As Object, e As EventArgs) Handles mnuDisplayForm.Click
@@ -231,6 +231,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuExit_Click(sender As System.Object, e As System.EventArgs) Handles mnuExit.Click
+        cleanupAndUnload("", False)
+    End Sub
+    Private Sub EndToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles EndToolStripMenuItem.Click
         cleanupAndUnload("", False)
     End Sub
     Public Sub unloadTray()

@@ -119,7 +119,7 @@ Partial Public Class frmMain
         displaySettings(4, Me)
     End Sub
 
-    Private Sub ShowMovieInfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowMovieInfoToolStripMenuItem.Click
+    Private Sub ShowMovieInfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowMovieInfoToolStripMenuItem.Click, MovieInfoToolStripMenuItem.Click
         showMovieInfoDialog(currentMovie, False, False, False, False, -1, -1, -1, -1, "", -1, False)
     End Sub
 

@@ -535,7 +535,7 @@ Partial Public Class frmMain
                             Me.doSelectAllMovies()
                         End If
                 End Select
-            Case mediaTypes.picture
+            Case mediaTypes.pictures
                 Select Case cmd
                     Case EditMenuCmd.CUT
                         If (getSelectedImages_Count() > 0) Then Me.handlePictureContextMenu(frmMain.ContextMenuCmds.CONTEXT_MENU_CUTIMAGE)

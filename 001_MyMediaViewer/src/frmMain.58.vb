@@ -34,6 +34,15 @@ Partial Public Class frmMain
     Private Sub CopyPictureNameToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyPictureNameToolStripMenuItem.Click
         handlePictureContextMenu(1)
     End Sub
+
+    ''' <summary>Commands of handlePictureContextMenu used by the Edit menu.</summary>
+    Public Enum ContextMenuCmds
+        CONTEXT_MENU_DELETE = 4
+        CONTEXT_MENU_COPYIMAGE = 8
+        CONTEXT_MENU_PASTEIMAGE = 14
+        CONTEXT_MENU_CUTIMAGE = 15
+    End Enum
+
     Public Sub handlePictureContextMenu(ByVal cmd As Integer)
         Dim dispCopy As String
         Dim i As Integer

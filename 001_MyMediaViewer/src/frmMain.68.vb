@@ -78,7 +78,7 @@ Partial Public Class frmMain
                 ' Empty extradata means page 1. Any other value must be numeric or CInt throws.
                 doGenerateVideoPage("", If(ezfpVideoNavigationData.extradata.Length > 0, CInt(ezfpVideoNavigationData.extradata), 1))
             Case 10 ' - Movie Grid Sort Video
-                videogrid_doGridSort(ezfpVideoNavigationData.extradata)
+                videogrid_doGridSort(ezfpVideoNavigationData.extradata, "")
 
             Case 11 ' - Do Save Search Criteria
 
@@ -108,7 +108,7 @@ Partial Public Class frmMain
                 If optVidOptions6.Checked And Not bFindVidDuplicates And Not bFindVidInaccessible Then
                     doGenerateVideoCategoryPage()
                 ElseIf optVidOptions7.Checked And Not bFindVidDuplicates And Not bFindVidInaccessible Then
-                    doGenerateVideoFolderPage()
+                    doGenerateVideoFolderPage("", ezfpVideoNavigationData.page)
                 Else
                     doGenerateVideoPage(ezfpVideoNavigationData.t, ezfpVideoNavigationData.page, ezfpVideoNavigationData.navInline, ezfpVideoNavigationData.bypasswait, ezfpVideoNavigationData.loadmore, ezfpVideoNavigationData.smovie, ezfpVideoNavigationData.loadmoreType, ezfpVideoNavigationData.rememberLastPosition)
                 End If
@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 Dim filePaths() As String
                 ' filePaths is read only when the dialog returns a non-empty result.
                 If doShowMediaSelectDialog(mediaTypes.movie, "Select video(s)", True, filePaths) <> "" Then
-                    If filePaths.Count > 0 Then doImportMultipleVideoFiles(filePaths)
+                    If filePaths.Count > 0 Then doImportMultipleVideoFiles(filePaths, False)
                 End If
             Case 41 '-do Download Video From URL
                 displayStatus("")

@@ -435,7 +435,7 @@ Partial Public Class frmMain
                                 ' of video 42.
                                 g_movieThumbPreview.thumbnailname = LocalAppDataTempFolder & "\vidthumbanimate_" & hoverSecs & "_" & CStr(g_videoThumbPreviewData.id) & ".jpg"
 
-                                If IO.File.Exists(g_movieThumbPreview.thumbnailname) Then
+                                If System.IO.File.Exists(g_movieThumbPreview.thumbnailname) Then
                                     isNewMovieThumb = False
                                 End If
 

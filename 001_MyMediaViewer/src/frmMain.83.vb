@@ -102,7 +102,7 @@ Partial Public Class frmMain
                                 clearSearchFilters()
                                 ' The key's letter prefix is stripped before conversion, e.g.
                                 ' "s12" gives 12. CInt throws if anything non-numeric remains.
-                                doUserSelectVideoSearch(CInt(key.Replace("s", "")))
+                                doUserSelectVideoSearch(CInt(key.Replace("s", "")), 1, 0)
                             Case "ezfpcustomrecentsearch"
                                 If isselected = False Then Exit Select
                                 clearSearchFilters()
@@ -137,7 +137,7 @@ Partial Public Class frmMain
                             Case "ezfpcustomsearch"
                                 If isselected = False Then Exit Select
                                 clearSearchFilters()
-                                doUserSelectImageSearch(CInt(key.Replace("s", "")))
+                                doUserSelectImageSearch(CInt(key.Replace("s", "")), 0)
                             Case "ezfpcustomrecentsearch"
                                 If isselected = False Then Exit Select
                                 clearSearchFilters()
@@ -147,7 +147,7 @@ Partial Public Class frmMain
                                 doUserSelectSlideshow(CInt(key.Replace("i", "")))
                             Case "ezfpcustomfavorite"
                                 clearSearchFilters(, , True)
-                                doShowFavorites(, 1)
+                                doShowFavorites(0, 1)
                             Case "ezfpcustomfavoritefolders"
                                 clearSearchFilters(, , True)
                                 doShowFavorites(1, 1)

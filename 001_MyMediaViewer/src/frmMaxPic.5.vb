@@ -700,7 +700,7 @@ Partial Public Class frmMaxPic
                         ' panel can be sized to it.
                         Dim gp As New Drawing2D.GraphicsPath
 
-                        gp.AddString(_ImageDetailsObject.imageDetails, f.FontFamily, Me.Font.Bold, f.Size, New Point(5, 5), sf)
+                        gp.AddString(_ImageDetailsObject.imageDetails, f.FontFamily, f.Style, f.Size, New Point(5, 5), sf)
 
                         Dim rect As RectangleF = gp.GetBounds()
 

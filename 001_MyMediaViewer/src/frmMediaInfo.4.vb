@@ -250,7 +250,7 @@ Partial Public Class frmMediaInfo
             Case mediaTypes.movies
                 doInitMediaTitle(getMediaDataByID(id, "title", 0, ""))
             Case mediaTypes.pictures
-                Dim picindex = tblPictures.FindIndex(Function(p As pictures) p.pictureid = id)
+                Dim picindex = tblPictures.FindIndex(Function(p As pictures) p.ID = id)
                 Dim bKeepExtension As Boolean = True
                 doInitMediaTitle(frmMain.picturegrid_doGetTitle(splitFileAndPath(filename, bKeepExtension), splitFileAndPath(filename, False), CStr(id), picindex, True, True, False))
         End Select

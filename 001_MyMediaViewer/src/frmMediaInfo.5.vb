@@ -76,7 +76,7 @@ Partial Public Class frmMediaInfo
         Dim ifoldercnt As Integer = 0
         Dim ifilecnt As Integer = 0
         Select Case mediaType
-            Case MediaType.Videos
+            Case MediaTypes_e.Videos
                 If ID.StartsWith(EZFP_CONTENT_FOLDER) Then
                     scntfolder = ID.Replace(EZFP_CONTENT_FOLDER, "")
                     If fcntid.Length > 0 Then
@@ -122,10 +122,10 @@ Partial Public Class frmMediaInfo
                     ' Favorite folders are not a real category, so the category is worked out from
                     ' the folder path before it is used to filter the count.
                     If scategory.Equals(EZFP_FAVORITE_FOLDERS) Then
-                        scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaType.Videos)
+                        scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaTypes_e.Videos)
                     End If
 
-                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaType.Videos))(0)
+                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaTypes_e.Videos))(0)
 
                     If Not IsNothing(_MediaInfoDetails) Then
                         _MediaInfoDetails.header = scntfolder
@@ -148,7 +148,7 @@ Partial Public Class frmMediaInfo
                                 If g_vidFolderCount.Item(fcntid).count.Contains("folders") Then
                                     ifoldercnt = CInt(g_vidFolderCount.Item(fcntid).count.Replace("videos", "").Replace("folders", "").Trim)
                                     sHTML.Append("<tr><td width='40%' valign='top'><b>Total Folders" & EZFP_SEP & "</b></td><td width='60%'>" & Format(ifoldercnt, "###,###,###,###") & "</td></tr>")
-                                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE categoryid = {0}", getCategoryIdByName(scategory, MediaType.Videos))(0)
+                                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE categoryid = {0}", getCategoryIdByName(scategory, MediaTypes_e.Videos))(0)
                                 Else
                                     ifilecnt = CInt(g_vidFolderCount.Item(fcntid).count.Replace("videos", "").Replace("folders", "").Trim)
                                 End If
@@ -177,7 +177,7 @@ Partial Public Class frmMediaInfo
                     End If
                 End If
 
-            Case MediaType.Images
+            Case MediaTypes_e.Images
                 If ID.StartsWith(EZFP_CONTENT_FOLDER) Then
                     scntfolder = ID.Replace(EZFP_CONTENT_FOLDER, "")
                     If fcntid.Length > 0 Then
@@ -215,10 +215,10 @@ Partial Public Class frmMediaInfo
                     ' Favorite and quick-access folders are not real categories, so the category
                     ' is worked out from the folder path.
                     If scategory.Equals(EZFP_FAVORITE_FOLDERS) Or scategory.Equals(EZFP_QUICKACCESS_FOLDERS) Then
-                        scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaType.Images)
+                        scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaTypes_e.Images)
                     End If
 
-                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaType.Images))(0)
+                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaTypes_e.Images))(0)
 
                     If Not IsNothing(_MediaInfoDetails) Then
                         _MediaInfoDetails.header = scntfolder
@@ -236,7 +236,7 @@ Partial Public Class frmMediaInfo
                                 If g_imgFolderCount.Item(fcntid).count.Contains("folders") Then
                                     ifoldercnt = CInt(g_imgFolderCount.Item(fcntid).count.Replace("images", "").Replace("folders", "").Trim)
                                     sHTML.Append("<tr><td width='40%' valign='top'><b>Total Folders" & EZFP_SEP & "</b></td><td width='60%'>" & Format(ifoldercnt, "###,###,###,###") & "</td></tr>")
-                                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE categoryid = {0}", getCategoryIdByName(scategory, MediaType.Images))(0)
+                                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE categoryid = {0}", getCategoryIdByName(scategory, MediaTypes_e.Images))(0)
                                 Else
                                     ifilecnt = CInt(g_imgFolderCount.Item(fcntid).count.Replace("images", "").Replace("folders", "").Trim)
                                 End If
@@ -311,10 +311,10 @@ CLEANUP:
 
     Private Sub doSetMediaTitle(title As String)
         Select Case mediaType
-            Case MediaType.Videos
+            Case MediaTypes_e.Videos
                 ' currentContentID must be numeric, because CInt throws otherwise.
                 saveVideoTitle(CInt(currentContentID), currentContentInfo, title, False, False)
-            Case MediaType.Images
+            Case MediaTypes_e.Images
                 saveImageTitle(CInt(currentContentID), currentContentInfo, title, False, False)
         End Select
 
@@ -430,7 +430,7 @@ CLEANUP:
         ' When TMDb is not shown, only the address box is updated.
         If Not lblShowTMDB.IsChecked Then Exit Sub
         Select Case mediaType
-            Case MediaType.Videos
+            Case MediaTypes_e.Videos
                 ' The exact home URL is tested first, and the closing StartsWith(TMDB_BASE_URL)
                 ' only catches pages the movie and TV tests did not match. Keep that order.
                 If url = TMDB_BASE_URL Then

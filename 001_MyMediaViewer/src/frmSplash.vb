@@ -244,21 +244,25 @@ Public NotInheritable Class frmSplash
                         doInitStartup()
 
                     Case "-forcerefresh"
+                        gEZFP_ForceRefreshEnabled = True
                         doInitStartup()
 
                     Case "-scripterrors"
                         doInitStartup()
 
                     Case "-debugreporterrors"
+                        gEZFP_StackOverflowEnabled = True
                         doInitStartup()
 
                     Case "-testjqerror"
+                        gEZFP_TestJQErrorEnabled = True
                         doInitStartup()
 
                     Case "-dbfixes"
                         doInitStartup()
 
                     Case "-nobackgroundcheck"
+                        gEZFP_NoBackgroundCheck = True
                         doInitStartup()
 
                     Case "-ezfpbrowser"

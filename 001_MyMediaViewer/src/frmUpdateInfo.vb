@@ -25,6 +25,11 @@ Public Class frmUpdateInfo
         Public sortDescending As Boolean
     End Structure
 
+    ''' <summary>cmd of doInitMe: 3 the reports.</summary>
+    Public Enum EZFPUpdateInfoAction
+        transcoderesults = 3
+    End Enum
+
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
 
         ' Each navigation brings a new Document, so the hover handlers are attached again on every

@@ -61,6 +61,8 @@ Partial Module module2
     Public Const MEDIA_TYPE_PICTURES As Integer = 1
     Public Const g_MODE_VIDEO As Integer = 0
     Public Const g_MODE_PICTURE As Integer = 1
+    Public Const MEDIATYPE_VIDEO As Integer = 0
+    Public Const MEDIATYPE_PICTURE As Integer = 1
 
     Public Const VIDEO_TOOL_COMBINEVIDEOS As Integer = VideoToolType.combineVideos
 
@@ -411,6 +413,150 @@ Partial Module module2
     ''' <summary>OLECMDID values for IWebBrowser2.ExecWB.</summary>
     Public Enum Exec
         OLECMDID_OPTICAL_ZOOM = 63
+    End Enum
+
+    ' Values of the global mediaType (0 videos, 1 images) under the names frmMain uses.
+    Public Enum eMediaType
+        VIDEO = 0
+        IMAGE = 1
+    End Enum
+
+    Public Enum eumMediaType
+        Video = 0
+        Pictures = 1
+    End Enum
+
+    ''' <summary>
+    ''' g_VideoObjectContext and g_ImageObjectContext: what the page shows (0 categories page, 1
+    ''' folders page, 2 media page, 3 tag category page, as the page builders set them).
+    ''' </summary>
+    Public Enum eVideoObjectContext
+        VideoCategory = 0
+        VideoFolder = 1
+        DisplayedVideo = 2
+        VideoTagCategory = 3
+    End Enum
+
+    ''' <summary>iVideoPage/iImagePage: 0 categories, 1 folders, 2 media, 3 tag categories.</summary>
+    Public Enum eMediaPlayerViews
+        eFoldersView = 0
+        eStorageMediaView = 1
+        eHomeView = 2
+        eTagsView = 3
+    End Enum
+
+    Public Enum EZFP_VIDEO_FOLDER_PAGE
+        CATEGORY = 0
+        SUBFOLDER = 1
+    End Enum
+
+    ''' <summary>iVideoPage/iImagePage of the media page, where a single current folder is the target.</summary>
+    Public Enum ezfpPageTypes
+        mediaDetails = 2
+    End Enum
+
+    ''' <summary>
+    ''' iVideoPage/iImagePage in the tag tree's select handler (frmMain.82): the tag goes to the
+    ''' selected categories (0), folders (1) or media (2).
+    ''' </summary>
+    Public Enum ezfpPageNumber
+        folder = 0
+        tag = 1
+        selected = 2
+    End Enum
+
+    ''' <summary>Owner type passed on for pages 0 and 1.</summary>
+    Public Enum ezfpTagApplyType
+        tag = ezfpObjectType.VideoCategory
+        selected = ezfpObjectType.VideoFolder
+    End Enum
+
+    ''' <summary>
+    ''' videoPageView: 1 thumbnails, 2 details (both isotope items), 3 the grid (SlickGrid cell
+    ''' styles, grid.scrollRowIntoView).
+    ''' </summary>
+    Public Enum VideoView
+        thumbnails = 1
+        browserview = 2
+        detailed = 3
+    End Enum
+
+    Public Enum g_VideoPageViews
+        DisplayAsList = 1
+        DisplayAsText = 2
+        DisplayAsThumbNail = 3
+    End Enum
+
+    ''' <summary>
+    ''' videoPageView in the keyboard handler: the arrows and I act on the page items of views 1
+    ''' and 2, view 3 is the grid; 4 is no view.
+    ''' </summary>
+    Public Enum eMediaPlayerPageViews
+        eFoldersView = 1
+        eHomeView = 2
+        ePlaylistView = 3
+        eTagsView = 4
+    End Enum
+
+    ''' <summary>
+    ''' showSearchOptions: 2 video search, 3 image search; AddNewTagToMediaWrapper: 2 the current
+    ''' video (ezfpObjectType.Movies); PasteVideoThumbnailFromClipboard: 0
+    ''' (EZFP_CLIPBOARD_CMD.UPDATE_THUMBNAIL).
+    ''' </summary>
+    Public Enum eCategoryTypes
+        eVideo_Folders = 0
+        eVideoAll_Categories = 2
+        eImageAll_Categories = 3
+    End Enum
+
+    ''' <summary>Owner type of AddNewTagToMediaWrapper (ownerType of doMediaTagMenu).</summary>
+    Public Enum ownerTypes
+        VIDEO = 0
+        IMAGE = 1
+        FAKEPLAYLIST = ezfpObjectType.VideoCategory
+        FAKEALBUM = ezfpObjectType.VideoCategory
+        FAKEVIDEOCLIP = ezfpObjectType.VideoFolder
+        FAKEALBUMGROUP = ezfpObjectType.VideoFolder
+        VIDEOCLIP = ezfpObjectType.VideoClips
+        VIDEOPLAYLIST = ezfpObjectType.Playlist
+    End Enum
+
+    ''' <summary>
+    ''' g_VideoOptionKey (N of optVidOptionsN) for which the video header has no Sort menu: 3
+    ''' (tmrNavMovies key 4, custom playlist), 4 most viewed, 7 folders. EDIT_MENU is the
+    ''' tmrNavMovies/tmrNavImages key that runs doEditMenuCommand.
+    ''' </summary>
+    Public Enum VideoHeaderLinkType
+        PLAYLIST = 3
+        SORTED_GROUP = 4
+        FOLDER = 7
+        EDIT_MENU = 60
+    End Enum
+
+    ''' <summary>data-hk of the Edit menu items (frmMain.buildEditMenu).</summary>
+    Public Enum EditMenuCmd
+        CUT = 1
+        COPY = 2
+        PASTE = 3
+        DELETE = 4
+        SELECTALL = 5
+        INVERTSELECTION = 6
+    End Enum
+
+    ''' <summary>action of doScrollMore (doShowEZFPLoading): 1 next page, 2 previous page.</summary>
+    Public Enum scrollaction
+        scroll = 1
+        force = 2
+    End Enum
+
+    ''' <summary>settingsTab of F3: Asc("D") opens Video Settings > Video Clips / Playlists.</summary>
+    Public Enum mysettingsPages
+        ePlaylistViewerSettingsPage = 68
+    End Enum
+
+    ''' <summary>typ of frmMain.showMovieInfoDialog: 2 a clip.</summary>
+    Public Enum PageMediaInfoPage
+        pgChapters = 2
     End Enum
 
 #End Region

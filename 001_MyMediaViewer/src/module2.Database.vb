@@ -729,6 +729,15 @@ Partial Module module2
         Catch ex As Exception
         End Try
 
+        ' After a started run the folder cache is kept for the next start (MainStartup).
+        Try
+            If bLoadInitComplete Then
+                doSetMediaFolderCache()
+                setConfigValueByParam("applifecycle", "1", Nothing, False, True)
+            End If
+        Catch ex As Exception
+        End Try
+
         Try
             If Not IsNothing(db) Then
                 db.SaveChanges()

@@ -138,6 +138,14 @@ Partial Module module2
     End Function
 
     ''' <summary>
+    ''' Text for the content of an element: &amp;, &lt;, &gt; and quotes become entities.
+    ''' </summary>
+    Public Function encodeHTML(ByVal text As String) As String
+        If IsNothing(text) Then Return ""
+        Return WebUtility.HtmlEncode(text)
+    End Function
+
+    ''' <summary>
     ''' For a value="..." attribute.
     ''' </summary>
     Public Function replaceHTMLQuote(ByVal text As String) As String

@@ -203,6 +203,23 @@ Partial Module module2
     End Function
 
     ''' <summary>
+    ''' Installs a plugin ticked in the new user wizard, as the Plugins tab does without asking: 1
+    ''' the adult plugin (the Adult tag preset), 2 the K-Lite plugin (the codec pack must be
+    ''' installed; the player settings then use it).
+    ''' </summary>
+    Public Sub installPremiumPlugin(ByVal plugin As Integer)
+        Select Case plugin
+            Case 1
+                frmSettings.doImportTagPreset("Adult", True, True, False, False, "", False)
+            Case 2
+                If doValidateKLitePlugin(True, False) Then
+                    frmSettings.rbMoviePlayerWMP.Checked = True
+                    frmSettings.rbEZFPMediaPlayer2.Checked = True
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
     ''' Sets up the Movie Thumbnailer (mtn): the copy in the plugin folder, or else mtn on the
     ''' system path. The result is stored in "mtnpath" and "useprogrammtnpath".
     ''' </summary>

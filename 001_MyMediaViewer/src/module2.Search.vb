@@ -61,6 +61,17 @@ Partial Module module2
     Public g_ezfp_imagetag_filters As New ezfp_tag_filters
 
     ''' <summary>
+    ''' Categories and folders of the media shown, with their counts, offered by the category and
+    ''' folder filters of the page (keyed by the value; image categories by their ID).
+    ''' </summary>
+    Public Structure categoryFolderFilter
+        Dim categories As Dictionary(Of String, CategoryFolderFilterCount)
+        Dim folders As Dictionary(Of String, CategoryFolderFilterCount)
+    End Structure
+    Public EZFPFilterCategoryFolder_Videos As categoryFolderFilter
+    Public EZFPFilterCategoryFolder_Images As categoryFolderFilter
+
+    ''' <summary>
     ''' Quick filter on the file name pasted in front of the next condition of the picture queries:
     ''' empty or " filename like '%x%' AND ".
     ''' </summary>
@@ -110,6 +121,8 @@ Partial Module module2
     Public g_MovieCategorySearch As String = ""
 
     Public g_searchMatchingContent As New searchMatchingContentParams
+    ''' <summary>The search was started from the matching content message (doNavigateMediaContent).</summary>
+    Public g_useMatchingTagCount As Boolean = False
     Public ezfpquickSearchDropDownParams As New quickSearchDropDownParams
 
     ''' <summary>Fields searched by the quick search: "1" file name, "2" path, "3" tags, "4" title, "5" clip name (videos).</summary>

@@ -857,7 +857,7 @@ Partial Module module2
 
             frmMain.videogrid_doUpdateData(CStr(id), frmMain.videogrid_getIndexById(id, True), "rating", dbRating)
             For i As Integer = 1 To 5
-                execJSScript(frmMain.WebBrowser1, "$('#t" & id & "_img" & i & ", #d" & id & "_img" & i & "').attr('class', 'ezrating " & frmMain.getRatingClass(i, dbRating) & "');", False)
+                execJSScript(frmMain.WebBrowser1, "$('#t" & id & "_img" & i & ", #d" & id & "_img" & i & "').attr('class', 'ezrating " & getRatingClass(i, dbRating) & "');", False)
             Next
 
             If showPlayerMessage AndAlso frmEmbeddedWMP.Visible Then

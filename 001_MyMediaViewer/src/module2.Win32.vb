@@ -84,7 +84,7 @@ Partial Module module2
         Try
             Return apiFindWindow(lpClassName, lpWindowName)
         Catch ex As Exception
-            Return IntPtr.Zero
+            Return findX11Window(lpWindowName)
         End Try
     End Function
 
@@ -132,10 +132,12 @@ Partial Module module2
         Dim found As Boolean = False
         Try
             Dim me_ As Process = Process.GetCurrentProcess
-            For Each p As Process In Process.GetProcessesByName(me_.ProcessName)
+            For Each p As Process In Process.GetProcessesByName(me_.ProcessName).Concat(getMonoCopiesOfMe())
                 If p.Id <> me_.Id Then
                     found = True
                     If showwindow AndAlso p.MainWindowHandle <> IntPtr.Zero Then SetForegroundWindow(p.MainWindowHandle)
+                    ' Without user32 the running copy is asked to show itself (frmMain.SB_StringOK "2").
+                    If showwindow AndAlso Environment.OSVersion.Platform <> PlatformID.Win32NT Then Call New BuildString().PostString(0, 1024, 0, "2")
                     Exit For
                 End If
             Next

@@ -15,6 +15,8 @@ Public Class videoDisplayObject
     Public cachedPageColl As New Collection
     ''' <summary>A scroll to the next page came while that page was still being built.</summary>
     Public pendingScrollAction As Boolean = False
+    ''' <summary>Next pages loaded by scrolling (doScrollMore).</summary>
+    Public scrollmorepagecount As Integer = 0
     ''' <summary>The watch later list is shown.</summary>
     Public watchlater As Boolean = False
     Public thumbWidth As Integer = 160
