@@ -32,8 +32,6 @@ Public Class PlayVideoMenuStrip
         playCustomizableContextMenuStrip.Items.Clear()
         ' Both menu items are detached from the strip before it is refilled, and attached again at
         ' the end of this method.
-        frmMain.PlayVideoWithToolStripMenuItem.DropDown = Nothing
-        frmMain.BookmarkPlayVideoWith.DropDown = Nothing
 
         appicons = GetShellIconAsImage(Application.StartupPath + "\EazyFlixPix.exe")
         ' Every item uses the same click handler. The Tag values set in this method are what set

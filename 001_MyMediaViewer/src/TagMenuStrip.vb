@@ -268,7 +268,6 @@ Public Class TagMenuStrip
 
         If Not IsNothing(searchCrit) Then
 
-            tagRecentItem.DropDown = Nothing
 
             _recentmenuitmtext = "Add " & LCase(EZFP_RECENT_TAGS.Replace("<", "").Replace(">", ""))
             doAddNewTagMenuItem(tagCustomizableContextMenuStrip, tagRecentItem,
@@ -403,7 +402,6 @@ Public Class TagMenuStrip
         ' The submenu is detached and shows a loading note. DoEvents lets that paint before the
         ' rebuild runs.
         If rebuildRecentTagMenu Then
-            tagRecentItem.DropDown = Nothing
             tagRecentItem.Text = _recentmenuitmtext & " (loading...)"
             DoEvents(False)
             doRebuildRecentTagsMenu()
@@ -424,7 +422,6 @@ Public Class TagMenuStrip
         End If
 
         If colorsChanged Or recentTagsChanged Then
-            _tagmenuitm.DropDown = Nothing
             _tagmenuitm.Text = _mainmenuitmtext & " (loading...)"
             DoEvents(False)
             doRebuildContextMenu()

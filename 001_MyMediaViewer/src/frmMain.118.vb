@@ -235,55 +235,45 @@ Partial Public Class frmMain
         QA_CustomizableContextMenuStrip.ShowCheckMargin = False
 
         'since all autoshow in the same class events have to group together
-        FromQuickAccessToolStripMenuItem.DropDown = Nothing
         Me.FromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         ' Every host item below shares this one strip, and the strip's item clicks carry only the
         ' path. So the cmd set on each host is the only value here that tells the uses apart.
         Me.FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.FolderCategoryFromQuickAccess
         AddHandler Me.FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        SendCopyToQuickAccessToolStripMenuItem.DropDown = Nothing
         Me.SendCopyToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         Me.SendCopyToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.SendCopyToQuickAccess
         AddHandler Me.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         ' Reading a form through My.Forms creates its default instance if it does not exist yet.
-        My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.MaxPicSendCopyToQuickAccess
         AddHandler My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        FromQuickAccessToolStripMenuItem1.DropDown = Nothing
         Me.FromQuickAccessToolStripMenuItem1.DropDown = QA_CustomizableContextMenuStrip
         Me.FromQuickAccessToolStripMenuItem1.cmd = qaMenuCommands.SlideshowFromQuickAccess
         AddHandler Me.FromQuickAccessToolStripMenuItem1.DropDownOpening, AddressOf QA_DropDownOpening
 
-        My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.WMPSaveToQuickAccess
         AddHandler My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.SettingsTagImageFromQuickAccess
         AddHandler My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        TagImageFromQuickAccessToolStripMenuItem.DropDown = Nothing
         Me.TagImageFromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         Me.TagImageFromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.TagImageFromQuickAccess
         AddHandler Me.TagImageFromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.cmd = qaMenuCommands.ClipCreatorChangeThumbnailFromQuickAccess
         AddHandler My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.MessageBoxMediaArtImageFromQuickAccess
         AddHandler My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
-        My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDown = Nothing
         My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.cmd = qaMenuCommands.VideoToolsClipStartPointFromQuickAccess
         AddHandler My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening

@@ -321,11 +321,11 @@ Partial Public Class frmMain
     Public Sub setApplicationTitle(ByRef title As String)
         If IsNothing(title) Then title = ""
         ' The page name is prefixed only when it is not blank and the setting is checked, e.g.
-        ' "Holiday" gives "Holiday - RenreTec".
+        ' "Holiday" gives "Holiday - EazyFlixPix".
         If title.Trim.Length > 0 And frmSettings.chkChangeApplicationTitle.Checked Then
-            Me.Text = title & " - RenreTec"
+            Me.Text = title & " - EazyFlixPix"
         Else
-            Me.Text = "RenreTec"
+            Me.Text = "EazyFlixPix"
         End If
         pnlTopBorder.Refresh()
     End Sub

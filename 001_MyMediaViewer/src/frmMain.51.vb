@@ -432,7 +432,6 @@ Partial Public Class frmMain
 
 
         'build the remake thumb folder menu.
-        RemakeThumbnailsToolStripMenuItem1.DropDown = Nothing
         ' The Remake Thumbnails drop-down is rebuilt each time the menu opens. This replaces the
         ' previous one and picks up the current program colors.
         Dim pCMS As CustomizableContextMenuStrip

@@ -104,9 +104,6 @@ Partial Public Class frmMain
         cms.Appearance = AppearanceControl1
 
         'navigate further to the playlist files and return a list of the unique playlists
-        AddToPlaylistToolStripMenuItem.DropDown = Nothing
-        AddToPlaylistToolStripMenuItem1.DropDown = Nothing
-        AddToPlaylistToolStripMenuItem2.DropDown = Nothing
 
         ' "New..." and "Settings" are always present, so the dropdown has items even with no
         ' playlists.

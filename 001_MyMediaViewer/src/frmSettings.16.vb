@@ -540,7 +540,7 @@ skipPictureRatingCheckSum:
 
         UpdatePicturePathToolStripMenuItem.Text = "Update path..."
         ' Cleared on every opening so the item acts as a plain command.
-        AddPicturePathToolStripMenuItem.DropDown = Nothing
+        AddPicturePathToolStripMenuItem.DropDownItems.Clear()
 
         ' With no active node, only "Show in Explorer" can appear, and only when the node is a
         ' valid folder.

@@ -139,7 +139,6 @@ Partial Module module1
     Public Sub doCreateThumbnailMenuSelection(ByRef tsMenuItem As ToolStripMenuItem, ByVal itag As Integer)
 
         ' The old drop-down is dropped first so that items from an earlier build do not remain.
-        tsMenuItem.DropDown = Nothing
 
         Dim cms As New CustomizableContextMenuStrip
         cms.Appearance = frmMain.AppearanceControl1
@@ -194,7 +193,6 @@ Partial Module module1
 
     Public Sub doCreateSaveImageToMenuSelection(ByRef tsMenuItem As ToolStripMenuItem, ByVal isEntireScreenshot As Boolean)
 
-        tsMenuItem.DropDown = Nothing
 
         Dim cms As New CustomizableContextMenuStrip
         cms.Appearance = frmMain.AppearanceControl1
