@@ -1,0 +1,93 @@
+Imports System.Threading
+Imports System.Windows.Forms
+Imports MyMediaViewer
+Imports MyMediaViewer.module2
+
+'EazyFlixPix started inside the test process the way frmSplash starts it: the program folder is a new
+'temporary folder (frmSplash takes Application.StartupPath), then MainStartup runs on a thread of its own,
+'which keeps running the program's message loop. Tests run the program's code on that thread with Run.
+'The program keeps its state in globals, so there is one program for all tests (collection "Program").
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public ReadOnly Folder As String
+
+    'The program's main window: the default instance of the program's thread (VB's default form
+    'instances belong to the thread that reaches them)
+    Public Shared Main As frmMain
+    Private ReadOnly uiThread As Thread
+    Private ReadOnly started As New ManualResetEvent(False)
+    Private startError As Exception
+
+    Public Sub New()
+        Folder = Path.Combine(Path.GetTempPath(), "ezfp-tests", Guid.NewGuid.ToString("N"), "EazyFlixPix")
+        Directory.CreateDirectory(Folder)
+        'The programs the code starts live beside the exe: copy them into the program folder
+        Dim build As String = AppDomain.CurrentDomain.BaseDirectory
+        For Each f As String In {"EazyImageThumbnailGenerator.exe", "PriveVan.exe", "EZFPUtility.exe"}
+            If File.Exists(Path.Combine(build, f)) Then File.Copy(Path.Combine(build, f), Path.Combine(Folder, f))
+        Next
+        If File.Exists(Path.Combine(build, "mtn.exe")) Then
+            Directory.CreateDirectory(Path.Combine(Folder, "plugins", "mtn"))
+            File.Copy(Path.Combine(build, "mtn.exe"), Path.Combine(Folder, "plugins", "mtn", "mtn.exe"))
+        End If
+        uiThread = New Thread(AddressOf programThread)
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        Assert.True(started.WaitOne(TimeSpan.FromMinutes(3)), "the program did not start")
+        If startError IsNot Nothing Then Throw New Exception("the program did not start", startError)
+    End Sub
+
+    Private Sub programThread()
+        Try
+            'As frmSplash_Load: the folders, then the settings, then MainStartup (frmSplash's timer)
+            LocalAppDataFolder = Folder
+            LocalAppTagImageFolder = LocalAppDataFolder & "\tag_images"
+            LocalAppDataTempFolder = LocalAppDataFolder & "\temp"
+            LocalAppScenesFolder = LocalAppDataFolder & "\cache\video_scenes"
+            APP_IS_RUNNING = True
+            bypassUpdateConfig = True
+            doInitMySettings()
+            Directory.CreateDirectory(LocalAppTagImageFolder)
+            Directory.CreateDirectory(LocalAppDataTempFolder)
+            'The database prompt is a dialog; the tests use the default library
+            MyMediaViewer.My.Settings.BypassDBPrompt = True
+            MainStartup()
+            Main = MyMediaViewer.My.MyProject.Forms.frmMain
+            If Not bLoadInitComplete Then Throw New Exception("MainStartup did not complete")
+        Catch ex As Exception
+            startError = ex
+        End Try
+        started.Set()
+        If startError Is Nothing Then Application.Run()
+    End Sub
+
+    'Runs f on the program's thread, as the program's own events run, and returns its result
+    Public Function Run(Of T)(f As Func(Of T)) As T
+        Return CType(Main.Invoke(f), T)
+    End Function
+
+    Public Sub Run(a As Action)
+        Main.Invoke(a)
+    End Sub
+
+    'A new empty folder under the test's own folder, for media the test makes
+    Public Function NewFolder(name As String) As String
+        Dim d As String = Path.Combine(Path.GetDirectoryName(Folder), name & "-" & Guid.NewGuid.ToString("N").Substring(0, 6))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Main.BeginInvoke(New Action(Sub() Application.ExitThread()))
+        Catch
+        End Try
+    End Sub
+End Class
+
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
