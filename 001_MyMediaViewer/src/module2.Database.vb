@@ -733,6 +733,7 @@ Partial Module module2
         Try
             If bLoadInitComplete Then
                 doSetMediaFolderCache()
+                frmMain.doSaveSidebarPanelSettings()
                 setConfigValueByParam("applifecycle", "1", Nothing, False, True)
             End If
         Catch ex As Exception

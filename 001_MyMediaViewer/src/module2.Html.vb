@@ -361,6 +361,9 @@ Partial Module module2
             If IsNothing(wb) OrElse IsNothing(pnl) OrElse maskedPanels.ContainsKey(pnl) Then Exit Sub
             If Not IsNothing(frm) AndAlso (Not frm.Visible OrElse frm.WindowState = FormWindowState.Minimized) Then Exit Sub
             If Not wb.Visible OrElse wb.Width <= 0 OrElse wb.Height <= 0 Then Exit Sub
+            ' No page shown yet (always so where the browser has no engine, as under Mono): nothing
+            ' to cover, and no DocumentCompleted would take the picture away again.
+            If IsNothing(wb.Document) Then Exit Sub
 
             Dim snap As New Bitmap(wb.Width, wb.Height)
             Using g As Graphics = Graphics.FromImage(snap)

@@ -75,6 +75,8 @@ Partial Module module2
             End If
             frmMain.Show()
             frmMain.initControlsPostLoad()
+            ' Side panels as the last run left them (cleanupAndUnload saves them).
+            frmMain.doLoadSidebarPanelSettings()
             frmMain.toggleMainPanel(True, True)
             refreshVideoRecordset(False, True)
             frmMain.doGenerateVideoPage("ALL", 1, "", False, False, "", 0, False)
@@ -224,7 +226,9 @@ Partial Module module2
 
     ''' <summary>
     ''' Copies of this program run by Mono. Mono names its own process after the program but every
-    ''' other Mono process "mono"; their command line names the program file.
+    ''' other Mono process "mono"; their command line names the program file. Only copies of this
+    ''' program file count (Mono maps the file it runs, /proc/ID/maps): a string handed over goes
+    ''' to the messages folder beside the program, which a copy elsewhere never reads.
     ''' </summary>
     Public Function getMonoCopiesOfMe() As List(Of Process)
         Dim copies As New List(Of Process)
@@ -234,7 +238,8 @@ Partial Module module2
             Try
                 If p.ProcessName.StartsWith("mono") Then
                     Dim cmdline As String = "/proc/" & p.Id & "/cmdline"
-                    If File.Exists(cmdline) AndAlso File.ReadAllText(cmdline).Split(ChrW(0)).Any(Function(a) Path.GetFileName(a).Equals(exeName, StringComparison.OrdinalIgnoreCase)) Then
+                    If File.Exists(cmdline) AndAlso File.ReadAllText(cmdline).Split(ChrW(0)).Any(Function(a) Path.GetFileName(a).Equals(exeName, StringComparison.OrdinalIgnoreCase)) AndAlso
+                        File.ReadAllText("/proc/" & p.Id & "/maps").Contains(" " & Application.ExecutablePath & vbLf) Then
                         copies.Add(p)
                     End If
                 End If
