@@ -22,6 +22,9 @@ Public Class EZFP_Webbrowser
         CustomZoomPercentage = 0
         ' Zero is never a valid zoom, so the first allowed call always sends the command.
         _CurrentZoom = 0
+        ' Mono's engine-less browser is set up here, before another browser's disposal can
+        ' shut the engine down for every browser not yet navigated (Navigate then throws).
+        Dim setup As Boolean = CanGoBack
     End Sub
 
     <Browsable(True)> _

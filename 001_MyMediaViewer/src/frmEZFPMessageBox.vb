@@ -599,7 +599,9 @@ Public Class frmEZFPMessageBox
                             ' The Long literal selects the Int64 EncoderParameter overload used
                             ' for JPEG quality.
                             myEncoderParameters.Param(0) = New EncoderParameter(Encoder.Quality, 100&)
-                            pbMediaArtPasteImage.Image.Save(returnData, jgpEncoder, myEncoderParameters)
+                            Using fs As New FileStream(returnData, FileMode.Create)
+                                pbMediaArtPasteImage.Image.Save(fs, jgpEncoder, myEncoderParameters)
+                            End Using
                         End Using
                     ElseIf txtMediaArtFile.Text.Length > 0 Then
                         returnData = txtMediaArtFile.Text.Trim

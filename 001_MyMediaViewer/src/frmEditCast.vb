@@ -171,7 +171,9 @@ Partial Public Class frmEditCast
             ' the #assigned placeholder exists before anything writes into it.
             bWebWait = True
             wbTagInfo.Navigate(LocalAppDataTempFolder & "\edit_tagcastdetails.htm")
+            elapsedTimerInit()
             Do While bWebWait
+                If elapsedTime() > 3 Then Exit Do
                 DoEvents(False)
             Loop
             wbTagInfo.IsWebBrowserContextMenuEnabled = True

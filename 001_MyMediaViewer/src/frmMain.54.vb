@@ -13,7 +13,7 @@ Partial Public Class frmMain
         isShowingVideoLightBox = False
         ' The page script is asked only while the plain video list is showing. A result of 1 from
         ' isLightBoxOpen means the lightbox is open.
-        If mediaType = 0 AndAlso iVideoPage = 2 AndAlso Not bShowingPlaylist And Not bShowingVideoClips AndAlso WebBrowser1.Document.InvokeScript("eval", {"isLightBoxOpen();"}) = 1 Then
+        If mediaType = 0 AndAlso iVideoPage = 2 AndAlso Not bShowingPlaylist And Not bShowingVideoClips AndAlso WebBrowser1.Document?.InvokeScript("eval", {"isLightBoxOpen();"}) = 1 Then
             isShowingVideoLightBox = True
         End If
     End Function

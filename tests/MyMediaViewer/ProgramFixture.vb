@@ -41,6 +41,11 @@ Public Class ProgramFixture
 
     Private Sub programThread()
         Try
+            'No test reaches an outside address: the servers' settings point at this machine (port 9
+            'refuses) until a test points one at its stand-in
+            For Each name As String In {"RegistrationServerURL", "VendorServerURL", "UpdateCheckServerURL", "DownloadParamsServerURL", "MediaConfigServerURL", "SetupDownloadServerURL", "TMDbAPIURL", "TMDbWebsiteURL"}
+                MyMediaViewer.My.Settings(name) = "http://127.0.0.1:9/"
+            Next
             'As frmSplash_Load: the folders, then the settings, then MainStartup (frmSplash's timer)
             LocalAppDataFolder = Folder
             LocalAppTagImageFolder = LocalAppDataFolder & "\tag_images"
