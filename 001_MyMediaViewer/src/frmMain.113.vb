@@ -340,7 +340,7 @@ Partial Public Class frmMain
             .FileName = EZFPThumbnailPreviewPath
             ' The seek is placed before -i and -vframes 1 writes a single image. -y overwrites an
             ' existing file, and the paths are quoted for spaces.
-            .Arguments = "-loglevel quiet -y -ss " & convertSecondsToDuration(_EZProcVideoScenes.currentPosition) & " -i """ & _EZProcVideoScenes.videoName & """ -s " & _EZProcVideoScenes.thumbwidth & "x" & g_ezfpVideoSceneheight & " -f image2 -vframes 1 """ & thumbFName & """"
+            .Arguments = ("-loglevel quiet -y -ss " & convertSecondsToDuration(_EZProcVideoScenes.currentPosition) & " -i """ & _EZProcVideoScenes.videoName & """ -s " & _EZProcVideoScenes.thumbwidth & "x" & g_ezfpVideoSceneheight & " -f image2 -vframes 1 """ & thumbFName & """").Replace("\", Path.DirectorySeparatorChar)
         End With
 
         doRunVideoSceneGenerator(startInfo, _EZProcVideoScenes)

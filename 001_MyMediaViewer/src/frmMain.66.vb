@@ -326,7 +326,7 @@ Partial Public Class frmMain
                         ' OnlyErrorDialogs shows the shell dialog only when the delete fails.
                         ' EZFP_DELETE_TO_RECYCLE_BIN chooses between the recycle bin and a
                         ' permanent delete.
-                        My.Computer.FileSystem.DeleteFile(fullpath & filename,
+                        FileIO.FileSystem.DeleteFile(fullpath & filename,
                                                       FileIO.UIOption.OnlyErrorDialogs,
                                                       If(EZFP_DELETE_TO_RECYCLE_BIN, FileIO.RecycleOption.SendToRecycleBin, FileIO.RecycleOption.DeletePermanently))
                     End If

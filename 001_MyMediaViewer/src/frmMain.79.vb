@@ -83,7 +83,7 @@ Partial Public Class frmMain
                     With oProcess.StartInfo
                         .FileName = EZFPThumbnailPreviewPath
                         .WindowStyle = System.Diagnostics.ProcessWindowStyle.Hidden
-                        .Arguments = "-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -vf " & vidProps & "scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & ":flags=lanczos,palettegen " & Chr(34) & paletteTxt & Chr(34)
+                        .Arguments = ("-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -vf " & vidProps & "scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & ":flags=lanczos,palettegen " & Chr(34) & paletteTxt & Chr(34)).Replace("\", IO.Path.DirectorySeparatorChar)
                         showDebugMsg(.Arguments)
                         .CreateNoWindow = True
                     End With
@@ -116,9 +116,9 @@ Partial Public Class frmMain
                         If l_videoThumbPreviewData.ezfphoverpreviewgifhq Then
                             ' The palette is the second input, referenced as [1:v], and the scaled
                             ' frames [x] are mapped through it.
-                            .Arguments = "-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -i " & Chr(34) & paletteTxt & Chr(34) & " -filter_complex " & Chr(34) & vidProps & "scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & ":flags=lanczos[x];[x][1:v]paletteuse" & Chr(34) & " " & Chr(34) & _movieThumbPreviewObject.thumbnailname & Chr(34)
+                            .Arguments = ("-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -i " & Chr(34) & paletteTxt & Chr(34) & " -filter_complex " & Chr(34) & vidProps & "scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & ":flags=lanczos[x];[x][1:v]paletteuse" & Chr(34) & " " & Chr(34) & _movieThumbPreviewObject.thumbnailname & Chr(34)).Replace("\", IO.Path.DirectorySeparatorChar)
                         Else
-                            .Arguments = "-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -vf scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & " -gifflags -transdiff " & Chr(34) & _movieThumbPreviewObject.thumbnailname & Chr(34)
+                            .Arguments = ("-loglevel quiet -y -ss " & vidSec & " -t " & l_videoThumbPreviewData.ezfphoverpreviewvideoduration & " -i " & Chr(34) & l_videoThumbPreviewData.videoname & Chr(34) & " -vf scale=" & g_ezfpThumbPreviewWidth & ":" & g_ezfpVideoSceneheight & " -gifflags -transdiff " & Chr(34) & _movieThumbPreviewObject.thumbnailname & Chr(34)).Replace("\", IO.Path.DirectorySeparatorChar)
                         End If
                         showDebugMsg(.Arguments)
                         .CreateNoWindow = True

@@ -7,7 +7,7 @@ Partial Public Class frmMain
     Implements module2.FormSnapToggleFullScreen
 
     ' Categories the video search is narrowed to while a category path is shown.
-    Private vidsearchcategories As New Microsoft.VisualBasic.Collection
+    Public vidsearchcategories As New Microsoft.VisualBasic.Collection
 
 #Region "EVENTS"
 #Region "SHOWING IMAGE FOLDERS"

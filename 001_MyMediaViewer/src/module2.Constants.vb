@@ -370,7 +370,8 @@ Partial Module module2
     End Enum
 
     Public Enum eumActMovieNav
-        SearchOrphaned
+        ' tmrNavMovies key 25: the videos whose files are gone.
+        SearchOrphaned = 25
     End Enum
 
     Public Enum FolderType

@@ -324,7 +324,7 @@ Partial Module module2
         Dim f As String = v.fullpath & v.fileName
         If EZFPThumbnailPreviewPath.Trim.Length = 0 OrElse Not File.Exists(f) Then Exit Sub
         Try
-            Dim psi As New ProcessStartInfo(EZFPThumbnailPreviewPath, "-hide_banner -i """ & f & """")
+            Dim psi As New ProcessStartInfo(EZFPThumbnailPreviewPath, "-hide_banner -i """ & f.Replace("\"c, Path.DirectorySeparatorChar) & """")
             psi.UseShellExecute = False
             psi.CreateNoWindow = True
             psi.RedirectStandardError = True

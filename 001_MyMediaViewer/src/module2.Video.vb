@@ -146,8 +146,25 @@ Partial Module module2
             If IsNothing(ezfpSQLObjectVideo.keywords) Then ezfpSQLObjectVideo.keywords = ""
         Catch ex As Exception
         End Try
-        Return getVideosBySQLHelper(sql, params)
+        Dim rows As List(Of movies) = getVideosBySQLHelper(sql, params)
+        updateCurrentVideoFolders(rows)
+        Return rows
     End Function
+
+    ''' <summary>The folders of the video list (EZFPCurrentMediaInfo_Videos), in list order.</summary>
+    Private Sub updateCurrentVideoFolders(ByVal rows As List(Of movies))
+        EZFPCurrentMediaInfo_Videos.Clear()
+        For Each m As movies In rows
+            Dim fpath As String = m.fullpath & ""
+            If Not EZFPCurrentMediaInfo_Videos.ContainsKey(fpath) Then
+                Dim node As New ezfpCategoryPathNode
+                node.path = fpath
+                node.categoryid = If(m.categoryid, -1)
+                If gEZFP_MediaFolderCache.g_videoCategoryLookup.ContainsKey(node.categoryid) Then node.category = gEZFP_MediaFolderCache.g_videoCategoryLookup(node.categoryid).category
+                EZFPCurrentMediaInfo_Videos.Add(fpath, node)
+            End If
+        Next
+    End Sub
 
     ''' <summary>
     ''' The parameters the text uses: as many as the highest {n} in it, Nothing sent as NULL. Saved
@@ -205,6 +222,15 @@ Partial Module module2
                 conditions.Add("(" & folderFilter & ")")
                 bFiltered = True
             End If
+            ' The categories shown (doNavigateVideoFolderByCategoryPath fills them for this refresh).
+            If frmMain.vidsearchcategories.Count > 0 Then
+                Dim catIDs As New List(Of String)
+                For Each c As Object In frmMain.vidsearchcategories
+                    catIDs.Add(CStr(getCategoryIdByName(CStr(c), 0)))
+                Next
+                conditions.Add("categoryid IN (" & String.Join(",", catIDs) & ")")
+                bFiltered = True
+            End If
             Dim quickFilter As String = trimSQLConnectors(g_QuickVideofilter)
             If quickFilter.Length > 0 Then
                 conditions.Add("(" & quickFilter & ")")
@@ -220,6 +246,8 @@ Partial Module module2
             End If
             loadMovies(bFiltered, applyVideoFilters)
             tblMovies = Nothing
+            ' A search shown becomes a history entry and a recent search.
+            If bHasVideoSearchCriteria Then doVideoSearchPostEvent()
             If updateStatus Then frmMain.updateStatusStrip(0, gVideoFiltered)
         Catch ex As Exception
         End Try

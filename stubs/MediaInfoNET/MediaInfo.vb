@@ -41,7 +41,9 @@ Public Class MediaInfo
     ''' Opens a file; returns 1 when it could be read, 0 when not.
     ''' </summary>
     Public Function Open(fileName As String) As Integer
-        Return CInt(MediaInfo_Open(handle, toWide(fileName)).ToUInt32())
+        ' The program's paths use backslashes (its folders end in one); the library takes the
+        ' system's separator.
+        Return CInt(MediaInfo_Open(handle, toWide(fileName.Replace("\"c, IO.Path.DirectorySeparatorChar))).ToUInt32())
     End Function
 
     Public Sub Close()
