@@ -282,19 +282,19 @@ Public Class frmDidYouKnow
                     frmMain.doToggleLeftSideVideoPanel(False)
                 End If
                 'Need to copy the img to disk since it is a resource and the browser only works with resource on disk
-                If Not File.Exists(LocalAppDataTempFolder & "\context_menu.png") Then My.Resources.context_menu.Save(LocalAppDataTempFolder & "\context_menu.png", System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\context_menu.png") Then My.Resources.context_menu.Save(getNativePath(LocalAppDataTempFolder & "\context_menu.png"), System.Drawing.Imaging.ImageFormat.Png)
             Case 5
-                If Not File.Exists(LocalAppDataTempFolder & "\clip_timers.png") Then My.Resources.didyouknow_ezfpplayer_clips.Save(LocalAppDataTempFolder & "\clip_timers.png", System.Drawing.Imaging.ImageFormat.Png)
-                If Not File.Exists(LocalAppDataTempFolder & "\bookmarks.png") Then My.Resources.didyouknow_ezfpplayer_bookmarks.Save(LocalAppDataTempFolder & "\bookmarks.png", System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\clip_timers.png") Then My.Resources.didyouknow_ezfpplayer_clips.Save(getNativePath(LocalAppDataTempFolder & "\clip_timers.png"), System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\bookmarks.png") Then My.Resources.didyouknow_ezfpplayer_bookmarks.Save(getNativePath(LocalAppDataTempFolder & "\bookmarks.png"), System.Drawing.Imaging.ImageFormat.Png)
             Case 12
-                If Not File.Exists(LocalAppDataTempFolder & "\rename_media.png") Then My.Resources.rename_media.Save(LocalAppDataTempFolder & "\rename_media.png", System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\rename_media.png") Then My.Resources.rename_media.Save(getNativePath(LocalAppDataTempFolder & "\rename_media.png"), System.Drawing.Imaging.ImageFormat.Png)
             Case 15
                 ' Unlike the others, this file is rewritten on every show.
-                My.Resources.multi_select.Save(LocalAppDataTempFolder & "\multi_select.png", System.Drawing.Imaging.ImageFormat.Png)
+                My.Resources.multi_select.Save(getNativePath(LocalAppDataTempFolder & "\multi_select.png"), System.Drawing.Imaging.ImageFormat.Png)
             Case 16
-                If Not File.Exists(LocalAppDataTempFolder & "\transforms.png") Then My.Resources.didyouknow_ezfpplayer_transforms.Save(LocalAppDataTempFolder & "\transforms.png", System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\transforms.png") Then My.Resources.didyouknow_ezfpplayer_transforms.Save(getNativePath(LocalAppDataTempFolder & "\transforms.png"), System.Drawing.Imaging.ImageFormat.Png)
             Case 18
-                If Not File.Exists(LocalAppDataTempFolder & "\tmdb.png") Then My.Resources.didyouknow_tmdb.Save(LocalAppDataTempFolder & "\tmdb.png", System.Drawing.Imaging.ImageFormat.Png)
+                If Not File.Exists(LocalAppDataTempFolder & "\tmdb.png") Then My.Resources.didyouknow_tmdb.Save(getNativePath(LocalAppDataTempFolder & "\tmdb.png"), System.Drawing.Imaging.ImageFormat.Png)
         End Select
 
         doInitTips()

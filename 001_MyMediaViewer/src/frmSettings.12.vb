@@ -188,13 +188,13 @@ Partial Public Class frmSettings
                 End Using
                 ' The icon is mirrored horizontally before it is saved.
                 fav_category_folder.RotateFlip(RotateFlipType.RotateNoneFlipX)
-                fav_category_folder.Save(LocalAppDataFolder & "\graphics\favorite-folder-selected.png", Imaging.ImageFormat.Png)
+                fav_category_folder.Save(getNativePath(LocalAppDataFolder & "\graphics\favorite-folder-selected.png"), Imaging.ImageFormat.Png)
             End Using
         End Using
 
         ' Black pixels in the checkbox image take the page highlight color.
         Using newImg As Bitmap = doRecolorImage(My.Resources.ezfp_select_checked, ColorTranslator.FromHtml("#000000"), ColorTranslator.FromHtml("#" & g_programColors.cPageHighlight), 0, 0, New Color(), False, RotateFlipType.RotateNoneFlipNone, -1)
-            newImg.Save(LocalAppDataFolder & "\graphics\ezfp_select_checked.png", Imaging.ImageFormat.Png)
+            newImg.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp_select_checked.png"), Imaging.ImageFormat.Png)
         End Using
     End Sub
 End Class

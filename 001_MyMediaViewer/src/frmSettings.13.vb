@@ -51,27 +51,27 @@ Partial Public Class frmSettings
                     ' example white here and #04AEDA for the empty folder. Keep it paired with its
                     ' own resource when adding or copying a block.
                     Using oBitmap = doRecolorImage(My.Resources.favorite_folder, System.Drawing.ColorTranslator.FromHtml("#ffffff"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\favorite-folder-on.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\favorite-folder-on.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.empty_folder, System.Drawing.ColorTranslator.FromHtml("#04AEDA"), newColor, 100, 100, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\empty-folder.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\empty-folder.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\empty-folder.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.empty_tag, System.Drawing.ColorTranslator.FromHtml("#000000"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\empty-tag.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\empty-tag.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\empty-tag.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.person, System.Drawing.ColorTranslator.FromHtml("#50A0D9"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\person.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\person.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\person.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.folder_placeholder, System.Drawing.ColorTranslator.FromHtml("#1B2838"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\folder-placeholder.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\folder-placeholder.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\folder-placeholder.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.mp3, System.Drawing.ColorTranslator.FromHtml("#000000"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
@@ -101,19 +101,19 @@ Partial Public Class frmSettings
                     ' Unlike most icons in this method, these four are saved straight over the
                     ' existing file without KillFiles or File.Delete first.
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_view_thumbnails, System.Drawing.ColorTranslator.FromHtml("#ffffff"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-view-thumbnails.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-view-thumbnails.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_view_details, System.Drawing.ColorTranslator.FromHtml("#ffffff"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-view-details.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-view-details.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_view_playlistdetails, System.Drawing.ColorTranslator.FromHtml("#ffffff"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-view-playlistdetails.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-view-playlistdetails.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_view_grid, System.Drawing.ColorTranslator.FromHtml("#ffffff"), newColor, 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-view-grid.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-view-grid.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     createBannerIcons()
@@ -240,7 +240,7 @@ Partial Public Class frmSettings
                     ' above, so it is the same colour as newColor.
                     Using oBitmap = doRecolorImage(My.Resources.info, System.Drawing.ColorTranslator.FromHtml("#ffffff"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHighlightForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\info.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\info.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\info.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     ' The add and clear command icons use #707070 as the colour passed before the
@@ -248,12 +248,12 @@ Partial Public Class frmSettings
                     ' header foreground branch, with 12, 12 arguments, for quick-search-clear.png.
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_command_addnew, System.Drawing.ColorTranslator.FromHtml("#707070"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHighlightForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\info-add.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\info-add.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\info-add.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_command_cleartags, System.Drawing.ColorTranslator.FromHtml("#707070"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHighlightForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\info-remove.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\info-remove.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\info-remove.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
                     colorsUpdated = True
 
@@ -383,25 +383,25 @@ Partial Public Class frmSettings
                     ' The black75, black50 and black90 source files must already exist in the
                     ' graphics folder. Constructing a Bitmap from a missing file throws, and that
                     ' would stop the remaining header steps and the config save.
-                    Using oBitmap = doRecolorImage(New Bitmap(LocalAppDataFolder & "\graphics\black75.png"), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
+                    Using oBitmap = doRecolorImage(New Bitmap(getNativePath(LocalAppDataFolder & "\graphics\black75.png")), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\bg75.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\bg75.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\bg75.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\bg75.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
-                    Using oBitmap = doRecolorImage(New Bitmap(LocalAppDataFolder & "\graphics\black50.png"), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
+                    Using oBitmap = doRecolorImage(New Bitmap(getNativePath(LocalAppDataFolder & "\graphics\black50.png")), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\bg50.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\bg50.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\bg50.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\bg50.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
-                    Using oBitmap = doRecolorImage(New Bitmap(LocalAppDataFolder & "\graphics\black90.png"), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
+                    Using oBitmap = doRecolorImage(New Bitmap(getNativePath(LocalAppDataFolder & "\graphics\black90.png")), System.Drawing.ColorTranslator.FromHtml("#000000"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrBackcolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\bg90.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\bg90.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\bg90.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\bg90.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     doCreateEZFPLogos()
@@ -510,7 +510,7 @@ Partial Public Class frmSettings
                         If File.Exists(LocalAppDataFolder & "\graphics\quick-search.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\quick-search.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\quick-search.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\quick-search.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     ' The help, clear and save command icons are tinted with 12, 12 arguments,
@@ -519,21 +519,21 @@ Partial Public Class frmSettings
                         If File.Exists(LocalAppDataFolder & "\graphics\quick-search-help.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\quick-search-help.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\quick-search-help.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\quick-search-help.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_command_cleartags, System.Drawing.ColorTranslator.FromHtml("#707070"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), 12, 12, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\quick-search-clear.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\quick-search-clear.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\quick-search-clear.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\quick-search-clear.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_command_savepreset, System.Drawing.ColorTranslator.FromHtml("#707070"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), 12, 12, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\quick-search-save.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\quick-search-save.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\quick-search-save.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\quick-search-save.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
 
@@ -541,26 +541,26 @@ Partial Public Class frmSettings
                         If File.Exists(LocalAppDataFolder & "\graphics\search-advanced.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\search-advanced.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\search-advanced.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\search-advanced.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.search_settings, System.Drawing.ColorTranslator.FromHtml("#ffffff"), System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         If File.Exists(LocalAppDataFolder & "\graphics\search-settings.png") Then
                             File.Delete(LocalAppDataFolder & "\graphics\search-settings.png")
                         End If
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\search-settings.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\search-settings.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     ' The arrow images name Color.White directly instead of parsing "#ffffff".
                     ' Both give the same colour values.
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_arrow_down, System.Drawing.Color.White, System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\ezfp-arrow-down-bg.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-arrow-down-bg.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-arrow-down-bg.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     Using oBitmap = doRecolorImage(My.Resources.ezfp_arrow_up, System.Drawing.Color.White, System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), 0, 0, Nothing, False, System.Drawing.RotateFlipType.RotateNoneFlipNone, -1)
                         KillFiles(LocalAppDataFolder & "\graphics\ezfp-arrow-up-bg.png", False)
-                        oBitmap.Save(LocalAppDataFolder & "\graphics\ezfp-arrow-up-bg.png", System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-arrow-up-bg.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
                     doCreateEZFPLogos()

@@ -54,11 +54,11 @@ Partial Public Class frmSettings
         'force recolored 
         Using graybmpezfp As Bitmap = doRecolorImage(My.Resources.eazyflixpix_logo, ColorTranslator.FromHtml("#1B2838"), ColorTranslator.FromHtml("#" & If(isLightColor() = True, g_programColors.cPageHdrForecolor, g_programColors.cPageHdrBackcolor)), 0, 0)
             KillFiles(LocalAppDataFolder & "\graphics\eazyflixpix_logo.png")
-            graybmpezfp.Save(LocalAppDataFolder & "\graphics\eazyflixpix_logo.png", Imaging.ImageFormat.Png)
+            graybmpezfp.Save(getNativePath(LocalAppDataFolder & "\graphics\eazyflixpix_logo.png"), Imaging.ImageFormat.Png)
         End Using
         Using graybmplanbetia = doRecolorImage(My.Resources.lanbetia_logo, ColorTranslator.FromHtml("#1B2838"), ColorTranslator.FromHtml("#" & If(isLightColor() = True, g_programColors.cPageHdrForecolor, g_programColors.cPageHdrBackcolor)), 0, 0)
             KillFiles(LocalAppDataFolder & "\graphics\lanbetia_logo.png")
-            graybmplanbetia.Save(LocalAppDataFolder & "\graphics\lanbetia_logo.png", Imaging.ImageFormat.Png)
+            graybmplanbetia.Save(getNativePath(LocalAppDataFolder & "\graphics\lanbetia_logo.png"), Imaging.ImageFormat.Png)
         End Using
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class frmSettings
                     bmpgraphics.DrawImage(bmpfavoriteon, 16, 32)
                 End Using
 
-                updatedbmp.Save(LocalAppDataFolder & "\graphics\ezfp-headercontrols.png", Imaging.ImageFormat.Png)
+                updatedbmp.Save(getNativePath(LocalAppDataFolder & "\graphics\ezfp-headercontrols.png"), Imaging.ImageFormat.Png)
             End Using
         End Using
     End Sub

@@ -134,16 +134,19 @@ Partial Module module2
     ''' <summary>
     ''' Stores a value under param (the row is updated, or added when missing). dbx: a context
     ''' other than db whose database is written instead.
-    ''' While bypassUpdateConfig is on (controls being filled from the configuration), a call with
-    ''' keepInMemoryOnBypass only keeps the value in memory for this session; forceWrite writes it
-    ''' to the database anyway. Every other call writes it to the database.
+    ''' While bypassUpdateConfig is on (controls being filled from the configuration, whose change
+    ''' handlers save unguarded) nothing is written unless forceWrite is set: a call with
+    ''' keepInMemoryOnBypass keeps the value in memory for this session, every other call is
+    ''' dropped, so a control's designer value or default never overwrites the stored setting.
     ''' </summary>
     Public Sub setConfigValueByParam(ByVal param As String, Optional ByVal value As String = "", Optional ByVal dbx As mmvdbEntities = Nothing, Optional ByVal keepInMemoryOnBypass As Boolean = False, Optional ByVal forceWrite As Boolean = False)
         If IsNothing(value) Then value = ""
-        If keepInMemoryOnBypass AndAlso bypassUpdateConfig AndAlso Not forceWrite Then
-            SyncLock g_configMemoryValues
-                g_configMemoryValues(param) = value
-            End SyncLock
+        If bypassUpdateConfig AndAlso Not forceWrite Then
+            If keepInMemoryOnBypass Then
+                SyncLock g_configMemoryValues
+                    g_configMemoryValues(param) = value
+                End SyncLock
+            End If
             Exit Sub
         End If
 

@@ -379,7 +379,7 @@ Partial Module module2
             Dim folder As String = LocalAppDataFolder & "\graphics"
             If Not Directory.Exists(folder) Then Directory.CreateDirectory(folder)
             KillFiles(folder & "\" & fileName, False)
-            img.Save(folder & "\" & fileName, ImageFormat.Png)
+            img.Save(getNativePath(folder & "\" & fileName), ImageFormat.Png)
         Catch ex As Exception
         Finally
             img.Dispose()

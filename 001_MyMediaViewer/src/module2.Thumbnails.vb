@@ -181,7 +181,7 @@ Partial Module module2
     ''' The path as the file system writes it, for arguments of other programs and for GDI+: on
     ''' Linux the backslashes become slashes.
     ''' </summary>
-    Private Function getNativePath(ByVal p As String) As String
+    Public Function getNativePath(ByVal p As String) As String
         If IsNothing(p) Then Return ""
         If Path.DirectorySeparatorChar = "\"c Then Return p
         Return p.Replace("\"c, Path.DirectorySeparatorChar)
@@ -228,7 +228,7 @@ Partial Module module2
     ''' <summary>
     ''' Saves img as a JPEG of the given quality through a stream, replacing the file.
     ''' </summary>
-    Private Sub saveJpegToFile(ByVal img As Image, ByVal filename As String, Optional ByVal quality As Long = 100)
+    Public Sub saveJpegToFile(ByVal img As Image, ByVal filename As String, Optional ByVal quality As Long = 100)
         Using encParams As New EncoderParameters(1)
             encParams.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, quality)
             Using fs As New FileStream(filename, FileMode.Create, FileAccess.Write)

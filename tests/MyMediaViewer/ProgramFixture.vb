@@ -86,7 +86,17 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            Main.BeginInvoke(New Action(Sub() Application.ExitThread()))
+            'As the program's own exit: forms that refuse to close unless the program is ending close
+            Main.Invoke(New Action(Sub()
+                                       g_ApplicationExit = 99
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                           Try
+                                               f.Dispose()
+                                           Catch
+                                           End Try
+                                       Next
+                                       Application.ExitThread()
+                                   End Sub))
         Catch
         End Try
     End Sub

@@ -174,14 +174,19 @@ Friend Class MyListView
 
 
     Public Sub Hook()
-        myhwndHeader = SendMessage(Me.Handle, 4127, 0, 0)
-        SubclassHWnd(myhwndHeader)
+        ' Without user32 (Mono) the header keeps no tooltips.
+        Try
+            myhwndHeader = SendMessage(Me.Handle, 4127, 0, 0)
+            SubclassHWnd(myhwndHeader)
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>
     ''' Restores the procedure saved by Hook. Hook must run first, or oldWndProc is still Zero.
     ''' </summary>
     Public Sub Unhook()
+        If oldWndProc = IntPtr.Zero Then Exit Sub
         SetWindowLong(myhwndHeader, GWL_WNDPROC, oldWndProc)
     End Sub
 End Class
