@@ -166,7 +166,7 @@ Public Class VideoThumbnailCreator
                 mtnFullPath = Mid(mtnFullPath, 1, InStrRev(mtnFullPath, ".") - 1) & mtnFile
                 If File.Exists(mtnFullPath) Then
                     bThumb = True
-                    Using imgMTN As Bitmap = New Bitmap(mtnFullPath)
+                    Using imgMTN As Bitmap = getIMGFromStream(mtnFullPath)
                         ' The tool's sheet is stretched to exactly twidth x theight, without
                         ' keeping its aspect ratio.
                         Using img As Bitmap = New Bitmap(vtc.twidth, vtc.theight)
@@ -180,7 +180,7 @@ Public Class VideoThumbnailCreator
                                 Dim myEncoderParameters As New EncoderParameters(1)
                                 Dim myEncoderParameter As New EncoderParameter(Imaging.Encoder.Quality, 100)
                                 myEncoderParameters.Param(0) = myEncoderParameter
-                                img.Save(.thumbName, jgpEncoder, myEncoderParameters)
+                                saveJpegToFile(img, .thumbName)
                             End Using
                         End Using
                     End Using
@@ -329,9 +329,9 @@ Public Class VideoThumbnailCreator
                                 .FileName = EZFPThumbnailPreviewPath
                                 .WindowStyle = ProcessWindowStyle.Hidden
                                 .CreateNoWindow = True
-                                .Arguments = "-loglevel quiet -y -ss " & convertSecondsToDuration(startTime, True, False) & " -i " & """" & _videoThumbnailParameters.movieName & """" _
+                                .Arguments = ("-loglevel quiet -y -ss " & convertSecondsToDuration(startTime, True, False) & " -i " & """" & _videoThumbnailParameters.movieName & """" _
                                     & " -s " & If(bPortraitMode = True, _videoThumbnailParameters.width, imgW) & "x" & If(bPortraitMode = True, _videoThumbnailParameters.height, imgH) _
-                                    & " -f image2 -vframes 1 " & """" & jpgName & """"
+                                    & " -f image2 -vframes 1 " & """" & jpgName & """").Replace("\", Path.DirectorySeparatorChar)
                             End With
                             objProcess.Start()
                             objProcess.WaitForExit()
@@ -366,11 +366,11 @@ Public Class VideoThumbnailCreator
                                     Dim newwidth As Integer = imgH / .height * .width
                                     Dim paddingincrement As Integer = (imgW - newwidth) / 2
                                     destinationRectangle = New Rectangle(imgX + vtc.borderwidth + CInt(paddingincrement), imgY + vtc.borderwidth, CInt(newwidth) - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
-                                    Using b As System.Drawing.Bitmap = New Bitmap(jpgName)
+                                    Using b As System.Drawing.Bitmap = getIMGFromStream(jpgName)
                                         g.DrawImage(b, destinationRectangle, sourceRectangle, GraphicsUnit.Pixel)
                                     End Using
                                 Else
-                                    Using b As System.Drawing.Bitmap = New Bitmap(jpgName)
+                                    Using b As System.Drawing.Bitmap = getIMGFromStream(jpgName)
                                         g.DrawImage(b, destinationRectangle, sourceRectangle, GraphicsUnit.Pixel)
                                     End Using
                                 End If
@@ -421,7 +421,7 @@ Public Class VideoThumbnailCreator
                             Dim myEncoderParameters As New EncoderParameters(1)
                             Dim myEncoderParameter As New EncoderParameter(Imaging.Encoder.Quality, 100)
                             myEncoderParameters.Param(0) = myEncoderParameter
-                            imgTS.Save(.thumbName, myImageCodecInfo, myEncoderParameters)
+                            saveJpegToFile(imgTS, .thumbName)
                         Else
                             bThumb = False
                         End If

@@ -232,7 +232,7 @@ Public Class VideoThumbnailTools
                                                 myImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
                                                 Using myEncoderParameters As New Imaging.EncoderParameters(1)
                                                     myEncoderParameters.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, 100L)
-                                                    stream.Save(thumbname, myImageCodecInfo, myEncoderParameters)
+                                                    saveJpegToFile(stream, thumbname)
                                                     If System.IO.File.Exists(thumbname) = True Then
                                                         img = thumbname
                                                     End If
@@ -380,7 +380,7 @@ Public Class VideoThumbnailTools
                                                 myImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
                                                 Using myEncoderParameters As New Imaging.EncoderParameters(1)
                                                     myEncoderParameters.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, 100L)
-                                                    stream.Save(_tn, myImageCodecInfo, myEncoderParameters)
+                                                    saveJpegToFile(stream, _tn)
                                                 End Using
                                             End If
                                             addNewThumbnail(_vFull, _mID, _tn, True, False)

@@ -350,7 +350,7 @@ Partial Public Class frmMain
                             targetParams.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, 100L)
                             Try
                                 Dim tmpFilename As String = createUniqueFilename(addSlash(LocalAppDataTempFolder), False) + ".jpg"
-                                image.Save(tmpFilename, targetInfo, targetParams)
+                                saveJpegToFile(image, tmpFilename)
                                 If File.Exists(tmpFilename) Then
                                     fn = tmpFilename
                                 End If

@@ -343,9 +343,9 @@ Partial Public Class frmMain
         domHTML = Replace(domHTML, "\", "\\")
         domHTML = Replace(Replace(domHTML, "'", "\'"), """", "\""")
         Dim execScript = "document.getElementById('playlistmenudiv').innerHTML = '" & domHTML & "';"
-        WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+        WebBrowser1.Document?.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
         If bShowingPlaylist Or bShowingVideoClips Then
-            WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+            WebBrowser3.Document?.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
         End If
     End Sub
     Private Sub PlaylistMenuSettings(ByVal sender As Object, ByVal e As EventArgs)

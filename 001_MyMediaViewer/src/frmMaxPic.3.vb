@@ -285,7 +285,7 @@ Partial Public Class frmMaxPic
 
                     If IsNothing(inImg) Then
                         If Not Path.GetExtension(imgfile).ToLower.Equals(".webp") Then
-                            bmp = New Bitmap(imgfile) 'normal way to get bitmap
+                            bmp = getIMGFromStream(imgfile) 'normal way to get bitmap
                         Else
                             bmp = getImageFromWebP(imgfile)
                         End If

@@ -541,7 +541,7 @@ Partial Public Class frmMaxPic
 
                 tmrRotateImg.Enabled = False
 
-                Dim bZoomedImage As Bitmap = RotatePictureBox.Utilities.RotateImage(New Bitmap(currentIMG), angRotate)
+                Dim bZoomedImage As Bitmap = RotatePictureBox.Utilities.RotateImage(getIMGFromStream(currentIMG), angRotate)
                 doSetZoomImage(bZoomedImage)
 
             Case Else
@@ -578,7 +578,7 @@ Partial Public Class frmMaxPic
 
                     myEncoderParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Quality, 100L)
 
-                    ZoomPictureBox1.Image.Save(rotatedImageFile, jgpEncoder, myEncoderParameters)
+                    saveJpegToFile(ZoomPictureBox1.Image, rotatedImageFile)
 
                 End Using
 

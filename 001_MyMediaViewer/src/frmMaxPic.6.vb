@@ -441,7 +441,7 @@ ShowFileDetailsToolStripMenuItem.Click
                         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                         g.DrawImage(ZoomPictureBox1.Image, New Rectangle(0, 0, cropRect.Width, cropRect.Height), cropRect, GraphicsUnit.Pixel)
-                        tIMG.Save(cropImageFile, jgpEncoder, myEncoderParameters)
+                        saveJpegToFile(tIMG, cropImageFile)
                     End Using
                 End Using
             End Using
@@ -587,7 +587,7 @@ ZoomFastToolStripMenuItem.Click
                     Dim jgpEncoder As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
                     Using myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
                         myEncoderParameters.Param(0) = New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, 100L)
-                        cIMG.Save(cropImageFile, jgpEncoder, myEncoderParameters)
+                        saveJpegToFile(cIMG, cropImageFile)
                     End Using
                 End Using
             End If

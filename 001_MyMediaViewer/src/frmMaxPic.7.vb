@@ -167,7 +167,7 @@ Partial Public Class frmMaxPic
                                 g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                                 g.DrawImage(theImage, New Rectangle(0, 0, cropArea.Width, cropArea.Height), cropArea, GraphicsUnit.Pixel)
-                                bmpImage.Save(captureImageFile, jgpEncoder, myEncoderParameters)
+                                saveJpegToFile(bmpImage, captureImageFile)
                             End Using
                         End Using
 

@@ -415,7 +415,7 @@ Public Class frmParseFilenameToTags
     Private Function parseFolderByLevel(ByVal folder As String) As String
         ' A trailing backslash would leave an empty last segment that counts as a level.
         If folder.EndsWith("\") Then folder = folder.Substring(0, folder.Length - 1)
-        Dim arr() As String = Split(folder, "\")
+        Dim arr() As String = folder.Split("\"c, "/"c)
         Dim val As String = ""
         Dim i As Integer = 0
         Dim level As Integer = 0

@@ -298,7 +298,7 @@ Partial Public Class frmSettings
                 ' Folder collections and favourites refer to a category as its name plus
                 ' EZFP_CATEGORY.
                 frmMain.doUpdateCurrentFolderCollection(oldCategory & EZFP_CATEGORY, newCategory & EZFP_CATEGORY)
-                frmMain.updateFavoriteFolders(1, oldCategory & EZFP_CATEGORY, newCategory & EZFP_CATEGORY, mediaTypes.movie)
+                frmMain.updateFavoriteFolders(1, oldCategory & EZFP_CATEGORY, newCategory & EZFP_CATEGORY, mediaTypes.movies)
                 delVideoCategoryFromCache(oldCategory)
 
                 Select Case cmd
@@ -450,7 +450,7 @@ Partial Public Class frmSettings
                                     frmMain.displayStatus("Updating: " & dbFullPath, False, -1, False)
 
                                     'Update Favorite Folders
-                                    frmMain.updateFavoriteFolders(1, oldFullPath, newFullPath, mediaTypes.movie)
+                                    frmMain.updateFavoriteFolders(1, oldFullPath, newFullPath, mediaTypes.movies)
 
                                     'Update Quickaccess folder thumbnail file
                                     frmMain.doUpdateQAImageFolders(oldFullPath, newFullPath)
@@ -533,7 +533,7 @@ Partial Public Class frmSettings
 
             If ID = -1 Then
                 'Update Favorite Folders
-                frmMain.updateFavoriteFolders(1, oldPath, newPath, mediaTypes.movie)
+                frmMain.updateFavoriteFolders(1, oldPath, newPath, mediaTypes.movies)
                 doRenameFolderThumbnails(mediaTypes.movie, oldPath, newPath)
 
                 ' Folder counts are keyed by the lower-case stripped path plus "_td".

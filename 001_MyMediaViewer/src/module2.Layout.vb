@@ -157,6 +157,11 @@ Partial Module module2
         Catch ex As Exception
         End Try
         g_webpageDisplaySettings(param) = ws
+        ' The display options (doCreateDisplayControls) read every page kind's entry straight from
+        ' g_webpageDisplaySettings, so all are loaded with the first.
+        For Each k As pageDisplaySettingsKey In [Enum].GetValues(GetType(pageDisplaySettingsKey))
+            doGetWebpageDisplaySettings(k)
+        Next
         Return ws
     End Function
 

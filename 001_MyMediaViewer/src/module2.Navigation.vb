@@ -606,8 +606,9 @@ Partial Module module2
 
     ''' <summary>
     ''' After video folders were added, moved or removed: reloads the folder lists, drops the
-    ''' cached category counts and (unless bypassContentRefresh) scans the new folders (the
-    ''' collection, the one path, or else every folder marked for refresh) for videos.
+    ''' cached category counts and (unless bypassContentRefresh, or while the setup wizard runs)
+    ''' scans the new folders (the collection, the one path, or else every folder marked for
+    ''' refresh) for videos.
     ''' </summary>
     Public Sub doVideoFoldersUpdated(ByVal bReloadVideos As Boolean, Optional ByVal bypassContentRefresh As Boolean = False, Optional ByVal addedPath As String = "", Optional ByVal newPaths As Microsoft.VisualBasic.Collection = Nothing, Optional ByVal pathsRefreshed As Boolean = False)
         Try
@@ -616,7 +617,11 @@ Partial Module module2
             For Each cat As String In g_videoCategoriesNeedRefresh.Keys.ToList
                 frmMain.doRefreshVideoCategoryContent(cat)
             Next
-            If Not bypassContentRefresh Then
+            If Not bypassContentRefresh AndAlso getFirstTimeUserParam(0) <> "3" Then
+                ' The setup wizard imports at its last step (nav 19, over the paths still marked
+                ' refreshonce); until then its page lists the folders added.
+                frmMain.doRaiseVideoCategoryPageEvent(False)
+            ElseIf Not bypassContentRefresh Then
                 Dim paths As Microsoft.VisualBasic.Collection = newPaths
                 If IsNothing(paths) AndAlso addedPath.Trim.Length > 0 Then
                     paths = New Microsoft.VisualBasic.Collection

@@ -311,7 +311,7 @@ Partial Module module2
             End Using
             Using bmp
                 If File.Exists(dst) Then File.Delete(dst)
-                bmp.Save(dst, ImageFormat.Jpeg)
+                bmp.Save(getNativePath(dst), ImageFormat.Jpeg)
             End Using
             Return True
         Catch ex As Exception
@@ -337,7 +337,7 @@ Partial Module module2
                 Dim startInfo As New ProcessStartInfo()
                 With startInfo
                     .FileName = EZFPThumbnailPreviewPath
-                    .Arguments = "-loglevel quiet -y -ss " & convertSecondsToDuration(props.starttime) & " -i """ & videoname & """ -f image2 -vframes 1 """ & fullFrame & """"
+                    .Arguments = "-loglevel quiet -y -ss " & convertSecondsToDuration(props.starttime) & " -i """ & getNativePath(videoname) & """ -f image2 -vframes 1 """ & getNativePath(fullFrame) & """"
                     .WindowStyle = ProcessWindowStyle.Hidden
                     .CreateNoWindow = True
                     .UseShellExecute = False

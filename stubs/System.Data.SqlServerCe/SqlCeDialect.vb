@@ -285,7 +285,11 @@ Friend NotInheritable Class SqlCeDialect
                         t.Text = "last_insert_rowid()"
                     End If
                 Case TokKind.Op
-                    If t.Text = "+" AndAlso isConcat(toks, i, isStringParam) Then t.Text = "||"
+                    If t.Text = "+" AndAlso isConcat(toks, i, isStringParam) Then
+                        t.Text = "||"
+                    ElseIf t.Text = "+" Then
+                        i = columnPlus(toks, i)
+                    End If
                 Case TokKind.Word
                     Dim p As Integer = prevSig(toks, i)
                     Dim atStart As Boolean = (p < 0 OrElse toks(p).Kind = TokKind.Semi)
@@ -444,6 +448,42 @@ Friend NotInheritable Class SqlCeDialect
             If toks(j).Kind = TokKind.Param AndAlso isStringParam IsNot Nothing AndAlso isStringParam(toks(j).Text) Then Return True
         Next
         Return False
+    End Function
+
+    ''' <summary>
+    ''' "a + b" of two columns (fullpath + filename): SQL CE joins them when they hold text and adds
+    ''' them otherwise; SQLite only adds, so typeof chooses at run time. Returns where the expression is.
+    ''' </summary>
+    Private Shared Function columnPlus(ByVal toks As List(Of Tok), ByVal i As Integer) As Integer
+        Dim le As Integer = prevSig(toks, i)
+        Dim rs As Integer = nextSig(toks, i)
+        If le < 0 OrElse rs < 0 OrElse Not isName(toks(le)) OrElse Not isName(toks(rs)) Then Return i
+        Dim ls As Integer = le
+        Dim d As Integer = prevSig(toks, le)
+        If d >= 0 AndAlso toks(d).Kind = TokKind.Dot AndAlso prevSig(toks, d) >= 0 AndAlso isName(toks(prevSig(toks, d))) Then ls = prevSig(toks, d)
+        Dim re As Integer = rs
+        d = nextSig(toks, rs)
+        If d >= 0 AndAlso toks(d).Kind = TokKind.Dot AndAlso nextSig(toks, d) >= 0 AndAlso isName(toks(nextSig(toks, d))) Then re = nextSig(toks, d)
+        ' a function call, or a sum that goes on to the left, is left as it is
+        d = nextSig(toks, re)
+        If d >= 0 AndAlso toks(d).Kind = TokKind.LParen Then Return i
+        d = prevSig(toks, ls)
+        If d >= 0 AndAlso toks(d).Kind = TokKind.Op Then Return i
+        Dim a As New StringBuilder
+        Dim b As New StringBuilder
+        For j As Integer = ls To le
+            a.Append(toks(j).Text)
+        Next
+        For j As Integer = rs To re
+            b.Append(toks(j).Text)
+        Next
+        toks.RemoveRange(ls, re - ls + 1)
+        toks.Insert(ls, New Tok(TokKind.Space, "(CASE WHEN typeof(" & a.ToString & ") = 'text' THEN " & a.ToString & " || " & b.ToString & " ELSE " & a.ToString & " + " & b.ToString & " END)"))
+        Return ls
+    End Function
+
+    Private Shared Function isName(ByVal t As Tok) As Boolean
+        Return t.Kind = TokKind.Ident OrElse (t.Kind = TokKind.Word AndAlso Not isClauseWord(t.Text) AndAlso Not t.IsWord("SELECT"))
     End Function
 
     ''' <summary>
