@@ -59,7 +59,7 @@ Public Class BrowseTests
         p.Run(a)
         Dim t As Timer = CType(GetType(frmMain).GetProperty("tmrNavMovies", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M), Timer)
         Dim until As Date = Now.AddSeconds(90)
-        While p.Run(Function() t.Enabled OrElse Environment.StackTrace.Contains("tmrNavMovies_Tick")) AndAlso Now < until
+        While p.Run(Function() t.Enabled OrElse New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "tmrNavMovies_Tick")) AndAlso Now < until
             Threading.Thread.Sleep(100)
         End While
     End Sub

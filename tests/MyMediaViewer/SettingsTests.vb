@@ -114,6 +114,8 @@ Public Class SettingsTests
                                               uiErrors.Clear()
                                               Try
                                                   Dim f As Form = CType(pr.GetValue(inst), Form)
+                                                  'a window another test left open has opened already
+                                                  If f.Visible Then Return ""
                                                   If TypeOf f Is frmSnapWindow Then
                                                       'the snap overlay is shown for a window (doSnapWindow) and closed by doUnSnapWindow
                                                       CType(f, frmSnapWindow).doSnapWindow(2, ProgramFixture.Main)
