@@ -166,4 +166,13 @@ Public Class DatabaseTests
                   End Sub)
         End Try
     End Sub
+
+    'The sizes the database list (and the thumbnail sheet) show: a size stays in the lower unit up to and
+    'including the next power of 1024, with fewer decimals as the number grows
+    <Fact>
+    Public Sub SizesAreShownInTheUnitBelowTheNextPower()
+        Assert.Equal("1,024 bytes", convertNumbertoData(1024))
+        Assert.Equal("1.50 KB", convertNumbertoData(1536))
+        Assert.Equal("15.0 MB", convertNumbertoData(15 * 1024 * 1024))
+    End Sub
 End Class
