@@ -86,6 +86,12 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            'A page the program waits for keeps its thread in a DoEvents loop (up to 4 s a page under Mono), which
+            'would take the quit message: the program ends from its own message loop
+            Dim until As Date = Now.AddSeconds(60)
+            While Now < until AndAlso CBool(Main.Invoke(Function() New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "DoEvents")))
+                Thread.Sleep(250)
+            End While
             'As the program's own exit: forms that refuse to close unless the program is ending close
             Main.Invoke(New Action(Sub()
                                        g_ApplicationExit = 99
@@ -97,6 +103,7 @@ Public Class ProgramFixture
                                        Next
                                        Application.ExitThread()
                                    End Sub))
+            uiThread.Join(TimeSpan.FromSeconds(30))
         Catch
         End Try
     End Sub

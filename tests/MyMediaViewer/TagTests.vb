@@ -1,0 +1,204 @@
+Imports System.Windows.Forms
+Imports MyMediaViewer
+Imports MyMediaViewer.module2
+
+'Jobs 21-24: tagging selected media, managing tags and tag categories, parsing file and folder names
+'into tags, importing tags from .nfo files and file metadata
+<Collection("Program")>
+Public Class TagTests
+    Implements IDisposable
+
+    Private ReadOnly p As ProgramFixture
+    Private ReadOnly savedMediaType As Integer
+    Public Sub New(p As ProgramFixture)
+        Me.p = p
+        savedMediaType = p.Run(Function() mediaType)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SearchTests.EndTest(p, savedMediaType)
+    End Sub
+
+    Private Shared ReadOnly Property M As frmMain
+        Get
+            Return ProgramFixture.Main
+        End Get
+    End Property
+
+    'The tags of a video of the library, as its keyword row holds them
+    Private Function tagsOf(folder As String, name As String) As List(Of String)
+        Return p.Run(Function()
+                         Dim k As New Dictionary(Of String, String)
+                         loadAssignedKeywords(folder & name, k, Nothing, Nothing, mediaTypes.movie, False, True)
+                         Return k.Values.OrderBy(Function(s) s).ToList
+                     End Function)
+    End Function
+
+    'The tag menu of the video page's context menu, opened; the item of that caption
+    Private Function tagMenuItem(caption As String) As ToolStripItem
+        Return p.Run(Function()
+                         M.g_TagMenuStrip.doBuildTagMenuItems(M.AddTagsToolStripMenuItem, 0)
+                         M.g_TagMenuStrip.AddTags_Opening(M.AddTagsToolStripMenuItem, EventArgs.Empty)
+                         Return M.g_TagMenuStrip.tagCustomizableContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text.Trim = caption)
+                     End Function)
+    End Function
+
+    'The tag menu item clicked, the prompt it shows answered with text
+    Private Sub clickWithPrompt(item As String, text As String)
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                        b.txtInput.Text = text
+                                                        b.DialogResult = DialogResult.OK
+                                                    End Sub, Sub() tagMenuItem(item).PerformClick())
+    End Sub
+
+    'Job 21: "Add tags ▸ New..." tags every selected video (several tags split at ";"), the tags become
+    'recent tags; "Remove tag..." takes one off again
+    <Fact>
+    Public Sub TagMenuAddsTagsToSelectedVideosAndRemovesThem()
+        Dim w As String = SearchTests.Word("lynx")
+        Dim d As String = SearchTests.ImportVideos(p, "tagmenu", w & "_1.mp4", w & "_2.mp4", w & "_3.mp4")
+        SearchTests.ShowAndSelect(p, d, w & "_1.mp4", w & "_2.mp4")
+        clickWithPrompt("New...", w & "a; " & w & "b")
+        Assert.Equal({w & "a", w & "b"}, tagsOf(d, w & "_1.mp4"))
+        Assert.Equal({w & "a", w & "b"}, tagsOf(d, w & "_2.mp4"))
+        Assert.Empty(tagsOf(d, w & "_3.mp4"))
+        Assert.Equal(1, p.Run(Function() getRecordCountBySQL("searchcriteria", "movie = 'SEARCHTAGINFO' AND category = '" & EZFP_RECENT_TAGS & "' AND value1 = '" & w & "b'")))
+        clickWithPrompt("Remove tag...", w & "a")
+        Assert.Equal({w & "b"}, tagsOf(d, w & "_1.mp4"))
+        Assert.Equal({w & "b"}, tagsOf(d, w & "_2.mp4"))
+    End Sub
+
+    'Job 22: a tag renamed on its tag category page is renamed on the videos that carry it
+    <Fact>
+    Public Sub RenamedTagIsRenamedOnItsVideos()
+        Dim w As String = SearchTests.Word("crane")
+        Dim d As String = SearchTests.ImportVideos(p, "rename", w & ".mp4")
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        SearchTests.TagSelected(p, w & "old; other" & w)
+        p.Run(Sub()
+                  mediaType = 0
+                  M.doRenameTagValueByCategory(EZFP_UNCATEGORIZED_TAGS, w & "old", w & "new", True)
+              End Sub)
+        Assert.Equal({w & "new", "other" & w}, tagsOf(d, w & ".mp4"))
+    End Sub
+
+    'Job 22: a tag deleted from its tag category page, with "remove from all media" ticked, is taken off
+    'the videos that carry it
+    <Fact>
+    Public Sub TagDeletedFromItsPageLeavesTheVideos()
+        Dim w As String = SearchTests.Word("tern")
+        Dim d As String = SearchTests.ImportVideos(p, "tagdelete", w & ".mp4")
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        SearchTests.TagSelected(p, w & "gone; " & w & "kept")
+        Dim uncat As Integer = p.Run(Function() getTagCategoryIdxByName(EZFP_UNCATEGORIZED_TAGS))
+        p.Run(Sub() M.doShowTagCategory(uncat, 0))
+        Assert.True(SearchTests.WaitFor(Function() File.ReadAllText(Path.Combine(p.Folder, "temp", "videolibrary.htm")).Contains(w & "gone")))
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                        b.doToggleWebCheckBox(True)
+                                                        b.DialogResult = DialogResult.Yes
+                                                    End Sub, Sub()
+                                                                 Dim tile As Integer = Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = w & "gone")
+                                                                 M.doSelectVideoTagCategory(uncat, tile, False, True)
+                                                                 M.DeleteTagToolStripMenuItem.PerformClick()
+                                                             End Sub)
+        Assert.Equal({w & "kept"}, tagsOf(d, w & ".mp4"))
+    End Sub
+
+    'Job 23: "Parse filename..." lists the selected videos with the tags their file name (split at the
+    'replaced characters) and their folder name give; the tags are added to the videos
+    <Fact>
+    Public Sub ParseFilenameAddsNameAndFolderAsTags()
+        Dim w As String = SearchTests.Word("kite")
+        Dim d As String = SearchTests.ImportVideos(p, w & "Trip", w & "_sun-beach.mp4")
+        Dim folderTag As String = Path.GetFileName(removeSlash(d))
+        SearchTests.ShowAndSelect(p, d, w & "_sun-beach.mp4")
+        'the dialog keeps its options in the settings: put back afterwards
+        Dim params() As String = {"parsefilenameuseexisting", "filetagseparator", "filereplacechars", "fileexclusionchars"}
+        Dim saved() As String = p.Run(Function() params.Select(Function(n) getConfigValueByParam(n)).ToArray)
+        Try
+            SearchTests.Answer(Of frmParseFilenameToTags)(p, Sub(f)
+                                                                 f.chkUseExistingTags.Checked = False
+                                                                 f.cmboTagSeparator.Text = "none"
+                                                                 f.txtFilenameReplaceChars.Text = "_ -"
+                                                                 f.chkApplyExcFilename.Checked = True
+                                                                 f.chkApplyExcPath.Checked = False
+                                                                 f.chkParseFilename.Checked = True
+                                                                 f.cmboParseFolderLevel.Text = "1"
+                                                                 f.chkParseFolder.Checked = True
+                                                                 'Windows closes the dialog of a button's DialogResult after its Click
+                                                                 'handler, Mono's Form.DialogResult closes it (and empties its list)
+                                                                 'before: here the handler alone sets the result, as it does anyway
+                                                                 f.cbParseFilename.DialogResult = DialogResult.None
+                                                                 Try
+                                                                     SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() f.cbParseFilename.PerformClick())
+                                                                 Finally
+                                                                     f.cbParseFilename.DialogResult = DialogResult.OK
+                                                                 End Try
+                                                             End Sub, Sub() tagMenuItem("Parse filename...").PerformClick())
+        Finally
+            p.Run(Sub()
+                      For i As Integer = 0 To params.Length - 1
+                          setConfigValueByParam(params(i), saved(i))
+                      Next
+                  End Sub)
+        End Try
+        Assert.Equal({"beach", folderTag, w, "sun"}.OrderBy(Function(s) s), tagsOf(d, w & "_sun-beach.mp4"))
+    End Sub
+
+    'Job 24: "Import NFO data" takes the genres, tags and actors of the .nfo file beside each selected
+    'video as its tags
+    <Fact>
+    Public Sub ImportNfoTagsTheVideosFromTheirNfoFiles()
+        Dim w As String = SearchTests.Word("puffin")
+        Dim d As String = SearchTests.ImportVideos(p, "nfo", w & ".mp4")
+        File.WriteAllText(Path.Combine(d, w & ".nfo"), "<movie><title>" & w & " title</title><genre>Drama" & w & "</genre><tag>Coast" & w & "</tag><actor><name>Ann " & w & "</name><role>x</role></actor></movie>")
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
+        Assert.Equal({"Ann " & w, "Coast" & w, "Drama" & w}, tagsOf(d, w & ".mp4"))
+    End Sub
+    'Job 24: "Import metadata" takes the title in each selected video file's metadata as a tag
+    <Fact>
+    Public Sub ImportMetadataTagsTheVideosWithTheirTitle()
+        Dim w As String = SearchTests.Word("gull")
+        Dim d As String = SearchTests.ImportVideos(p, "metadata", w & ".mp4")
+        Dim psi As New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=duration=1:size=160x120:rate=10 -pix_fmt yuv420p -metadata title=""" & w & " harbor"" """ & Path.Combine(removeSlash(d), w & ".mp4") & """") With {.UseShellExecute = False}
+        Using pr As Process = Process.Start(psi)
+            pr.WaitForExit()
+        End Using
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        'the question, then "Import complete!"
+        Dim answers As Integer = 0
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                        answers += 1
+                                                        b.DialogResult = If(answers = 1, DialogResult.Yes, DialogResult.OK)
+                                                    End Sub, Sub() tagMenuItem("Import metadata").PerformClick())
+        Assert.Equal({Char.ToUpper(w(0)) & w.Substring(1) & " Harbor"}, tagsOf(d, w & ".mp4"))
+    End Sub
+    'Tags typed in different case are one tag; "Copy tags" takes the tags of a video and "Paste tags"
+    'adds them to the videos selected then
+    <Fact>
+    Public Sub CopiedTagsArePastedOntoOtherVideos()
+        Dim w As String = SearchTests.Word("hare")
+        Dim d As String = SearchTests.ImportVideos(p, "copytags", w & "_src.mp4", w & "_dst.mp4")
+        SearchTests.ShowAndSelect(p, d, w & "_src.mp4")
+        SearchTests.TagSelected(p, "Fox" & w & "; fox" & w & "; den" & w)
+        Assert.Equal({"den" & w, "Fox" & w}, tagsOf(d, w & "_src.mp4"))
+        p.Run(Sub() tagMenuItem("Copy tags").PerformClick())
+        SearchTests.ShowAndSelect(p, d, w & "_dst.mp4")
+        p.Run(Sub() tagMenuItem("Paste tags").PerformClick())
+        Assert.Equal({"den" & w, "Fox" & w}, tagsOf(d, w & "_dst.mp4"))
+    End Sub
+
+    '"Clear tags" asks first; "No" keeps the tags, "Yes" takes all of them off
+    <Fact>
+    Public Sub ClearTagsOnlyAfterYes()
+        Dim w As String = SearchTests.Word("newt")
+        Dim d As String = SearchTests.ImportVideos(p, "cleartags", w & ".mp4")
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        SearchTests.TagSelected(p, w & "a; " & w & "b")
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.No, Sub() tagMenuItem("Clear tags").PerformClick())
+        Assert.Equal(2, tagsOf(d, w & ".mp4").Count)
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.Yes, Sub() tagMenuItem("Clear tags").PerformClick())
+        Assert.Empty(tagsOf(d, w & ".mp4"))
+    End Sub
+End Class
