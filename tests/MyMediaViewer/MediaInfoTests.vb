@@ -13,6 +13,8 @@ Public Class MediaInfoTests
         Me.p = p
         Me.web = web
         web.PointProgramAtMe(p)
+        'The info dialog of a video is opened from the video library
+        p.Run(Sub() mediaType = mediaTypes.movies)
     End Sub
 
     Private ReadOnly Property M As frmMain
