@@ -117,7 +117,7 @@ Partial Public Class frmClipCreator
                                 .StartInfo.FileName = EZFPThumbnailPreviewPath
                                 ' Line breaks are removed so a command line edited over several
                                 ' lines is passed as one argument string.
-                                .StartInfo.Arguments = txtFFMPEGCommandLine.Text.Trim.Replace(vbCrLf, "")
+                                .StartInfo.Arguments = txtFFMPEGCommandLine.Text.Trim.Replace(vbCrLf, "").Replace("\", IO.Path.DirectorySeparatorChar)
                         End Select
 
                     End With

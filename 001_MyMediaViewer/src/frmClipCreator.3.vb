@@ -351,7 +351,7 @@ Partial Public Class frmClipCreator
 
             'give windows a moment to catchup
             'for some reason if I don't pause windows a little to catch up its file processing here. I get a file in use error.
-            SleepWithDoEvents(2, False)
+            SleepWithDoEvents(2, True)
 
             Select Case processClipType
                 Case 2, 5

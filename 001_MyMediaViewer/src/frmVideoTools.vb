@@ -542,7 +542,7 @@ Public Class frmVideoTools
                 AddHandler .ErrorDataReceived, AddressOf toolProcess_DataReceived
                 AddHandler .Exited, AddressOf toolProcess_Exited
                 .StartInfo.FileName = EZFPThumbnailPreviewPath
-                .StartInfo.Arguments = j.args
+                .StartInfo.Arguments = j.args.Replace("\", Path.DirectorySeparatorChar)
                 .StartInfo.ErrorDialog = False
                 .StartInfo.UseShellExecute = False
                 ' Standard input lets Stop ask the converter to finish ("q").

@@ -433,7 +433,6 @@ Partial Module module2
         Select Case typ
             Case 2
                 wtitle = "Create video from clip"
-                btnText = "Add to queue"
             Case 3
                 wtitle = "Extract audio to MP3"
                 btnText = "Extract audio"

@@ -1,0 +1,438 @@
+Imports System.Windows.Forms
+Imports MyMediaViewer
+Imports MyMediaViewer.module2
+Imports WMPLib
+
+'Jobs 30-35: playing video (the built-in player over the Windows Media Player stand-in, "Play with…"
+'custom players, bookmarks / clips, playlists, the clip creator and the video tools)
+<Collection("Program")>
+Public Class PlayerTests
+    Implements IDisposable
+    Private ReadOnly p As ProgramFixture
+    Public Sub New(p As ProgramFixture)
+        Me.p = p
+    End Sub
+
+    'The player closed (as its close box closes it) and no dialog left open
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim left As String = LibraryTests.CloseDialogs(p)
+        p.Run(Sub() If Application.OpenForms.OfType(Of frmEmbeddedWMP).Any Then Player.Close())
+        Assert.True(left = "", "dialogs left open: " & left)
+    End Sub
+
+    Private ReadOnly Property M As frmMain
+        Get
+            Return ProgramFixture.Main
+        End Get
+    End Property
+
+    'The program's default form instances (use them on the program's thread)
+    Private Shared ReadOnly Property Forms As MyMediaViewer.My.MyProject.MyForms
+        Get
+            Return MyMediaViewer.My.MyProject.Forms
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Player As frmEmbeddedWMP
+        Get
+            Return Forms.frmEmbeddedWMP
+        End Get
+    End Property
+
+    'A video of secs seconds with sound, made by ffmpeg
+    Private Shared Sub makeVideo(ByVal file As String, ByVal secs As Integer)
+        Dim psi As New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=duration=" & secs & ":size=160x120:rate=10 -f lavfi -i sine=duration=" & secs & " -shortest -pix_fmt yuv420p """ & file & """") With {.UseShellExecute = False}
+        Using pr As Process = Process.Start(psi)
+            pr.WaitForExit()
+        End Using
+        Assert.True(IO.File.Exists(file))
+    End Sub
+
+    'A new library folder with these videos (each secs long), added and imported as the settings' folder
+    'list imports it, then shown alone on the video page
+    Private Function importVideos(ByVal name As String, ByVal secs As Integer, ParamArray files() As String) As String
+        Dim d As String = p.NewFolder(name)
+        For Each f As String In files
+            makeVideo(Path.Combine(d, f), secs)
+        Next
+        LibraryTests.Answering(p, Sub()
+                                      Dim col As New Microsoft.VisualBasic.Collection
+                                      If Forms.frmSettings.doAddMoviePath(d, "", False, False, True) Then col.Add(d, d)
+                                      doVideoFoldersUpdated(True, False, "", col, False)
+                                  End Sub)
+        'On a new library the folder waits for the setup wizard's last step, the import (nav 19)
+        If p.Run(Function() getFirstTimeUserParam(0)) <> "3" Then navigate(Sub() M.doMovieNavigate(19))
+        Assert.Equal(files.Length, CInt(scalar("SELECT COUNT(*) FROM movies WHERE fullpath = '" & addSlash(d) & "'")))
+        navigate(Sub() M.doShowVideoByPath(-1, 0, d))
+        Return d
+    End Function
+
+    Private Function videoID(ByVal d As String, ByVal f As String) As Integer
+        Return CInt(scalar("SELECT ID FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = '" & f & "'"))
+    End Function
+
+    'A click on the video's thumbnail on the page (window.external.doClickMovieThumbnail)
+    Private Sub clickThumbnail(ByVal id As Integer)
+        p.Run(Sub() M.doClickMovieThumbnail(1, M.videogrid_getIndexById(id, True)))
+    End Sub
+
+    'First value of the query, run on the program's database
+    Private Function scalar(ByVal sql As String) As Object
+        Return p.Run(Function()
+                         Using c As New System.Data.SqlServerCe.SqlCeConnection(getDBConnectionString())
+                             c.Open()
+                             Using cmd As New System.Data.SqlServerCe.SqlCeCommand(sql, c)
+                                 Return cmd.ExecuteScalar()
+                             End Using
+                         End Using
+                     End Function)
+    End Function
+
+    'Waits (up to a minute) until the program's work has made cond true
+    Private Shared Function waitFor(ByVal cond As Func(Of Boolean)) As Boolean
+        For i As Integer = 1 To 240
+            If cond() Then Return True
+            Threading.Thread.Sleep(250)
+        Next
+        Return cond()
+    End Function
+
+    'Runs what the page calls as the pages it shows load; a command it queues for the navigation timer
+    '(doMovieNavigate) runs on the program's thread before this returns
+    Private Sub navigate(ByVal a As Action)
+        Dim tm As Timer = p.Run(Function() pagesLoad())
+        Try
+            p.Run(a)
+            Dim t As Timer = CType(GetType(frmMain).GetProperty("tmrNavMovies", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M), Timer)
+            Dim until As Date = Now.AddSeconds(60)
+            While p.Run(Function() t.Enabled OrElse New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "tmrNavMovies_Tick")) AndAlso Now < until
+                Threading.Thread.Sleep(100)
+            End While
+        Finally
+            p.Run(Sub() tm.Dispose())
+        End Try
+    End Sub
+
+    'Mono's browser has no engine and raises no DocumentCompleted: a timer of the program's thread (it
+    'ticks in the program's loops that wait for a page) ends the wait for the page (bWebWait) as the
+    'browsers' DocumentCompleted handlers do. Dispose it when the step is over.
+    Private Shared Function pagesLoad() As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub() bWebWait = False
+        tm.Start()
+        Return tm
+    End Function
+
+    Private Function playState() As WMPPlayState
+        Return p.Run(Function() Player.mvplayer.playState)
+    End Function
+
+    Private Function position() As Double
+        Return p.Run(Function() Player.mvplayer.Ctlcontrols.currentPosition)
+    End Function
+
+    'Job 30: a click on a video of the library opens the built-in player with the video's name; the
+    'stand-in plays the file and the library counts the play
+    <Fact>
+    Public Sub PlayingAVideoOpensThePlayerWithItsName()
+        Dim d As String = importVideos("play", 30, "first light.mp4")
+        Dim id As Integer = videoID(d, "first light.mp4")
+        clickThumbnail(id)
+        Assert.True(p.Run(Function() Player.Visible))
+        Assert.Equal("first light", p.Run(Function() Player.Text))
+        Assert.Equal(addSlash(d) & "first light.mp4", p.Run(Function() Player.mvplayer.URL))
+        Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+        Assert.Equal(id, p.Run(Function() EZFPGlobalMovieID))
+        Assert.Equal(1, CInt(scalar("SELECT plays FROM movies WHERE ID = " & id)))
+        Assert.False(IsDBNull(scalar("SELECT lastviewdate FROM movies WHERE ID = " & id)))
+    End Sub
+
+    'Issue 16: the player's buttons act on the stand-in: play/pause, seek, volume, mute, full screen
+    'and repeat at the end of the video
+    <Fact>
+    Public Sub PlayerControlsActOnTheStandIn()
+        Dim d As String = importVideos("controls", 30, "dials.mp4")
+        clickThumbnail(videoID(d, "dials.mp4"))
+        Dim repeat As Boolean = p.Run(Function() Player.chkRepeat.Checked)
+        Try
+            p.Run(Sub() Player.tbPlayPause.PerformClick())
+            Assert.Equal(WMPPlayState.wmppsPaused, playState())
+            Dim pos As Double = position()
+            p.Run(Sub() Player.tbJumpForward.PerformClick())
+            Dim jump As Integer = p.Run(Function() CInt(Forms.frmSettings.nhkForwardSmall.Value))
+            Assert.InRange(position(), pos + jump - 1, pos + jump + 1)
+            p.Run(Sub() Player.tbPlayPause.PerformClick())
+            Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+
+            Dim vol As Integer = p.Run(Function() Player.mvplayer.settings.volume)
+            p.Run(Sub() Player.tbVolumeDown.PerformClick())
+            Assert.Equal(vol - 5, p.Run(Function() Player.mvplayer.settings.volume))
+            p.Run(Sub() Player.tbMute.PerformClick())
+            Assert.True(p.Run(Function() Player.mvplayer.settings.mute))
+            p.Run(Sub() Player.tbMute.PerformClick())
+            Assert.False(p.Run(Function() Player.mvplayer.settings.mute))
+
+            'a double click on the video makes it full screen (the working area of the screen), another
+            'gives the window its place back (a player that opened full screen goes to its window first)
+            If p.Run(Function() Player.isEZFPPlayerMaximized()) Then
+                p.Run(Sub() doubleClickVideo())
+                Assert.False(p.Run(Function() Player.isEZFPPlayerMaximized()))
+            End If
+            Dim window As Drawing.Rectangle = p.Run(Function() Player.Bounds)
+            p.Run(Sub() doubleClickVideo())
+            Assert.True(p.Run(Function() Player.isEZFPPlayerMaximized()))
+            Assert.Equal(p.Run(Function() Screen.FromControl(Player).WorkingArea), p.Run(Function() Player.Bounds))
+            p.Run(Sub() doubleClickVideo())
+            Assert.False(p.Run(Function() Player.isEZFPPlayerMaximized()))
+            Assert.Equal(window, p.Run(Function() Player.Bounds))
+
+            'with repeat on, the end of the video starts it again
+            p.Run(Sub()
+                      Player.chkRepeat.Checked = True
+                      Player.doSetNewPlayerPosition(29, False)
+                  End Sub)
+            Assert.True(waitFor(Function() position() < 5 AndAlso playState() = WMPPlayState.wmppsPlaying))
+        Finally
+            p.Run(Sub() Player.chkRepeat.Checked = repeat)
+        End Try
+    End Sub
+
+    'Rows selected on the page: the page reports each selected row, then the whole selection
+    Private Sub selectVideos(ParamArray ids() As Integer)
+        p.Run(Sub()
+                  Dim idxs As New List(Of String)
+                  For Each id As Integer In ids
+                      Dim idx As Integer = M.videogrid_getIndexById(id, True)
+                      M.videogrid_doGridItemSelectionEvent(idx)
+                      idxs.Add(CStr(idx))
+                  Next
+                  M.videogrid_doGridItemSelectionEventComplete(String.Join(",", idxs))
+              End Sub)
+    End Sub
+
+    'A custom player: a script that writes the arguments it was started with to args.txt beside it
+    Private Function makePlayerScript(ByVal name As String) As String
+        Dim exe As String = Path.Combine(p.NewFolder("player"), name)
+        File.WriteAllText(exe, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > ""$(dirname ""$0"")/args.txt""" & vbLf)
+        Using pr As Process = Process.Start(New ProcessStartInfo("chmod", "+x """ & exe & """") With {.UseShellExecute = False})
+            pr.WaitForExit()
+        End Using
+        Return exe
+    End Function
+
+    Private Shared Function playerArgs(ByVal exe As String) As String
+        Dim f As String = Path.Combine(Path.GetDirectoryName(exe), "args.txt")
+        If Not waitFor(Function() File.Exists(f) AndAlso File.ReadAllText(f).Length > 0) Then Return ""
+        Return File.ReadAllText(f).TrimEnd(ControlChars.Lf)
+    End Function
+
+    'Job 31: "Play with" in the video's context menu lists the custom player added in the settings;
+    'choosing it starts the player with the video
+    <Fact>
+    Public Sub PlayWithStartsTheCustomPlayerWithTheVideo()
+        Dim d As String = importVideos("playwith", 2, "harbour.mp4")
+        Dim exe As String = makePlayerScript("tinyplayer")
+        p.Run(Sub() Forms.frmSettings.doAddNewCustomPlayerToDB(exe))
+        Assert.Equal(1, CInt(scalar("SELECT COUNT(*) FROM customplayersettings WHERE exename = '" & exe & "' AND active = 0")))
+        selectVideos(videoID(d, "harbour.mp4"))
+        'with "Always make custom player the default" on, the choice also becomes the player of every play
+        Dim builtIn As Boolean = p.Run(Function() Forms.frmSettings.rbMoviePlayerWMP.Checked)
+        Try
+            p.Run(Sub()
+                      M.PopupMenu1.Show(M, New Drawing.Point(10, 10))
+                      M.PlayVideoWithToolStripMenuItem.ShowDropDown()
+                      Dim item As ToolStripItem = M.PlayVideoWithToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.ToolTipText = exe)
+                      Assert.Equal("tinyplayer", item.Text)
+                      M.PopupMenu1.Close()
+                      item.PerformClick()
+                  End Sub)
+            Assert.Equal(addSlash(d) & "harbour.mp4", playerArgs(exe))
+        Finally
+            p.Run(Sub() If builtIn Then Forms.frmSettings.rbMoviePlayerWMP.Checked = True)
+        End Try
+    End Sub
+
+    'Job 32: in the player, the start and end marks and "create clip" make a bookmark of the video with
+    'its thumbnail; the video's clips page lists it and a click on it plays the video from its start to
+    'its end
+    <Fact>
+    Public Sub ClipMadeInThePlayerIsListedAndPlaysItsPart()
+        Dim d As String = importVideos("clips", 30, "lecture.mp4")
+        Dim id As Integer = videoID(d, "lecture.mp4")
+        clickThumbnail(id)
+        navigate(Sub()
+                     Player.doPauseIfPlaying(True)
+                     Player.doSetNewPlayerPosition(3, False)
+                     Player.chkStartTime.Checked = True
+                     Player.doSetNewPlayerPosition(8, False)
+                     Player.chkEndTime.Checked = True
+                     Player.cbCreateVideoClip.PerformClick()
+                 End Sub)
+        Dim clipid As Integer = CInt(scalar("SELECT ID FROM videoclips WHERE videoid = " & id))
+        Assert.Equal("3 8", CStr(scalar("SELECT starttime || ' ' || endtime FROM videoclips WHERE ID = " & clipid)))
+        Assert.True(File.Exists(p.Run(Function() ezfpVideoClipFolder) & clipid & ".jpg"))
+        Assert.False(p.Run(Function() Player.chkStartTime.Checked))
+
+        navigate(Sub() M.showVideoClipsPage(addSlash(d) & "lecture.mp4", False, False, -1, False))
+        Assert.Contains("data-id='" & clipid & "'", File.ReadAllText(Path.Combine(p.Folder, "temp", "vidclips.htm")).Replace("""", "'"))
+        navigate(Sub()
+                     Player.doSetNewPlayerPosition(20, False)
+                     M.setcurrentClip(clipid, 0)
+                     M.playVideoChapter(id, clipid, 0)
+                 End Sub)
+        Assert.InRange(position(), 3, 5)
+        Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+        Assert.Equal(8, p.Run(Function() playerStopTime))
+    End Sub
+
+    'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
+    '"Add to playlist > New..."; the playlist page lists them, a click on its first video plays it and
+    'the player's playlist rotation goes on to the next one
+    <Fact>
+    Public Sub PlaylistOfSelectedVideosIsShownAndRotated()
+        Dim d As String = importVideos("playlist", 60, "one.mp4", "two.mp4")
+        Dim one As Integer = videoID(d, "one.mp4")
+        Dim two As Integer = videoID(d, "two.mp4")
+        Dim name As String = "Evening " & Path.GetFileName(d)
+        selectVideos(one, two)
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                       b.txtInput.Text = name
+                                                       b.DialogResult = DialogResult.OK
+                                                   End Sub,
+                                                 Sub()
+                                                     M.PopupMenu1.Show(M, New Drawing.Point(10, 10))
+                                                     M.AddToPlaylistToolStripMenuItem1.ShowDropDown()
+                                                     Dim item As ToolStripItem = M.AddToPlaylistToolStripMenuItem1.DropDownItems(0)
+                                                     Assert.Equal("New...", item.Text)
+                                                     M.PopupMenu1.Close()
+                                                     item.PerformClick()
+                                                 End Sub)
+        Assert.Equal(2, CInt(scalar("SELECT COUNT(*) FROM videoplaylists WHERE description = '" & name & "' AND bookmarkid = 0")))
+
+        'the playlist chosen in the header's playlist menu
+        navigate(Sub() M.doUserSelectPlaylist(-1, name))
+        'the page's items, which the page adds to itself, are the playlist's videos in their order
+        Assert.Equal({one, two}, p.Run(Function() g_ezfpVideoObject.Values.Select(Function(v) v.videoid).ToArray))
+        Dim first As Integer = p.Run(Function() g_ezfpVideoObject.First(Function(v) v.Value.videoid = one).Key)
+
+        Dim interval As Decimal = p.Run(Function() Player.nRotatePlaylist.Value)
+        Dim rotate As Boolean = p.Run(Function() Player.chkRotatePlaylist.Checked)
+        Try
+            navigate(Sub()
+                         M.setcurrentClip(first, 0)
+                         M.playVideoChapter(one, -1, 1)
+                     End Sub)
+            Assert.Equal(one, p.Run(Function() EZFPGlobalMovieID))
+            Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+            'rotation every second: the main window's timer goes on to the next video of the playlist
+            Dim tm As Timer = p.Run(Function() pagesLoad())
+            Try
+                p.Run(Sub()
+                          Player.nRotatePlaylist.Value = 1
+                          Player.chkRotatePlaylist.Checked = True
+                      End Sub)
+                Assert.True(waitFor(Function() p.Run(Function() EZFPGlobalMovieID) = two))
+                Assert.Equal(addSlash(d) & "two.mp4", p.Run(Function() Player.mvplayer.URL))
+                Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+            Finally
+                p.Run(Sub()
+                          Player.chkRotatePlaylist.Checked = rotate
+                          Player.nRotatePlaylist.Value = interval
+                          tm.Dispose()
+                      End Sub)
+            End Try
+        Finally
+            navigate(Sub() M.doShowVideoByPath(-1, 0, d))
+        End Try
+    End Sub
+
+    'Runs action on the program's thread and answers each modal dialog it shows meanwhile with answer,
+    'as the pages it shows load: a timer of the program's thread ticks in the dialogs' modal loops too.
+    'After two minutes the dialogs still open are cancelled, so that none is left waiting.
+    Private Sub withDialogs(ByVal action As Action, ByVal answer As Action(Of Form))
+        p.Run(Sub()
+                  Dim handled As New List(Of Form)
+                  Dim until As Date = Now.AddMinutes(2)
+                  Dim tm As New Timer With {.Interval = 200}
+                  AddHandler tm.Tick, Sub()
+                                          bWebWait = False
+                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                              If Not f.Visible OrElse Not f.Modal Then Continue For
+                                              If Now > until Then
+                                                  f.DialogResult = DialogResult.Cancel
+                                              ElseIf Not handled.Contains(f) Then
+                                                  handled.Add(f)
+                                                  answer(f)
+                                              End If
+                                          Next
+                                      End Sub
+                  tm.Start()
+                  Try
+                      action()
+                  Finally
+                      tm.Dispose()
+                  End Try
+              End Sub)
+    End Sub
+
+    'Job 35: "Trim video" of the header's video tools menu (window.external.doVideoToolsMenuCommand) on
+    'the selected video: the tool makes a new video of the part between its start and end times next to
+    'the original, adds it to the library and closes
+    <Fact>
+    Public Sub VideoToolsTrimMakesANewVideoOfThePart()
+        Dim d As String = importVideos("tools", 4, "long take.mp4")
+        selectVideos(videoID(d, "long take.mp4"))
+        withDialogs(Sub() M.doVideoToolsMenuCommand(VideoTools.VIDEO_TRIM),
+                    Sub(f)
+                        If TypeOf f Is frmVideoTools Then
+                            Dim t As frmVideoTools = CType(f, frmVideoTools)
+                            t.dtpTrimStart.Value = New Date(2000, 1, 1).AddSeconds(1)
+                            t.dtpTrimEnd.Value = New Date(2000, 1, 1).AddSeconds(3)
+                            SettingsTests.ClickOn(t.cbGo)
+                        Else
+                            'the message that the video was made
+                            f.DialogResult = DialogResult.OK
+                        End If
+                    End Sub)
+        Dim trimmed As String = Path.Combine(d, "long take_trim.mp4")
+        Assert.True(File.Exists(trimmed))
+        Assert.Equal(2, CInt(scalar("SELECT length FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = 'long take_trim.mp4'")))
+        Assert.False(p.Run(Function() Application.OpenForms.OfType(Of frmVideoTools).Any(Function(f) f.Visible)))
+    End Sub
+
+    'Job 34: "Create video from clip" of the player (the clip creator) on the part between the start
+    'and end marks: Go makes a new video of that part next to the original, adds it to the library and
+    'closes
+    <Fact>
+    Public Sub ClipCreatorMakesAVideoOfTheMarkedPart()
+        Dim d As String = importVideos("creator", 6, "match.mp4")
+        clickThumbnail(videoID(d, "match.mp4"))
+        p.Run(Sub()
+                  Player.doPauseIfPlaying(True)
+                  Player.doSetNewPlayerPosition(1, False)
+                  Player.chkStartTime.Checked = True
+                  Player.doSetNewPlayerPosition(3, False)
+                  Player.chkEndTime.Checked = True
+              End Sub)
+        Dim creator As frmClipCreator = Nothing
+        withDialogs(Sub() Player.doMouseButtonAction(FullScreenToggleMouseClickActions.showCLIPcreator),
+                    Sub(f)
+                        If TypeOf f Is frmClipCreator Then
+                            creator = CType(f, frmClipCreator)
+                            'Go; the clip creator closes when the video is made
+                            SettingsTests.ClickOn(creator.cbGo)
+                        Else
+                            'the message that the video was made
+                            f.DialogResult = DialogResult.OK
+                        End If
+                    End Sub)
+        Assert.NotNull(creator)
+        Dim made As String = Directory.GetFiles(d).Single(Function(f) Path.GetFileName(f) <> "match.mp4")
+        Assert.Equal(2, CInt(scalar("SELECT length FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = '" & Path.GetFileName(made) & "'")))
+    End Sub
+
+    'The stand-in's double click on the video, as the control raises it
+    Private Shared Sub doubleClickVideo()
+        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Player.mvplayer, {New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0)})
+    End Sub
+End Class
