@@ -11,6 +11,8 @@ Public Class PlayerTests
     Private ReadOnly p As ProgramFixture
     Public Sub New(p As ProgramFixture)
         Me.p = p
+        'These jobs run in the video library (another test may have left the pictures shown)
+        p.Run(Sub() mediaType = mediaTypes.movies)
     End Sub
 
     'The player closed (as its close box closes it) and no dialog left open
