@@ -184,6 +184,11 @@ Public Class MediaInfoTests
               End Sub)
 
         Assert.Equal("Bo Keeper grew up by the sea.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Bo Keeper", "", False)))
+        'the picture is downloaded in the background
+        Dim until As Date = Now.AddSeconds(30)
+        While p.Run(Function() getTagImageFilename("Actors", "Bo Keeper")).Length = 0 AndAlso Now < until
+            Threading.Thread.Sleep(250)
+        End While
         Assert.True(p.Run(Function() getTagImageFilename("Actors", "Bo Keeper")).Length > 0)
         Assert.Equal(1, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND category = 'Actors' AND value1 = 'Bo Keeper'"))
         Assert.Equal(0, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND value1 = 'Bo Kepper'"))

@@ -78,7 +78,12 @@ Public Class PictureTests
                   Dim tip As frmDidYouKnow = MyMediaViewer.My.MyProject.Forms.frmDidYouKnow
                   If tip.Visible Then tip.Close()
               End Sub)
-        Assert.True(waitFor(p, Function() Not Max.Visible AndAlso Not MyMediaViewer.My.MyProject.Forms.frmDidYouKnow.Visible), "viewer closed")
+        'the tip may come up after the viewer has gone
+        Assert.True(waitFor(p, Function()
+                                   Dim tip As frmDidYouKnow = MyMediaViewer.My.MyProject.Forms.frmDidYouKnow
+                                   If tip.Visible Then tip.Close()
+                                   Return Not Max.Visible AndAlso Not tip.Visible
+                               End Function), "viewer closed (viewer shown: " & p.Run(Function() Max.Visible) & ")")
     End Sub
 
     'Raises a control's event as the user's mouse would (its protected On<Event>)
