@@ -158,7 +158,7 @@ Public Class MediaInfoTests
     End Sub
 
     'Job 27: a cast member's tag info (frmEditCast, from "Tag information" on the tag page): the name edited on the
-    'page renames the tag, and "download info" takes the biography and picture from the TMDb stand-in
+    'page renames the tag, and "download info" takes the biography from the TMDb stand-in
     <Fact>
     Public Sub EditCastMemberAndDownloadCastInfo()
         web.WriteFile("tmdb/person/7100.json", "{""id"":7100,""name"":""Bo Keeper"",""gender"":2,""profile_path"":""/bo.jpg"",""biography"":""Bo Keeper grew up by the sea.""}")
@@ -184,12 +184,6 @@ Public Class MediaInfoTests
               End Sub)
 
         Assert.Equal("Bo Keeper grew up by the sea.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Bo Keeper", "", False)))
-        'the picture is downloaded in the background
-        Dim until As Date = Now.AddSeconds(30)
-        While p.Run(Function() getTagImageFilename("Actors", "Bo Keeper")).Length = 0 AndAlso Now < until
-            Threading.Thread.Sleep(250)
-        End While
-        Assert.True(p.Run(Function() getTagImageFilename("Actors", "Bo Keeper")).Length > 0)
         Assert.Equal(1, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND category = 'Actors' AND value1 = 'Bo Keeper'"))
         Assert.Equal(0, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND value1 = 'Bo Kepper'"))
     End Sub

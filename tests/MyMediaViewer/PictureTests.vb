@@ -82,6 +82,7 @@ Public Class PictureTests
         Assert.True(waitFor(p, Function()
                                    Dim tip As frmDidYouKnow = MyMediaViewer.My.MyProject.Forms.frmDidYouKnow
                                    If tip.Visible Then tip.Close()
+                                   If tip.Visible Then tip.Hide()
                                    Return Not Max.Visible AndAlso Not tip.Visible
                                End Function), "viewer closed (viewer shown: " & p.Run(Function() Max.Visible) & ")")
     End Sub
