@@ -39,6 +39,7 @@ Public Class PictureTests
             makePicture(d, n, 300, 200)
         Next
         p.Run(Sub()
+                  mediaType = mediaTypes.pictures
                   M.toggleMainPanel(False)
                   M.doShowCategory(MyMediaViewer.My.MyProject.Forms.frmSettings.doCreateNewImageCategoryByFolder(d, False, "", True))
               End Sub)

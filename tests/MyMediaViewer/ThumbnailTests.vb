@@ -10,6 +10,7 @@ Public Class ThumbnailTests
     Private ReadOnly p As ProgramFixture
     Public Sub New(p As ProgramFixture)
         Me.p = p
+        p.Run(Sub() mediaType = mediaTypes.movies)
         'frmSplash_Load sets the placeholder files before the start the fixture runs
         p.Run(Sub()
                   If EZFP_THUMBNAIL_PLACEHOLDER_LOCAL = "" Then
