@@ -17,7 +17,7 @@ Public Class PictureTests
         End Get
     End Property
 
-    Private Shared Function makePicture(folder As String, name As String, w As Integer, h As Integer) As String
+    Friend Shared Function makePicture(folder As String, name As String, w As Integer, h As Integer) As String
         Dim f As String = Path.Combine(folder, name)
         Using b As New Bitmap(w, h)
             Using g As Graphics = Graphics.FromImage(b)

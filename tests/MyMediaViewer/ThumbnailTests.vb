@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
+Imports EazyFlixPix.Tests.LibraryTests
 
 'Jobs 36-39: video thumbnails (frmMakeVidThumbs, mtn / ffmpeg), custom thumbnails and export, picture
 'thumbnails, folder / category / tag thumbnails
@@ -36,21 +37,6 @@ Public Class ThumbnailTests
         Return f
     End Function
 
-    'A picture saved through a FileStream
-    Private Shared Function makePicture(folder As String, name As String, w As Integer, h As Integer) As String
-        Dim f As String = Path.Combine(folder, name)
-        Using b As New Bitmap(w, h)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.OrangeRed)
-                g.FillEllipse(Brushes.Navy, 0, 0, w \ 2, h \ 2)
-            End Using
-            Using fs As New FileStream(f, FileMode.Create)
-                b.Save(fs, Imaging.ImageFormat.Jpeg)
-            End Using
-        End Using
-        Return f
-    End Function
-
     'A new folder with one video, imported as the refresh of that folder imports it; the video's
     'name as the library stores it
     Private Function importVideo(name As String) As String
@@ -72,45 +58,6 @@ Public Class ThumbnailTests
                   M.videogrid_doGridItemSelectionEvent(idx)
                   M.videogrid_doGridItemSelectionEventComplete(CStr(idx))
               End Sub)
-    End Sub
-
-    'Runs action on the program's thread and acts on the dialog that match accepts when the program
-    'shows it meanwhile: a timer of the program's thread, which also ticks in the dialog's modal loop
-    Private Sub answer(match As Func(Of Form, Boolean), act As Action(Of Form), action As Action)
-        p.Run(Sub()
-                  Dim tm As New Timer With {.Interval = 200}
-                  AddHandler tm.Tick, Sub()
-                                          For Each f As Form In Application.OpenForms
-                                              If f.Visible AndAlso match(f) Then
-                                                  tm.Stop()
-                                                  act(f)
-                                                  Exit Sub
-                                              End If
-                                          Next
-                                      End Sub
-                  tm.Start()
-                  Try
-                      action()
-                  Finally
-                      tm.Stop()
-                      tm.Dispose()
-                  End Try
-              End Sub)
-    End Sub
-
-    Private Sub answer(Of T As Form)(act As Action(Of T), action As Action)
-        answer(Function(f) TypeOf f Is T, Sub(f) act(CType(f, T)), action)
-    End Sub
-
-    'Runs action, choosing the file in the open-file dialog ofd it shows (Mono's: its name box and
-    'Open button)
-    Private Sub chooseFile(ofd As FileDialog, file As String, action As Action)
-        answer(Function(f) f.GetType.Name = "DialogForm",
-               Sub(f)
-                   Dim fl As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(ofd), ComboBox).Text = file
-                   CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(ofd), Button).PerformClick()
-               End Sub, action)
     End Sub
 
     Private Function thumbnailOf(video As String) As String
@@ -166,20 +113,22 @@ Public Class ThumbnailTests
         Dim v As String = importVideo("clip four.mp4")
         Dim sheet As String = Path.Combine(p.NewFolder("sheets"), "my sheet.jpg")
         selectVideo(v)
-        answer(Of frmCustomThumbnail)(Sub(f)
-                                          f.txtCustomThumbnailFilename.Text = sheet
-                                          answer(Of frmEZFPMessageBox)(Sub(b) b.DialogResult = DialogResult.OK, Sub() f.cbGo.PerformClick())
-                                          f.Close()
-                                      End Sub, Sub() M.CreateThumbnailSheetToolStripMenuItem.PerformClick())
+        Answering(p, Sub() M.CreateThumbnailSheetToolStripMenuItem.PerformClick(),
+                  Answer(Of frmCustomThumbnail)(Sub(f)
+                                                    f.txtCustomThumbnailFilename.Text = sheet
+                                                    f.cbGo.PerformClick()
+                                                    f.Close()
+                                                End Sub),
+                  Answer(Of frmEZFPMessageBox)(Sub(b) b.DialogResult = DialogResult.OK))
         Assert.True(File.Exists(sheet))
     End Sub
 
     <Fact>
     Public Sub PictureFromAFileBecomesTheCustomThumbnail()
         Dim v As String = importVideo("clip five.mp4")
-        Dim pic As String = makePicture(p.NewFolder("cover"), "cover.jpg", 200, 100)
+        Dim pic As String = PictureTests.makePicture(p.NewFolder("cover"), "cover.jpg", 200, 100)
         selectVideo(v)
-        chooseFile(M.OFDSelectMedia, pic, Sub() M.FromFileToolStripMenuItem1.PerformClick())
+        Answering(p, Sub() M.FromFileToolStripMenuItem1.PerformClick(), ChooseFiles(M.OFDSelectMedia, pic))
         Assert.True(p.Run(Function() g_VideoThumbnailTools.isCustomThumbnail(v)))
         Using img As Image = getIMGFromStream(thumbnailOf(v))
             Assert.Equal(200, img.Width)
@@ -190,7 +139,7 @@ Public Class ThumbnailTests
     Public Sub ThumbnailIsExportedBesideTheVideo()
         Dim v As String = importVideo("clip six.mp4")
         selectVideo(v)
-        answer(Of frmEZFPMessageBox)(Sub(b) b.DialogResult = DialogResult.OK, Sub() M.ExportThumbnailsToVideoFolderToolStripMenuItem.PerformClick())
+        Answering(p, Sub() M.ExportThumbnailsToVideoFolderToolStripMenuItem.PerformClick(), Answer(Of frmEZFPMessageBox)(Sub(b) b.DialogResult = DialogResult.OK))
         Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(v), "clip six_thumb.jpg")))
     End Sub
     'The picture's context menu as the page opens it on a right-click (setPictureContextID, then the menu)
