@@ -1884,37 +1884,72 @@ Partial Module module2
         End Try
     End Sub
 
-    ''' <summary>Tags read from the .nfo file beside a video or picture (genre, tag, studio, actor names).</summary>
+    ''' <summary>
+    ''' The .nfo file of a video or picture as Settings > Import Settings say: the file of its name
+    ''' beside it or in the custom NFO folder ("nfofolder"), else below that folder with "search
+    ''' sub-folders"; its title, the elements listed for the description ("Element: value" lines) and
+    ''' for the tags (an element with child elements, as actor and set, gives its name), the thumb as
+    ''' Boxcover and the fanart thumbs (URLs, or paths from the .nfo's folder).
+    ''' </summary>
     Private Function getNFOTags(ByVal item As SelectedMediaItem) As NFOImportData
         Dim nfo As New NFOImportData(item.mediaID, item.mediaName, If(mediaType = 0, mediaTypes.movie, mediaTypes.picture))
         Try
             Dim nfoFile As String = Path.ChangeExtension(item.mediaName, ".nfo")
+            Dim folder() As String = Split(getConfigValueByParam("nfofolder"), UDELIM)
+            If folder(0) = "Y" AndAlso folder.Length > 1 AndAlso folder(1) <> "" Then nfoFile = Path.Combine(folder(1), Path.GetFileName(nfoFile))
+            If Not File.Exists(nfoFile) AndAlso getConfigValueBooleanByParam("chkimportnfo_searchsubfolders") AndAlso Directory.Exists(Path.GetDirectoryName(nfoFile)) Then
+                nfoFile = Directory.GetFiles(Path.GetDirectoryName(nfoFile), Path.GetFileName(nfoFile), SearchOption.AllDirectories).FirstOrDefault
+            End If
             If Not File.Exists(nfoFile) Then Return nfo
-            Dim xdoc As XDocument = XDocument.Load(nfoFile)
-            For Each el As XElement In xdoc.Descendants
-                Dim t As String = ""
-                Select Case LCase(el.Name.LocalName)
-                    Case "genre", "tag", "studio"
-                        If Not el.HasElements Then t = el.Value
-                    Case "name"
-                        If Not IsNothing(el.Parent) AndAlso LCase(el.Parent.Name.LocalName) = "actor" Then t = el.Value
-                    Case "title"
-                        If el.Parent Is xdoc.Root Then nfo.Title = el.Value.Trim
-                    Case "plot"
-                        If el.Parent Is xdoc.Root Then nfo.Description = el.Value.Trim
-                End Select
-                t = formatTag(t, False)
+            Dim root As XElement = XDocument.Load(nfoFile).Root
+            Dim valueOf = Function(el As XElement) If(el.HasElements, If(el.Element("name")?.Value, ""), el.Value).Trim
+            Dim named = Function(list As String) root.Elements.Where(Function(el) Split(LCase(list), ";").Contains(LCase(el.Name.LocalName)) AndAlso valueOf(el) <> "")
+            Dim imageOf = Function(el As XElement) If(LCase(el.Value.Trim).StartsWith("http"), el.Value.Trim, Path.Combine(Path.GetDirectoryName(nfoFile), el.Value.Trim))
+            Dim descList As String = getConfigValueByParam("importnfodata_description"), tagList As String = getConfigValueByParam("importnfodata_tags")
+            If descList = "" Then descList = frmSettings.txtImportNFOData_description.Text
+            If tagList = "" Then tagList = frmSettings.txtImportNFOData_tags.Text
+            nfo.Title = If(root.Element("title")?.Value, "").Trim
+            For Each n As String In Split(LCase(descList), ";").Distinct
+                Dim values As List(Of String) = named(n).Select(valueOf).ToList
+                If values.Count > 0 Then nfo.Description &= StrConv(n, VbStrConv.ProperCase) & ": " & String.Join(", ", values) & vbCrLf
+            Next
+            nfo.Description = nfo.Description.Trim
+            For Each el As XElement In named(tagList)
+                Dim t As String = formatTag(valueOf(el), False)
                 If t.Length > 0 AndAlso Not nfo.Tags.ContainsKey(LCase(t)) Then nfo.Tags.Add(LCase(t), t)
             Next
+            If Not IsNothing(root.Element("thumb")) Then nfo.Boxcover = imageOf(root.Element("thumb"))
+            If Not IsNothing(root.Element("fanart")) Then root.Element("fanart").Elements("thumb").ToList.ForEach(Sub(el) nfo.Fanart.Add(imageOf(el)))
         Catch ex As Exception
         End Try
         Return nfo
     End Function
 
     ''' <summary>
+    ''' Gives a video or picture the title, description, thumbnail (videos) and fan art (media art)
+    ''' of its .nfo file whose boxes Settings > Import Settings tick.
+    ''' </summary>
+    Private Sub doImportNFOData(ByVal nfo As NFOImportData)
+        If nfo.mediaID < 0 Then Exit Sub
+        Dim isVideo As Boolean = nfo.mediaType = mediaTypes.movie
+        Dim imageOf = Function(f As String) If(LCase(f).StartsWith("http"), downloadfile(f, "", "", "", "", False, True), f)
+        If nfo.Title <> "" AndAlso getConfigValueBooleanByParam("chkimportnfo_title", True) Then
+            If isVideo Then saveVideoTitle(nfo.mediaID, nfo.mediaName, nfo.Title, False, False) Else saveImageTitle(nfo.mediaID, nfo.mediaName, nfo.Title, False, False)
+        End If
+        If nfo.Description <> "" AndAlso getConfigValueBooleanByParam("chkimportnfo_description", True) Then setMediaDescription(nfo.Description, nfo.mediaType, nfo.mediaName, nfo.mediaID, True)
+        If isVideo AndAlso nfo.Boxcover <> "" AndAlso getConfigValueBooleanByParam("chkimportnfo_thumbnail", True) Then doUpdateVideoThumbnailWithLocalImage(nfo.mediaName, imageOf(nfo.Boxcover), nfo.mediaID, False)
+        If getConfigValueBooleanByParam("chkimportnfo_fanart", True) Then
+            For Each f As String In nfo.Fanart
+                insertImageAsMediaArt(nfo.mediaID, imageOf(f), mediaArtType.Other, False, True, False, "", "", "", "", "", False, LCase(f).StartsWith("http"))
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The tag imports of the tag menu and the media info: cmd 1 parses file names into tags
-    ''' (frmParseFilenameToTags), 2 imports the tags of the file metadata, 3 the tags of the .nfo
-    ''' files, for the selected items (or the one frm shows).
+    ''' (frmParseFilenameToTags), 2 imports the tags of the file metadata, 3 the .nfo files (tags,
+    ''' title, description and art as the Import Settings say), for the selected items (or the one
+    ''' frm shows).
     ''' </summary>
     Public Sub doMediaTagImport(ByVal cmd As Integer, ByVal frm As Form, ByVal ownerType As Integer)
         Try
@@ -1937,7 +1972,9 @@ Partial Module module2
                         Dim tags As New Dictionary(Of String, String)
                         frmMain.displayStatus("Importing tags for '" & item.mediaName & "'...", False, -1, False)
                         If cmd = 3 Then
-                            tags = getNFOTags(item).Tags
+                            Dim nfo As NFOImportData = getNFOTags(item)
+                            If getConfigValueBooleanByParam("chkimportnfo_tags", True) Then tags = nfo.Tags
+                            doImportNFOData(nfo)
                         Else
                             Dim info As Object = getMetadatainfo(item.mediaName, If(mediaType = 0, mediaTypes.movie, mediaTypes.picture), frmMain.g_ezfpMetaDataImportParams.txtMetadata, True)
                             If Not IsNothing(info) AndAlso Not IsNothing(info.tags) Then

@@ -145,16 +145,52 @@ Public Class TagTests
         Assert.Equal({"beach", folderTag, w, "sun"}.OrderBy(Function(s) s), tagsOf(d, w & "_sun-beach.mp4"))
     End Sub
 
-    'Job 24: "Import NFO data" takes the genres, tags and actors of the .nfo file beside each selected
+    'Job 24: "Import NFO data" takes the genres, studios and actors of the .nfo file beside each selected
     'video as its tags
     <Fact>
     Public Sub ImportNfoTagsTheVideosFromTheirNfoFiles()
         Dim w As String = SearchTests.Word("puffin")
         Dim d As String = SearchTests.ImportVideos(p, "nfo", w & ".mp4")
-        File.WriteAllText(Path.Combine(d, w & ".nfo"), "<movie><title>" & w & " title</title><genre>Drama" & w & "</genre><tag>Coast" & w & "</tag><actor><name>Ann " & w & "</name><role>x</role></actor></movie>")
+        File.WriteAllText(Path.Combine(d, w & ".nfo"), "<movie><title>" & w & " title</title><genre>Drama" & w & "</genre><studio>Coast" & w & "</studio><actor><name>Ann " & w & "</name><role>x</role></actor></movie>")
         SearchTests.ShowAndSelect(p, d, w & ".mp4")
         p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
         Assert.Equal({"Ann " & w, "Coast" & w, "Drama" & w}, tagsOf(d, w & ".mp4"))
+    End Sub
+    'Issue 31: "Import NFO data" on a video whose .nfo holds a title, a plot, a thumb and a fanart thumb
+    '(pictures beside it), the boxes of Settings > Import Settings for title, description, thumbnail
+    'and fan art set to ticked; the video's title, description, custom thumbnail and media art count
+    Private Function importNfoWithBoxes(w As String, ticked As Boolean) As String
+        Dim d As String = SearchTests.ImportVideos(p, "nfo", w & ".mp4")
+        PictureTests.makePicture(d, "poster.jpg", 120, 160)
+        PictureTests.makePicture(d, "fan.jpg", 320, 180)
+        File.WriteAllText(Path.Combine(d, w & ".nfo"), "<movie><title>" & w & " title</title><plot>A " & w & " plot.</plot><thumb>poster.jpg</thumb><fanart><thumb>fan.jpg</thumb></fanart></movie>")
+        SearchTests.ShowAndSelect(p, d, w & ".mp4")
+        Dim params() As String = {"chkimportnfo_title", "chkimportnfo_description", "chkimportnfo_thumbnail", "chkimportnfo_fanart"}
+        Dim saved() As String = p.Run(Function() params.Select(Function(n) getConfigValueByParam(n)).ToArray)
+        Try
+            p.Run(Sub() params.ToList.ForEach(Sub(n) setConfigValueByParam(n, ticked)))
+            p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
+        Finally
+            p.Run(Sub()
+                      For i As Integer = 0 To params.Length - 1
+                          setConfigValueByParam(params(i), saved(i))
+                      Next
+                  End Sub)
+        End Try
+        Return p.Run(Function()
+                         Dim id As Integer = getMovieIDByName(d, w & ".mp4")
+                         Return getRecordCountBySQL("movies", "ID = " & id & " AND title = '" & w & " title'") & "|" & getMediaDescription(mediaTypes.movie, "", id, False) & "|" &
+                                g_VideoThumbnailTools.isCustomThumbnail(d & w & ".mp4") & "|" & getRecordCountBySQL("mediaart", "remoteID = " & id & " AND flag = 'M'")
+                     End Function)
+    End Function
+    <Fact>
+    Public Sub ImportNfoTakesTitlePlotThumbnailAndFanartWhenTicked()
+        Dim w As String = SearchTests.Word("tern")
+        Assert.Equal("1|Title: " & w & " title" & vbCrLf & "Plot: A " & w & " plot.|True|1", importNfoWithBoxes(w, True))
+    End Sub
+    <Fact>
+    Public Sub ImportNfoLeavesTitlePlotThumbnailAndFanartWhenUnticked()
+        Assert.Equal("0||False|0", importNfoWithBoxes(SearchTests.Word("skua"), False))
     End Sub
     'Job 24: "Import metadata" takes the title in each selected video file's metadata as a tag
     <Fact>
