@@ -279,7 +279,8 @@ Partial Public Class frmMain
 
             End If
 
-            doSlideshow()
+            ' tmrSlideshow starts it (doSlideshow) once the caller has returned.
+            tmrSlideshow.Enabled = True
 
         End With
 

@@ -449,6 +449,8 @@ Partial Public Class frmMain
                     pn = CInt(getRnd(totalpics, True))
             End Select
         End If
+        ' bgwSlideshowPreview checks the pictures' files meanwhile and says how many can be shown.
+        If Not bgwSlideshowPreview.IsBusy Then bgwSlideshowPreview.RunWorkerAsync(tblPictures.Select(Function(t) t.fullpath & t.filename).ToList)
         ' The total is formatted with thousands separators, so 12345 shows as "12,345". The text
         ' is cleared after the first picture is shown, so it appears only once.
         displayBottomText = "Total images:  " & Format(totalpics, "###,###,###") & vbCrLf & "Right-click for options" & vbCrLf & "ESC or click to stop"

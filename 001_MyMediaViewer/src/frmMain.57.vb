@@ -624,7 +624,7 @@ Partial Class frmMain
         vPageHTML.Append("<td class='ezfp-header-cell-space-icon'>")
         vPageHTML.Append("<div title=""RenreTec Browser - search the internet for media to add to your collection"" id=""ezfpbrowseweb"" " &
                          addEZFPHdrStyle("$(this).css('background-position','-16px -176px');",
-                                          "$(this).css('background-position','0 -176px');") & " onclick=""window.external.doViewRenreTecBrowser();"" ")
+                                          "$(this).css('background-position','0 -176px');") & " onclick=""window.external.doViewEazyFlixPixBrowser();"" ")
         vPageHTML.Append(" style=""width:16px; height:16px; background: url('../graphics/ezfp-controls.png') no-repeat 0 -176px;""> ")
         vPageHTML.Append("</div>")
         vPageHTML.Append("</td>")

@@ -296,6 +296,45 @@ Partial Public Class frmMain
 
         pcnt = 0
     End Sub
+
+    ''' <summary>
+    ''' The pointer rests on item idx of the playlist menu (typ 1): bgwPlaylistPreview makes the
+    ''' thumbnails of the playlist, then doShowPlaylistPreview draws them. A preview still being
+    ''' made for another playlist is cancelled.
+    ''' </summary>
+    Public Sub doPlaylistPreviewThumbnail(ByVal typ As Integer, ByVal idx As Integer)
+        Try
+            If bgwPlaylistPreview.IsBusy Then
+                bgwPlaylistPreview.CancelAsync()
+                While bgwPlaylistPreview.IsBusy
+                    DoEvents(False)
+                End While
+            End If
+            bgwPlaylistPreview.RunWorkerAsync(Split(ezfpUserMediaCollection(0).Item(idx), UDELIM)(0))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Draws the preview under the playlist menu: the playlist's name (a click on the preview
+    ''' opens it) and the thumbnails of its first videos. An empty name clears it.
+    ''' </summary>
+    Public Sub doShowPlaylistPreview(ByVal playlist As String)
+        Dim html As New StringBuilder
+        Try
+            If playlist.Length > 0 Then
+                html.Append("<span id='ezfp-playlist-previewhdr' class='mnu-hdr'>" & WebUtility.HtmlEncode(playlist) & "</span><br>")
+                For Each v As movies In getVideosBySQLHelper("SELECT TOP (8) m.* FROM videoplaylists v INNER JOIN movies m ON v.videoid = m.id WHERE v.description = {0} ORDER BY v.position", playlist)
+                    html.Append("<img class='cimg' width=" & CInt(CDbl(frmSettings.txtVidThumbWidth.Text) / 4) & " src=""" & WebUtility.HtmlEncode(g_VideoThumbnailTools.getVideoThumbnail(v.fullpath & v.filename, CStr(v.ID))) & """>")
+                Next
+            ElseIf bgwPlaylistPreview.IsBusy Then
+                bgwPlaylistPreview.CancelAsync()
+            End If
+            updateInnerHTML(WebBrowser1, "ezfp-playlist-preview", html.ToString)
+            If bShowingPlaylist Then updateInnerHTML(WebBrowser3, "ezfp-playlist-preview", html.ToString)
+        Catch ex As Exception
+        End Try
+    End Sub
 #End Region
 
 #Region " Image Breadcrumb Nav "

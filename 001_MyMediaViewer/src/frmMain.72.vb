@@ -342,6 +342,7 @@ Partial Public Class frmMain
             WebBrowser3.Visible = True
             bShowingVideoClips = True
             bShowingClipsForVideoOnly = False
+            If Not bgwVideoClips.IsBusy Then bgwVideoClips.RunWorkerAsync(g_VideoClipvideoProps.ID)
             Call updateStatusStrip(0, False, "")
         Else
             bShowingClipsForVideoOnly = True

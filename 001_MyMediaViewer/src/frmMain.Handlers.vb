@@ -338,36 +338,34 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Makes sure the cached thumbnails of a playlist's videos (argument: the playlist name) exist,
-    ''' rebuilt from the thumbnail database where missing, as the playlist page shows them.
+    ''' Makes sure the cached thumbnails of the videos the playlist menu's preview shows (argument:
+    ''' the playlist name) exist, rebuilt from the thumbnail database where missing.
     ''' </summary>
     Private Sub bgwPlaylistPreview_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwPlaylistPreview.DoWork
         Dim playlist As String = CStr(e.Argument)
         e.Result = playlist
-        For Each v As movies In getVideosBySQLHelper("SELECT m.* FROM videoplaylists v INNER JOIN movies m ON v.videoid = m.id WHERE v.description = {0} ORDER BY v.position", playlist)
+        For Each v As movies In getVideosBySQLHelper("SELECT TOP (8) m.* FROM videoplaylists v INNER JOIN movies m ON v.videoid = m.id WHERE v.description = {0} ORDER BY v.position", playlist)
             If bgwPlaylistPreview.CancellationPending Then e.Cancel = True : Exit Sub
             g_VideoThumbnailTools.getVideoThumbnail(v.fullpath & v.filename, CStr(v.ID))
         Next
     End Sub
 
-    ''' <summary>
-    ''' The playlist page is drawn again when it shows that playlist.
-    ''' </summary>
     Private Sub bgwPlaylistPreview_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgwPlaylistPreview.RunWorkerCompleted
         If e.Cancelled OrElse Not IsNothing(e.Error) Then Exit Sub
-        If bShowingPlaylist AndAlso currentplaylist = CStr(e.Result) Then updateBookmarkPlaylistDisplay()
+        doShowPlaylistPreview(CStr(e.Result))
     End Sub
 
     ''' <summary>
-    ''' Makes sure the cached thumbnail of a video (argument: its ID) exists for the clips page,
-    ''' which cuts the clip thumbnails from it.
+    ''' Makes sure the cached thumbnail of the video whose clips page is shown (argument: its ID)
+    ''' exists; the result is the ID when the thumbnail had to be made, else -1.
     ''' </summary>
     Private Sub bgwVideoClips_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwVideoClips.DoWork
         Dim id As Integer = CInt(e.Argument)
-        e.Result = id
+        e.Result = -1
         For Each v As movies In getVideosBySQLHelper("SELECT * FROM movies WHERE ID = {0}", id)
             If bgwVideoClips.CancellationPending Then e.Cancel = True : Exit Sub
-            g_VideoThumbnailTools.getVideoThumbnail(v.fullpath & v.filename, CStr(v.ID))
+            If File.Exists(g_VideoThumbnailTools.getVideoThumbnailNameById(v.fullpath & v.filename, CStr(v.ID))) Then Exit Sub
+            If File.Exists(g_VideoThumbnailTools.getVideoThumbnail(v.fullpath & v.filename, CStr(v.ID), True)) Then e.Result = id
         Next
     End Sub
 

@@ -211,6 +211,22 @@ Public Class PictureTests
         End Try
     End Sub
 
+    'Issue 28: the page's slideshow (doRaiseSlideshowEvent → execSlideshow) runs from tmrSlideshow, after
+    'the page's call has returned; its preview checks the pictures' files first and says how many it can
+    'show
+    <Fact>
+    Public Sub SlideshowStartsOnItsTimerAndSaysHowManyPictures()
+        showPictures(p, "t1.jpg", "t2.jpg", "t3.jpg")
+        File.Delete(p.Run(Function() tblPictures.First(Function(t) t.filename = "t3.jpg").fullpath) & "t3.jpg")
+        p.Run(Sub() M.doRaiseSlideshowEvent(1))
+        Try
+            Assert.True(waitFor(p, Function() bSlideShowOn AndAlso New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "tmrSlideshow_Tick")), "slideshow on its timer")
+            Assert.True(waitFor(p, Function() g_ezfpStatusDisplayParams.status = "Slideshow: 2 images"), "status")
+        Finally
+            stopSlideshow()
+        End Try
+    End Sub
+
     'ESC / a click in the slideshow (unloadme) ends it
     Private Sub stopSlideshow()
         p.Run(Sub() Max.unloadme())
