@@ -60,6 +60,7 @@ Partial Public Class frmClipCreator
                     cbClose.Enabled = False
 
                     'Change runstop button to stop button
+                    Dim goText As String = cbGo.Text
                     cbGo.Text = "Stop"
                     ' The status is set before the process starts, so the next click on the same
                     ' button takes the cancel branch.
@@ -112,7 +113,9 @@ Partial Public Class frmClipCreator
                         ' converter with the edited command line.
                         Select Case processClipType
                             Case 6
-                                .StartInfo.FileName = animatedGIFBatchFile
+                                ' Where the batch is no program of its own, the shell runs its commands.
+                                .StartInfo.FileName = If(Path.DirectorySeparatorChar = "\"c, animatedGIFBatchFile, "sh")
+                                .StartInfo.Arguments = If(Path.DirectorySeparatorChar = "\"c, "", """" & getNativePath(animatedGIFBatchFile) & """")
                             Case Else
                                 .StartInfo.FileName = EZFPThumbnailPreviewPath
                                 ' Line breaks are removed so a command line edited over several
@@ -125,7 +128,18 @@ Partial Public Class frmClipCreator
                     With ClipToVideoProcess
                         ' Handlers are attached before Start, and the Begin...ReadLine calls must
                         ' come after Start, or early output is lost.
-                        .Start()
+                        Try
+                            .Start()
+                        Catch ex As Exception
+                            ' Nothing runs: the creator is idle again and says why.
+                            ClipToVideoProcess = Nothing
+                            doResetClipToVideoProcess()
+                            cbGo.Text = goText
+                            cbClose.Enabled = True
+                            pnlClipToVideo.Enabled = True
+                            txtFFMPEGCommandLine.Text = ex.Message
+                            Exit Sub
+                        End Try
                         .BeginErrorReadLine()
                         .BeginOutputReadLine()
                     End With

@@ -36,11 +36,11 @@ Partial Public Class frmClipCreator
 
                 ' The first pass only builds a colour palette from the clip at 10 fps and the
                 ' chosen size.
-                QuickWriteFile(animatedGIFBatchFile, """" & EZFPThumbnailPreviewPath & """ -loglevel quiet -y -ss " & convertSecondsToDuration(CInt((VideoToClipStartTime.Value - New Date(2000, 1, 1)).TotalSeconds), True, False) & " -t " & convertSecondsToDuration(CInt((VideoToClipEndTime.Value - VideoToClipStartTime.Value).TotalSeconds), True, False) & " -i """ & videoToClipSourceFile & """ -vf fps=10,scale=" & nGIFWidth.Value & ":" & nGIFHeight.Value & ":flags=lanczos,palettegen """ & LocalAppDataTempFolder & "\animated_gif_pallete.png""", False, True)
+                QuickWriteFile(animatedGIFBatchFile, getNativePath("""" & EZFPThumbnailPreviewPath & """ -loglevel quiet -y -ss " & convertSecondsToDuration(CInt((VideoToClipStartTime.Value - New Date(2000, 1, 1)).TotalSeconds), True, False) & " -t " & convertSecondsToDuration(CInt((VideoToClipEndTime.Value - VideoToClipStartTime.Value).TotalSeconds), True, False) & " -i """ & videoToClipSourceFile & """ -vf fps=10,scale=" & nGIFWidth.Value & ":" & nGIFHeight.Value & ":flags=lanczos,palettegen """ & LocalAppDataTempFolder & "\animated_gif_pallete.png"""), False, True)
 
                 ' This pass reads the palette PNG written by the first pass, so it must run after
                 ' it.
-                QuickWriteFile(animatedGIFBatchFile, """" & EZFPThumbnailPreviewPath & """ -loglevel quiet -y -ss " & convertSecondsToDuration(CInt((VideoToClipStartTime.Value - New Date(2000, 1, 1)).TotalSeconds), True, False) & " -t " & convertSecondsToDuration(CInt((VideoToClipEndTime.Value - VideoToClipStartTime.Value).TotalSeconds), True, False) & " -i """ & videoToClipSourceFile & """ -i """ & LocalAppDataTempFolder & "\animated_gif_pallete.png"" -filter_complex ""fps=10,scale=" & nGIFWidth.Value & ":" & nGIFHeight.Value & ":flags=lanczos[x];[x][1:v]paletteuse"" """ & ClipToVideoNewFilename & """", True, True)
+                QuickWriteFile(animatedGIFBatchFile, getNativePath("""" & EZFPThumbnailPreviewPath & """ -loglevel quiet -y -ss " & convertSecondsToDuration(CInt((VideoToClipStartTime.Value - New Date(2000, 1, 1)).TotalSeconds), True, False) & " -t " & convertSecondsToDuration(CInt((VideoToClipEndTime.Value - VideoToClipStartTime.Value).TotalSeconds), True, False) & " -i """ & videoToClipSourceFile & """ -i """ & LocalAppDataTempFolder & "\animated_gif_pallete.png"" -filter_complex ""fps=10,scale=" & nGIFWidth.Value & ":" & nGIFHeight.Value & ":flags=lanczos[x];[x][1:v]paletteuse"" """ & ClipToVideoNewFilename & """"), True, True)
 
                 doRunClipToVideoProcess()
             Case 7

@@ -987,13 +987,13 @@ Public Class frmEmbeddedWMP
                 Dim fold As Boolean = Not (g_sidebarPanelSettings.playerVideoInfoPanelCollapsed And g_sidebarPanelSettings.playerVideoScenesClipsPanelCollapsed)
                 If g_sidebarPanelSettings.playerVideoInfoPanelCollapsed <> fold Then frmMain.doTogglePlayerVideoInfoPanel(fold)
                 If g_sidebarPanelSettings.playerVideoScenesClipsPanelCollapsed <> fold Then frmMain.doTogglePlayerScenesVideoPanel(fold)
-            Case FullScreenToggleMouseClickActions.showGIFcreator, FullScreenToggleMouseClickActions.showCLIPcreator
+            Case FullScreenToggleMouseClickActions.showGIFcreator, FullScreenToggleMouseClickActions.showCLIPcreator, FullScreenToggleMouseClickActions.showMP3creator
                 If EZFPGlobalMovieName.Length = 0 Then Exit Sub
                 If AmIMaximized Then toggleFullScreen(False)
                 doPauseIfPlaying(True)
                 Dim st As Integer = If(chkStartTime.Checked, CInt(chkStartTime.Tag), CInt(getCurrentPosition()))
                 Dim et As Integer = If(chkEndTime.Checked AndAlso CInt(chkEndTime.Tag) > st, CInt(chkEndTime.Tag), Math.Min(st + 10, CInt(getDuration())))
-                doShowCreateVideoFromClipPopup(Path.GetFileNameWithoutExtension(EZFPGlobalMovieName), st, et, CInt(getDuration()), If(cmd = FullScreenToggleMouseClickActions.showGIFcreator, 6, 2), 1, EZFPGlobalMovieName, CInt(getDuration()), False)
+                doShowCreateVideoFromClipPopup(Path.GetFileNameWithoutExtension(EZFPGlobalMovieName), st, et, CInt(getDuration()), If(cmd = FullScreenToggleMouseClickActions.showGIFcreator, 6, If(cmd = FullScreenToggleMouseClickActions.showMP3creator, 3, 2)), 1, EZFPGlobalMovieName, CInt(getDuration()), False)
             Case FullScreenToggleMouseClickActions.showPLAYLISTmanager
                 If AmIMaximized Then toggleFullScreen(False)
                 frmMain.customizeVideoPlaylists()

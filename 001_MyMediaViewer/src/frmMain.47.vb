@@ -212,7 +212,7 @@ Partial Public Class frmMain
             End If
             ' Each entry uses the concat-list form file '...', and a single quote inside a path is
             ' closed, escaped and reopened, so O'Neil.mp4 is written as file 'O'\''Neil.mp4'.
-            QuickWriteFile(LocalAppDataTempFolder & "\combine_videos.txt", ("file '" & thisone.Replace("'", "'\''") & "' "), True)
+            QuickWriteFile(LocalAppDataTempFolder & "\combine_videos.txt", ("file '" & getNativePath(thisone).Replace("'", "'\''") & "' "), True, True)
 
         Next
 

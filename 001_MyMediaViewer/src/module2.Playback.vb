@@ -52,6 +52,7 @@ Partial Module module2
         showCLIPcreator = 16
         showPLAYLISTmanager = 17
         addMarker = 18
+        showMP3creator = 19
     End Enum
 
     ''' <summary>Paging of the playlist page: 50 entries a page (init_playlistParams).</summary>
@@ -443,7 +444,9 @@ Partial Module module2
                 wtitle = "Create animated GIF"
                 btnText = "Create GIF"
         End Select
-        frmClipCreator.setClipCreatorInfo(wtitle, desc, CStr(st), CStr(et), btnText, typ, inVideoFilename, 0, 0, False, videoEndTime, 0, videolength, isAutoRun)
+        ' The tools start at the video's own size (the GIF's width and height, the crop).
+        Dim v As List(Of movies) = getVideosBySQLHelper("SELECT * FROM movies WHERE fullpath = {0} AND filename = {1}", splitFileAndPath(inVideoFilename, True), splitFileAndPath(inVideoFilename, False))
+        frmClipCreator.setClipCreatorInfo(wtitle, desc, CStr(st), CStr(et), btnText, typ, inVideoFilename, If(v.Count > 0, v(0).width.GetValueOrDefault, 0), If(v.Count > 0, v(0).height.GetValueOrDefault, 0), False, videoEndTime, 0, videolength, isAutoRun)
         If Not isAutoRun Then
             frmClipCreator.ShowDialog(frmMain)
         End If

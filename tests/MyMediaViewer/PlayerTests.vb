@@ -287,16 +287,10 @@ Public Class PlayerTests
         Assert.Equal(8, p.Run(Function() playerStopTime))
     End Sub
 
-    'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
-    '"Add to playlist > New..."; the playlist page lists them, a click on its first video plays it and
-    'the player's playlist rotation goes on to the next one
-    <Fact>
-    Public Sub PlaylistOfSelectedVideosIsShownAndRotated()
-        Dim d As String = importVideos("playlist", 60, "one.mp4", "two.mp4")
-        Dim one As Integer = videoID(d, "one.mp4")
-        Dim two As Integer = videoID(d, "two.mp4")
-        Dim name As String = "Evening " & Path.GetFileName(d)
-        selectVideos(one, two)
+    'The videos selected on the page go into a new playlist through the context menu's "Add to playlist >
+    'New..."
+    Private Sub newPlaylist(ByVal name As String, ParamArray ids() As Integer)
+        selectVideos(ids)
         SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
                                                        b.txtInput.Text = name
                                                        b.DialogResult = DialogResult.OK
@@ -309,7 +303,19 @@ Public Class PlayerTests
                                                      M.PopupMenu1.Close()
                                                      item.PerformClick()
                                                  End Sub)
-        Assert.Equal(2, CInt(scalar("SELECT COUNT(*) FROM videoplaylists WHERE description = '" & name & "' AND bookmarkid = 0")))
+        Assert.Equal(ids.Length, CInt(scalar("SELECT COUNT(*) FROM videoplaylists WHERE description = '" & name & "' AND bookmarkid = 0")))
+    End Sub
+
+    'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
+    '"Add to playlist > New..."; the playlist page lists them, a click on its first video plays it and
+    'the player's playlist rotation goes on to the next one
+    <Fact>
+    Public Sub PlaylistOfSelectedVideosIsShownAndRotated()
+        Dim d As String = importVideos("playlist", 60, "one.mp4", "two.mp4")
+        Dim one As Integer = videoID(d, "one.mp4")
+        Dim two As Integer = videoID(d, "two.mp4")
+        Dim name As String = "Evening " & Path.GetFileName(d)
+        newPlaylist(name, one, two)
 
         'the playlist chosen in the header's playlist menu
         navigate(Sub() M.doUserSelectPlaylist(-1, name))
@@ -409,13 +415,7 @@ Public Class PlayerTests
     Public Sub ClipCreatorMakesAVideoOfTheMarkedPart()
         Dim d As String = importVideos("creator", 6, "match.mp4")
         clickThumbnail(videoID(d, "match.mp4"))
-        p.Run(Sub()
-                  Player.doPauseIfPlaying(True)
-                  Player.doSetNewPlayerPosition(1, False)
-                  Player.chkStartTime.Checked = True
-                  Player.doSetNewPlayerPosition(3, False)
-                  Player.chkEndTime.Checked = True
-              End Sub)
+        markPart(1, 3)
         Dim creator As frmClipCreator = Nothing
         withDialogs(Sub() Player.doMouseButtonAction(FullScreenToggleMouseClickActions.showCLIPcreator),
                     Sub(f)
@@ -431,6 +431,121 @@ Public Class PlayerTests
         Assert.NotNull(creator)
         Dim made As String = Directory.GetFiles(d).Single(Function(f) Path.GetFileName(f) <> "match.mp4")
         Assert.Equal(2, CInt(scalar("SELECT length FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = '" & Path.GetFileName(made) & "'")))
+    End Sub
+
+    'The start and end marks of the player, at s and e seconds of the paused video
+    Private Sub markPart(ByVal s As Integer, ByVal e As Integer)
+        p.Run(Sub()
+                  Player.doPauseIfPlaying(True)
+                  Player.doSetNewPlayerPosition(s, False)
+                  Player.chkStartTime.Checked = True
+                  Player.doSetNewPlayerPosition(e, False)
+                  Player.chkEndTime.Checked = True
+              End Sub)
+    End Sub
+
+    'Issue 28: the pointer resting on a playlist of the header's playlist menu
+    '(window.external.doPlaylistPreviewThumbnail) starts the preview's worker, which writes the thumbnails
+    'of the playlist's videos from the thumbnail cache for the preview to draw
+    <Fact>
+    Public Sub PlaylistMenuPreviewMakesThePlaylistsThumbnails()
+        Dim d As String = importVideos("preview", 2, "dawn.mp4")
+        Dim id As Integer = videoID(d, "dawn.mp4")
+        Dim thumb As String = Nothing
+        Assert.True(waitFor(Function()
+                                thumb = p.Run(Function() g_VideoThumbnailTools.getVideoThumbnail(addSlash(d) & "dawn.mp4", CStr(id), True, ""))
+                                Return File.Exists(thumb)
+                            End Function), "thumbnail")
+        Dim name As String = "Preview " & Path.GetFileName(d)
+        newPlaylist(name, id)
+        Dim idx As Integer = p.Run(Function() ezfpUserMediaCollection(0).FindIndex(Function(e) e.StartsWith(name & UDELIM)))
+        File.Delete(thumb)
+        p.Run(Sub() M.doPlaylistPreviewThumbnail(1, idx))
+        Assert.True(waitFor(Function() File.Exists(thumb) AndAlso Not p.Run(Function() M.bgwPlaylistPreview.IsBusy)), "preview's thumbnail")
+    End Sub
+
+    'Issue 28: Video tools > Combine on two selected videos: its Go hands them to the clip creator, whose
+    'Go joins them (ffmpeg's concat list) into one video as long as both, next to them and in the library
+    <Fact>
+    Public Sub CombineOfTwoVideosGivesOneAsLongAsBoth()
+        Dim d As String = importVideos("combine", 2, "part one.mp4", "part two.mp4")
+        selectVideos(videoID(d, "part one.mp4"), videoID(d, "part two.mp4"))
+        withDialogs(Sub()
+                        M.doVideoToolsMenuCommand(VideoToolType.combineVideos)
+                        SettingsTests.ClickOn(Forms.frmVideoTools.cbGo)
+                    End Sub,
+                    Sub(f)
+                        If TypeOf f Is frmClipCreator Then
+                            SettingsTests.ClickOn(CType(f, frmClipCreator).cbGo)
+                        Else
+                            'the message that the video was made
+                            f.DialogResult = DialogResult.OK
+                        End If
+                    End Sub)
+        Dim made As String = Path.GetFileName(Directory.GetFiles(d).Single(Function(f) Not {"part one.mp4", "part two.mp4"}.Contains(Path.GetFileName(f))))
+        Assert.Equal(4, CInt(scalar("SELECT length FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = '" & made & "'")))
+    End Sub
+
+    'Issue 28: the player's GIF tool (the clip creator, type 6) makes an animated GIF of the marked part at
+    'the width and height chosen in it, in the GIF folder of the settings; the tool stays open
+    <Fact>
+    Public Sub ClipCreatorMakesAnAnimatedGIFOfTheChosenSize()
+        Dim d As String = importVideos("gif", 4, "wave.mp4")
+        clickThumbnail(videoID(d, "wave.mp4"))
+        markPart(1, 3)
+        Dim gif As String = Path.Combine(d, "wave.gif")
+        p.Run(Sub() setConfigValueByParam("animatedgiffolder", d, Nothing, False, False))
+        withDialogs(Sub() Player.doMouseButtonAction(FullScreenToggleMouseClickActions.showGIFcreator),
+                    Sub(f)
+                        If TypeOf f Is frmClipCreator Then
+                            Dim c As frmClipCreator = CType(f, frmClipCreator)
+                            'it opens at the video's size
+                            Assert.Equal("160 120", c.nGIFWidth.Value & " " & c.nGIFHeight.Value)
+                            c.nGIFWidth.Value = 80
+                            c.nGIFHeight.Value = 40
+                            SettingsTests.ClickOn(c.cbGo)
+                            Dim tm As New Timer With {.Interval = 200}
+                            AddHandler tm.Tick, Sub()
+                                                    If File.Exists(gif) AndAlso c.cbClose.Enabled AndAlso Not Application.OpenForms.OfType(Of frmEZFPMessageBox).Any(Function(b) b.Visible) Then
+                                                        tm.Dispose()
+                                                        c.Close()
+                                                    End If
+                                                End Sub
+                            tm.Start()
+                        Else
+                            'the message that the GIF was made
+                            f.DialogResult = DialogResult.OK
+                        End If
+                    End Sub)
+        Using g As Drawing.Image = getIMGFromStream(gif)
+            Assert.Equal("80 40", g.Width & " " & g.Height)
+            Assert.True(g.GetFrameCount(Drawing.Imaging.FrameDimension.Time) > 1)
+        End Using
+    End Sub
+
+    'Issue 28: the player's MP3 tool (the clip creator, type 3) extracts the sound of the marked part to an
+    'MP3 next to the video
+    <Fact>
+    Public Sub MP3IsExtractedFromThePlayer()
+        Dim d As String = importVideos("mp3", 4, "song.mp4")
+        clickThumbnail(videoID(d, "song.mp4"))
+        markPart(1, 3)
+        withDialogs(Sub() Player.doMouseButtonAction(FullScreenToggleMouseClickActions.showMP3creator),
+                    Sub(f)
+                        If TypeOf f Is frmClipCreator Then
+                            SettingsTests.ClickOn(CType(f, frmClipCreator).cbGo)
+                        Else
+                            'the message that the MP3 was made, the offer to add MP3s to the library
+                            f.DialogResult = DialogResult.OK
+                        End If
+                    End Sub)
+        Dim psi As New ProcessStartInfo("ffprobe", "-v error -show_entries format=duration:stream=codec_name -of csv=p=0 """ & Path.Combine(d, "song.mp3") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using pr As Process = Process.Start(psi)
+            Dim info() As String = pr.StandardOutput.ReadToEnd.Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+            pr.WaitForExit()
+            Assert.Equal("mp3", info(0))
+            Assert.InRange(Val(info(1)), 1.8, 2.3)
+        End Using
     End Sub
 
     'The stand-in's double click on the video, as the control raises it
