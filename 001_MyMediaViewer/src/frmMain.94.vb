@@ -494,7 +494,7 @@ Partial Public Class frmMain
                 ' A missing single root leaves totalFolders empty, so it takes the
                 ' no-subfolder path below.
                 If Directory.Exists(l_videoFolderInfo.totalRootFolders(0)) = True Then
-                    l_videoFolderInfo.totalFolders = Directory.GetDirectories(l_videoFolderInfo.totalRootFolders(0)).ToList
+                    l_videoFolderInfo.totalFolders = Directory.GetDirectories(getNativePath(l_videoFolderInfo.totalRootFolders(0))).ToList
                 End If
 
                 Select Case l_videoFolderInfo.totalFolders.Count

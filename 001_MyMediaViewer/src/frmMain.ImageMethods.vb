@@ -254,7 +254,7 @@ Partial Public Class frmMain
                         ' "C:\Pics\a\b\" count, while "C:\Pics\" does not.
                         .CommandText = "SELECT DISTINCT fullpath FROM movies where categoryid = @categoryid AND fullpath LIKE @fpath1 AND fullpath <> @fpath2"
                         .Parameters.Add("@categoryid", SqlDbType.Int).Value = categoryid
-                        .Parameters.Add("@fpath1", SqlDbType.NVarChar, 255).Value = fpath & "%"
+                        .Parameters.Add("@fpath1", SqlDbType.NVarChar, 255).Value = getNativePath(fpath) & "%"
                         .Parameters.Add("@fpath2", SqlDbType.NVarChar, 255).Value = fpath
                     End With
                     conn2.Open()

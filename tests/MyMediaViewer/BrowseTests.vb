@@ -206,6 +206,25 @@ Public Class BrowseTests
         Assert.Contains("navsub", page())
     End Sub
 
+    '13: the folder that Home counts and the folder page lists are the folder its videos are stored under
+    <Fact>
+    Public Sub CategoryCountsAndShowsItsSubfolder()
+        Dim d As String = p.NewFolder("nature")
+        makeVideo(Path.Combine(d, "nature root.mp4"))
+        Directory.CreateDirectory(Path.Combine(d, "birds"))
+        makeVideo(Path.Combine(d, "birds", "bird one.mp4"), "testsrc=duration=2")
+        makeVideo(Path.Combine(d, "birds", "bird two.mp4"), "testsrc=duration=3")
+        addFolder(d)
+        navigate(Sub() M.doMovieNavigate(33))
+        Dim catnum As String = Text.RegularExpressions.Regex.Match(page(), "data-catnum=""(\d+)"">" & Path.GetFileName(d) & "<").Groups(1).Value
+        Assert.Contains("id='cat_" & catnum & "_cnt'>2 folders<", page())
+
+        navigate(Sub() M.doShowVideoByCategory(-1, Path.GetFileName(d)))
+        Dim sub_ As Integer = p.Run(Function() l_videoFolderInfo.totalFolders.FindIndex(Function(f) f.EndsWith("birds")))
+        navigate(Sub() M.doNavigateVideoFolder(sub_, 0, "", 0, 1))
+        Assert.Equal({"bird one", "bird two"}, pageVideos().OrderBy(Function(s) s).ToArray)
+    End Sub
+
     '14: favourites, most viewed and watch later each list only their videos
     <Fact>
     Public Sub SpecialListsShowTheirVideos()
