@@ -223,10 +223,10 @@ Partial Public Class frmMain
     Private Sub exportVidThumbSelectionImages()
         ' Files are written only when missing, so an existing file is never replaced.
         If Not File.Exists(LocalAppDataTempFolder & "\scene1.jpg") Then
-            My.Resources.scene1.Save(LocalAppDataTempFolder & "\scene1.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            My.Resources.scene1.Save(getNativePath(LocalAppDataTempFolder & "\scene1.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         End If
         If Not File.Exists(LocalAppDataTempFolder & "\scene4.jpg") Then
-            My.Resources.scene4.Save(LocalAppDataTempFolder & "\scene4.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            My.Resources.scene4.Save(getNativePath(LocalAppDataTempFolder & "\scene4.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         End If
     End Sub
 

@@ -151,11 +151,11 @@ Partial Public Class frmMain
         Dim optVal As New StringBuilder()
         If EZFP_WMP_INSTALLED Then
             optVal.Append(EZFPDefaultPlayer & UDELIM)
-            If Not File.Exists(LocalAppDataTempFolder & "\default.png") Then My.Resources.ezfplogo16.Save(LocalAppDataTempFolder & "\default.png", ImageFormat.Png)
+            If Not File.Exists(LocalAppDataTempFolder & "\default.png") Then My.Resources.ezfplogo16.Save(getNativePath(LocalAppDataTempFolder & "\default.png"), ImageFormat.Png)
         End If
         optVal.Append(EZFPMPlayer)
         ' The file name has to equal the option text for the dropdown to show this icon.
-        If Not File.Exists(LocalAppDataTempFolder & "\Mplayer plugin.png") Then My.Resources.mplayer.Save(LocalAppDataTempFolder & "\Mplayer plugin.png", ImageFormat.Png)
+        If Not File.Exists(LocalAppDataTempFolder & "\Mplayer plugin.png") Then My.Resources.mplayer.Save(getNativePath(LocalAppDataTempFolder & "\Mplayer plugin.png"), ImageFormat.Png)
         For Each p As KeyValuePair(Of String, customVideoPlayerSettings) In g_customVideoPlayerSettings
             If optVal.Length > 0 Then optVal.Append(UDELIM)
             optVal.Append(p.Value.mediaplayername)
@@ -169,11 +169,11 @@ Partial Public Class frmMain
                         Using bmp As New Bitmap(16, 16)
                             Using g As Graphics = Graphics.FromImage(bmp)
                                 g.DrawImage(frmSettings.imlVideoPlayers.Images(frmSettings.imlVideoPlayers.Images.IndexOfKey(p.Value.exename)), 0, 0, 16, 16)
-                                bmp.Save(LocalAppDataTempFolder & "\" & p.Value.mediaplayername & ".png", ImageFormat.Png)
+                                bmp.Save(getNativePath(LocalAppDataTempFolder & "\" & p.Value.mediaplayername & ".png"), ImageFormat.Png)
                             End Using
                         End Using
                     Else
-                        frmSettings.imlVideoPlayers.Images(frmSettings.imlVideoPlayers.Images.IndexOfKey(p.Value.exename)).Save(LocalAppDataTempFolder & "\" & p.Value.mediaplayername & ".png", ImageFormat.Png)
+                        frmSettings.imlVideoPlayers.Images(frmSettings.imlVideoPlayers.Images.IndexOfKey(p.Value.exename)).Save(getNativePath(LocalAppDataTempFolder & "\" & p.Value.mediaplayername & ".png"), ImageFormat.Png)
                     End If
                 End If
             Catch ex As Exception

@@ -308,7 +308,7 @@ Partial Public Class frmMain
                                             Using ms As MemoryStream = New MemoryStream(DataArray)
                                                 Using _thumbnail As Image = Image.FromStream(ms)
                                                     If Not IsNothing(_thumbnail) Then
-                                                        _thumbnail.Save(videoScenePath, Imaging.ImageFormat.Jpeg)
+                                                        _thumbnail.Save(getNativePath(videoScenePath), Imaging.ImageFormat.Jpeg)
 
                                                     End If
                                                 End Using

@@ -78,7 +78,7 @@ Partial Public Class frmSettings
                         ' This thumbnail goes to the path in EZFP_THUMBNAIL_MP3_LOCAL rather than
                         ' to the graphics folder.
                         KillFiles(EZFP_THUMBNAIL_MP3_LOCAL, False)
-                        oBitmap.Save(EZFP_THUMBNAIL_MP3_LOCAL, System.Drawing.Imaging.ImageFormat.Png)
+                        oBitmap.Save(getNativePath(EZFP_THUMBNAIL_MP3_LOCAL), System.Drawing.Imaging.ImageFormat.Png)
                     End Using
 
 
@@ -410,11 +410,11 @@ Partial Public Class frmSettings
                     ' These two sprites are not recoloured, so they are written only when missing
                     ' and otherwise left as they are.
                     If Not File.Exists(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-light.png") Then
-                        My.Resources.ezfploading_light.Save(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-light.png", System.Drawing.Imaging.ImageFormat.Png)
+                        My.Resources.ezfploading_light.Save(getNativePath(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-light.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End If
 
                     If Not File.Exists(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-dark.png") Then
-                        My.Resources.ezfploading_dark.Save(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-dark.png", System.Drawing.Imaging.ImageFormat.Png)
+                        My.Resources.ezfploading_dark.Save(getNativePath(LocalAppDataFolder & "\plugins\jquery.animateSprite\ezfploading-dark.png"), System.Drawing.Imaging.ImageFormat.Png)
                     End If
 
                     createFilterRatingIcons()
@@ -422,7 +422,7 @@ Partial Public Class frmSettings
                     ' This image is not recoloured, yet it is written on every header background
                     ' update, replacing any existing file. The colorbox images folder must exist
                     ' for Save to succeed.
-                    My.Resources.controls.Save(LocalAppDataFolder & "\plugins\colorbox\images\controls.png", System.Drawing.Imaging.ImageFormat.Png)
+                    My.Resources.controls.Save(getNativePath(LocalAppDataFolder & "\plugins\colorbox\images\controls.png"), System.Drawing.Imaging.ImageFormat.Png)
 
                     updateEZFPColorPalette()
 

@@ -150,7 +150,7 @@ Partial Module module2
                 Dim f As String = LocalAppDataFolder & "\graphics\" & l_pluginIcons(i)
                 If Not File.Exists(f) Then
                     If Not Directory.Exists(LocalAppDataFolder & "\graphics") Then Directory.CreateDirectory(LocalAppDataFolder & "\graphics")
-                    icons(i).Save(f, Imaging.ImageFormat.Png)
+                    icons(i).Save(getNativePath(f), Imaging.ImageFormat.Png)
                 End If
             Catch ex As Exception
             End Try

@@ -906,10 +906,10 @@ Partial Module module2
                     If Not IsNothing(codec) AndAlso img.RawFormat.Guid = ImageFormat.Jpeg.Guid Then
                         Using ep As New EncoderParameters(1)
                             ep.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, 100L)
-                            img.Save(tmpFile, codec, ep)
+                            img.Save(getNativePath(tmpFile), codec, ep)
                         End Using
                     ElseIf Not IsNothing(codec) Then
-                        img.Save(tmpFile, codec, Nothing)
+                        img.Save(getNativePath(tmpFile), codec, Nothing)
                     Else
                         Return False
                     End If

@@ -278,6 +278,9 @@ Public Class BrowseTests
         End While
         Assert.True(p.Run(Function() getRecordCountBySQL("videoscenes", "videoid = " & id)) >= 2)
         Assert.Contains("window.external.doVideoScenes_Play", page("videoscenes.htm"))
+        'The page's frames are files of the scenes cache (GDI+ writes them at the native path)
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(p.Folder, "cache", "video_scenes", CStr(id)), "*.jpg", SearchOption.AllDirectories))
+        Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
     End Sub
 
     '15: hovering a thumbnail makes its preview with ffmpeg

@@ -31,6 +31,10 @@ Public Class ProgramFixture
             Directory.CreateDirectory(Path.Combine(Folder, "plugins", "mtn"))
             File.Copy(Path.Combine(build, "mtn.exe"), Path.Combine(Folder, "plugins", "mtn", "mtn.exe"))
         End If
+        'The plugin folders the build makes beside the program (MakePluginFolders)
+        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images")}
+            Directory.CreateDirectory(Path.Combine(Folder, "plugins", d))
+        Next
         uiThread = New Thread(AddressOf programThread)
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.IsBackground = True

@@ -31,6 +31,10 @@ Public Class ProgramProcess
             Directory.CreateDirectory(Path.Combine(Folder, "plugins", "mtn"))
             File.Copy(Path.Combine(build, "mtn.exe"), Path.Combine(Folder, "plugins", "mtn", "mtn.exe"))
         End If
+        'The plugin folders the build makes beside the program (MakePluginFolders)
+        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images")}
+            Directory.CreateDirectory(Path.Combine(Folder, "plugins", d))
+        Next
         'frmSplash only checks that it is there
         File.WriteAllText(Path.Combine(Folder, "sqlceca40.dll"), "placeholder")
         Dim config As String = File.ReadAllText(Path.Combine(build, "MyMediaViewer.exe.config"))
