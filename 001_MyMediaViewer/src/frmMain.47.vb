@@ -53,7 +53,7 @@ Partial Public Class frmMain
             If frmSettings.OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 appcommand = frmSettings.OpenFileDialog1.FileName
                 ' Choosing the application's own viewer counts as no choice.
-                If appcommand.Equals(LocalAppDataFolder & "\EazyFlixPix.exe") Then
+                If appcommand.Equals(getNativePath(LocalAppDataFolder & "\EazyFlixPix.exe")) Then
                     appcommand = ""
                 End If
                 ' A name still containing "*" means the default *.exe pattern was accepted without

@@ -41,7 +41,7 @@ Partial Public Class frmMain
 
                         ' Picking the program's own executable from the local app data folder
                         ' is treated as no choice.
-                        If playerexename.Equals(LocalAppDataFolder & "\EazyFlixPix.exe") Then playerexename = ""
+                        If playerexename.Equals(getNativePath(LocalAppDataFolder & "\EazyFlixPix.exe")) Then playerexename = ""
 
                         ' The dialog is preset to *.exe, so a name that still contains * means
                         ' no real file was picked. An empty name, including one cleared by the

@@ -401,7 +401,7 @@ Partial Public Class frmSettings
 
         ' The application's own executable is rejected as an external player. The match is exact
         ' and case-sensitive against this one path.
-        If newexename.Equals(LocalAppDataFolder & "\EazyFlixPix.exe") Then
+        If newexename.Equals(getNativePath(LocalAppDataFolder & "\EazyFlixPix.exe")) Then
             newexename = ""
         End If
         Return newexename

@@ -112,7 +112,7 @@ Public Class LaunchTests
     Public Sub SlideshowSwitchOnlySaysItWasRemoved()
         Using prog As New ProgramProcess
             Dim p As Process = prog.Start("-slideshow")
-            Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^MyMediaViewer$").Any, 60), "no message" & vbLf & prog.Printed)
+            Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^EazyFlixPix$").Any, 60), "no message" & vbLf & prog.Printed)
             ProgramProcess.Click(ProgramProcess.Windows("^OK$").Last, 10, 10)
             Assert.True(p.WaitForExit(30000), "the program did not end")
             Assert.False(File.Exists(prog.FilePath("temp", "videolibrary.htm")))

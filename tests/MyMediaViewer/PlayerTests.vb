@@ -254,6 +254,19 @@ Public Class PlayerTests
         End Try
     End Sub
 
+    'Job 31: the program's own file (the build's EazyFlixPix.exe) chosen in "Play with > Choose" is no
+    'player: none is added or started
+    <Fact>
+    Public Sub PlayWithChoosingTheProgramItselfAddsNoPlayer()
+        Dim d As String = importVideos("playself", 2, "self.mp4")
+        Dim exe As String = Path.Combine(p.Folder, "EazyFlixPix.exe")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EazyFlixPix.exe"), exe, True)
+        selectVideos(videoID(d, "self.mp4"))
+        LibraryTests.Answering(p, Sub() M.PlayVideoCustom_OnClick(New ToolStripMenuItem With {.Tag = "SYS:CHOOSE"}, EventArgs.Empty),
+                               LibraryTests.ChooseFiles(p.Run(Function() Forms.frmSettings.OpenFileDialog1), exe))
+        Assert.Equal(0, CInt(scalar("SELECT COUNT(*) FROM customplayersettings WHERE exename = '" & exe & "'")))
+    End Sub
+
     'Job 32: in the player, the start and end marks and "create clip" make a bookmark of the video with
     'its thumbnail; the video's clips page lists it and a click on it plays the video from its start to
     'its end

@@ -5,9 +5,9 @@ Imports System.Xml.Linq
 Imports System.Text.RegularExpressions
 Imports Ionic.Zip
 
-'EazyFlixPix run as a program, `mono MyMediaViewer.exe <arguments>` in a program folder of its own as
+'EazyFlixPix run as a program, `mono EazyFlixPix.exe <arguments>` in a program folder of its own as
 'the README starts it, for what only a real start shows: frmSplash's command line, a second copy and
-'the end of the program. The servers of MyMediaViewer.exe.config point at a closed port on
+'the end of the program. The servers of EazyFlixPix.exe.config point at a closed port on
 '127.0.0.1. Windows and keys go through xdotool on the test's X display.
 Public Class ProgramProcess
     Implements IDisposable
@@ -23,7 +23,7 @@ Public Class ProgramProcess
         For Each f As String In Directory.GetFiles(build)
             Dim name As String = Path.GetFileName(f)
             If name.StartsWith("xunit", StringComparison.OrdinalIgnoreCase) OrElse name.StartsWith("EazyFlixPix.Tests") Then Continue For
-            If name.EndsWith(".dll") OrElse {"MyMediaViewer.exe", "PriveVan.exe", "EZFPUtility.exe", "EazyImageThumbnailGenerator.exe"}.Contains(name) Then
+            If name.EndsWith(".dll") OrElse {"EazyFlixPix.exe", "PriveVan.exe", "EZFPUtility.exe", "EazyImageThumbnailGenerator.exe"}.Contains(name) Then
                 File.Copy(f, Path.Combine(Folder, name))
             End If
         Next
@@ -37,8 +37,8 @@ Public Class ProgramProcess
         Next
         'frmSplash only checks that it is there
         File.WriteAllText(Path.Combine(Folder, "sqlceca40.dll"), "placeholder")
-        Dim config As String = File.ReadAllText(Path.Combine(build, "MyMediaViewer.exe.config"))
-        File.WriteAllText(Path.Combine(Folder, "MyMediaViewer.exe.config"), Regex.Replace(config, "(<value>)https?://[^/<]+/", "$1http://127.0.0.1:9/"))
+        Dim config As String = File.ReadAllText(Path.Combine(build, "EazyFlixPix.exe.config"))
+        File.WriteAllText(Path.Combine(Folder, "EazyFlixPix.exe.config"), Regex.Replace(config, "(<value>)https?://[^/<]+/", "$1http://127.0.0.1:9/"))
     End Sub
 
     Public Function FilePath(ParamArray names As String()) As String
@@ -47,7 +47,7 @@ Public Class ProgramProcess
 
     'Starts a copy of the program; it is killed at the end of the test if it is still running
     Public Function Start(ParamArray args As String()) As Process
-        Dim si As New ProcessStartInfo("mono", "MyMediaViewer.exe " & String.Join(" ", args.Select(Function(a) """" & a & """")))
+        Dim si As New ProcessStartInfo("mono", "EazyFlixPix.exe " & String.Join(" ", args.Select(Function(a) """" & a & """")))
         si.WorkingDirectory = Folder
         si.UseShellExecute = False
         si.RedirectStandardOutput = True

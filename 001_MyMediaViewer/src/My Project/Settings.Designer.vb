@@ -246,7 +246,7 @@ Namespace My
             End Set
         End Property
         
-        'Registration server (S43R7UbwSynranbl81Us0MTNb); runs and tests point it at 127.0.0.1 in MyMediaViewer.exe.config.
+        'Registration server (S43R7UbwSynranbl81Us0MTNb); runs and tests point it at 127.0.0.1 in EazyFlixPix.exe.config.
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("https://www.vendor.example/adminphp/ezfpregistration.php")>  _
