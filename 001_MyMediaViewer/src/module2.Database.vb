@@ -758,7 +758,7 @@ Partial Module module2
                 Case "1"
                     Process.Start(Application.ExecutablePath, "-restart")
                 Case "3"
-                    Process.Start(addSlash(Application.StartupPath) & "PriveVan.exe", "-update")
+                    Process.Start(getNativePath(addSlash(Application.StartupPath) & "PriveVan.exe"), "-update")
             End Select
         Catch ex As Exception
         End Try

@@ -4,7 +4,7 @@ Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
 'Jobs 1-4 (start, opening a video with EazyFlixPix, -database NAME, the other switches) and the end
-'of the program through the main menu: each test starts the program as a process (ProgramProcess),
+'of the program through the main menu and for an update (52): each test starts the program as a process (ProgramProcess),
 'because frmSplash reads its switches from the command line and End ends the process.
 Public Class LaunchTests
 
@@ -145,6 +145,39 @@ Public Class LaunchTests
             Assert.False(saved())
             Dim screenSize() As String = ProgramProcess.Xdotool("getdisplaygeometry").Split(" "c)
             Assert.Contains(ProgramProcess.Windows("EazyFlixPix$"), Function(x) ProgramProcess.Geometry(x).Size = New Size(CInt(screenSize(0)), CInt(screenSize(1))))
+        End Using
+    End Sub
+
+    'Job 52: Help > Check for updates > Update ends the program and starts PriveVan beside it, which installs
+    'the update server's newer version (EZFPUtility renames its EazyFlixPix.tmp)
+    <Fact>
+    Public Sub UpdateInstallsTheNewerVersionFromTheUpdateServer()
+        Using prog As New ProgramProcess, web As New WebServicesStandIn, pv As New PriveVanProgram
+            web.WriteFile("ezfpversion.txt", "99.9")
+            Dim config As String = File.ReadAllText(prog.FilePath("EazyFlixPix.exe.config"))
+            File.WriteAllText(prog.FilePath("EazyFlixPix.exe.config"), System.Text.RegularExpressions.Regex.Replace(config, "(""UpdateCheckServerURL""[^>]*>\s*<value>)[^<]*", "${1}" & web.URL))
+            File.Copy(pv.FilePath("PriveVan.exe.config"), prog.FilePath("PriveVan.exe.config"))
+            PriveVanProgram.MakeUpdateZip(Path.Combine(pv.ServerFolder, "ezfpclient_updates.zip"), "new")
+            pv.StartServer()
+            prog.SetUserSetting("BypassDBPrompt", "True")
+            Dim p As Process = prog.Start()
+            Assert.True(prog.WaitForMainWindow(p), prog.Printed)
+            'Help (the main window is maximized), then the fourth item of its menu
+            ProgramProcess.Click(Nothing, 241, 13)
+            Dim menu As String = Nothing
+            Assert.True(ProgramProcess.WaitFor(Function()
+                                                   menu = ProgramProcess.Windows("^$").FirstOrDefault(Function(w)
+                                                                                                        Dim r As Rectangle = ProgramProcess.Geometry(w)
+                                                                                                        Return r.X > 150 AndAlso r.X < 260 AndAlso r.Y > 15 AndAlso r.Y < 45 AndAlso r.Height > 100
+                                                                                                    End Function)
+                                                   Return menu IsNot Nothing
+                                               End Function, 15), "the menu did not open")
+            ProgramProcess.Click(menu, 40, 77)
+            Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^Update$").Any, 60), "no update offered" & vbLf & prog.Printed)
+            ProgramProcess.Click(ProgramProcess.Windows("^Update$").First, 20, 10)
+            Assert.True(p.WaitForExit(60000), "the program did not end")
+            Assert.True(ProgramProcess.WaitFor(Function() File.ReadAllText(prog.FilePath("EazyFlixPix.exe")) = "new", 60), "the update was not installed")
+            Assert.Equal("plugins new", File.ReadAllText(prog.FilePath("plugins", "readme.txt")))
         End Using
     End Sub
 
