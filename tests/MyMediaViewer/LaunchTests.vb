@@ -181,6 +181,22 @@ Public Class LaunchTests
         End Using
     End Sub
 
+    'The status bar's database name opens the database's folder in Explorer: the stand-in beside the
+    'program prints the folder and its listing, the database selected
+    <Fact>
+    Public Sub DatabaseNameShowsItsFolderInExplorer()
+        Using prog As New ProgramProcess
+            prog.SetUserSetting("BypassDBPrompt", "True")
+            Dim p As Process = prog.Start()
+            Assert.True(prog.WaitForMainWindow(p), prog.Printed)
+            'The database name is the last item of the status bar (the main window is maximized)
+            Dim screenSize() As String = ProgramProcess.Xdotool("getdisplaygeometry").Split(" "c)
+            ProgramProcess.Click(Nothing, CInt(screenSize(0)) - 60, CInt(screenSize(1)) - 14)
+            Assert.True(ProgramProcess.WaitFor(Function() prog.Printed.Contains(prog.Folder & vbLf & "  cache/" & vbLf), 30), prog.Printed)
+            Assert.Contains(vbLf & "* mmvdb.sdf" & vbLf, prog.Printed)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EndInTheMainMenuClosesTheProgram()
         Using prog As New ProgramProcess

@@ -23,7 +23,7 @@ Public Class ProgramProcess
         For Each f As String In Directory.GetFiles(build)
             Dim name As String = Path.GetFileName(f)
             If name.StartsWith("xunit", StringComparison.OrdinalIgnoreCase) OrElse name.StartsWith("EazyFlixPix.Tests") Then Continue For
-            If name.EndsWith(".dll") OrElse {"EazyFlixPix.exe", "PriveVan.exe", "EZFPUtility.exe", "EazyImageThumbnailGenerator.exe"}.Contains(name) Then
+            If name.EndsWith(".dll") OrElse {"EazyFlixPix.exe", "PriveVan.exe", "EZFPUtility.exe", "EazyImageThumbnailGenerator.exe", "explorer.exe"}.Contains(name) Then
                 File.Copy(f, Path.Combine(Folder, name))
             End If
         Next
