@@ -136,19 +136,19 @@ Public Class EZFP_Listview
         Else
             If IsNothing(e.Item.Tag) Then
                 If e.Item.Index Mod 2 = 0 Then
-                    e.SubItem.BackColor = backColorOddShows
-                    e.Item.BackColor = backColorOddShows
+                    If e.SubItem.BackColor <> backColorOddShows Then e.SubItem.BackColor = backColorOddShows
+                    If e.Item.BackColor <> backColorOddShows Then e.Item.BackColor = backColorOddShows
                 Else
-                    e.SubItem.BackColor = backColorEvenMovies
-                    e.Item.BackColor = backColorEvenMovies
+                    If e.SubItem.BackColor <> backColorEvenMovies Then e.SubItem.BackColor = backColorEvenMovies
+                    If e.Item.BackColor <> backColorEvenMovies Then e.Item.BackColor = backColorEvenMovies
                 End If
             Else
                 If e.Item.Index Mod 2 = 0 Then
-                    e.SubItem.BackColor = backColorOddShows
-                    e.Item.BackColor = backColorOddShows
+                    If e.SubItem.BackColor <> backColorOddShows Then e.SubItem.BackColor = backColorOddShows
+                    If e.Item.BackColor <> backColorOddShows Then e.Item.BackColor = backColorOddShows
                 Else
-                    e.SubItem.BackColor = backColorEvenMovies
-                    e.Item.BackColor = backColorEvenMovies
+                    If e.SubItem.BackColor <> backColorEvenMovies Then e.SubItem.BackColor = backColorEvenMovies
+                    If e.Item.BackColor <> backColorEvenMovies Then e.Item.BackColor = backColorEvenMovies
                 End If
             End If
 
@@ -157,15 +157,15 @@ Public Class EZFP_Listview
         End If
 
         If e.Item.Selected Then
-            e.SubItem.ForeColor = selectedTextColor
-            e.Item.ForeColor = selectedTextColor
+            If e.SubItem.ForeColor <> selectedTextColor Then e.SubItem.ForeColor = selectedTextColor
+            If e.Item.ForeColor <> selectedTextColor Then e.Item.ForeColor = selectedTextColor
         Else
             If e.Item.Index Mod 2 = 0 Then
-                e.SubItem.ForeColor = backColorItemsOdd
-                e.Item.ForeColor = backColorItemsOdd
+                If e.SubItem.ForeColor <> backColorItemsOdd Then e.SubItem.ForeColor = backColorItemsOdd
+                If e.Item.ForeColor <> backColorItemsOdd Then e.Item.ForeColor = backColorItemsOdd
             Else
-                e.SubItem.ForeColor = backColorItemsEven
-                e.Item.ForeColor = backColorItemsEven
+                If e.SubItem.ForeColor <> backColorItemsEven Then e.SubItem.ForeColor = backColorItemsEven
+                If e.Item.ForeColor <> backColorItemsEven Then e.Item.ForeColor = backColorItemsEven
             End If
         End If
 

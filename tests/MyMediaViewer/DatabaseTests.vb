@@ -110,6 +110,29 @@ Public Class DatabaseTests
         Assert.DoesNotContain(renamed, list)
     End Sub
 
+    'Issue 27: the database window's list (shown as at start-up) paints its rows and then rests: under Mono
+    'a colour set while a row paints made the row paint again, for ever, and the window stayed black
+    <Fact>
+    Public Sub DatabaseListPaintsAndRests()
+        Dim paints As Integer = 0
+        Dim counts As New List(Of Integer)
+        SettingsTests.AnswerDialogs(Of frmDatabase)(p, Sub(f)
+                                                           AddHandler f.lstvDatabases.DrawSubItem, Sub() paints += 1
+                                                           f.lstvDatabases.Invalidate()
+                                                           Dim tm As New Windows.Forms.Timer With {.Interval = 1000}
+                                                           AddHandler tm.Tick, Sub()
+                                                                                   counts.Add(paints)
+                                                                                   If counts.Count < 2 Then Return
+                                                                                   tm.Dispose()
+                                                                                   SettingsTests.ClickOn(f.cbCancel)
+                                                                               End Sub
+                                                           tm.Start()
+                                                       End Sub)
+        p.Run(Sub() switchEZFPDatabase(False))
+        Assert.True(counts(0) > 0)
+        Assert.Equal(counts(0), counts(1))
+    End Sub
+
     'Issue 3: the program's own SQL runs on the SQL CE stand-in: a SaveChanges insert (new tag category), an
     'EF Distinct (saved searches menu), an EF ToLower compare (deleting a saved search), the TOP (1) probe of
     'the picture search and a DELETE without FROM (tag images backup)
