@@ -233,8 +233,12 @@ Partial Module module2
         Next
     End Sub
 
+    ''' <summary>
+    ''' Opens the settings window on settingsPage, a settingsTab value (mysettingsPages); 100 opens it on
+    ''' the page settingsTab holds (tab 1 after a nested page was opened).
+    ''' </summary>
     Public Sub doMainProgramSettingsOptions(ByVal settingsPage As Integer)
-        frmMain.displaySettings(settingsPage, frmMain)
+        frmMain.displaySettings(If(settingsPage = 100, settingsTab, settingsPage), frmMain)
     End Sub
 
     ''' <summary>

@@ -199,6 +199,19 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    'Issue 29: Settings... of the program options (code 100) opens the settings window on the page settingsTab
+    'holds, without an error
+    <Fact>
+    Public Sub SettingsMenuOpensTheSettingsWindow()
+        Dim page As Integer = -1
+        AnswerDialogs(Of frmSettings)(p, Sub(f)
+                                             page = f.TabControl1.SelectedIndex
+                                             f.Close()
+                                         End Sub)
+        p.Run(Sub() ProgramFixture.Main.SettingsToolStripMenuItem.PerformClick())
+        Assert.Equal(p.Run(Function() settingsTab), page)
+    End Sub
+
     'Job 47 / issue 14: a colour chosen in Settings > Colors, saved as a theme and chosen again later paints
     'the windows in that colour, and the theme is what the database holds
     <Fact>
