@@ -354,7 +354,8 @@ Public Class frmAdvancedVideoSettings
         ' Closing is cancelled unless the application is exiting. The form is faded out and kept
         ' for reuse, which is why doLoadAndShowMe checks Visible.
         If g_ApplicationExit <= 0 Then
-            e.Cancel = True
+            ' Shown as a dialog it closes: Mono enables the windows its ShowDialog disabled only then.
+            e.Cancel = Not Me.Modal
             doToggleTopMostV3Player(True)
             doFadeOutForm(Me, False)
             If frmSettings.Visible Then

@@ -212,6 +212,32 @@ Public Class SettingsTests
         Assert.Equal(p.Run(Function() settingsTab), page)
     End Sub
 
+    'Issue 29: Video Settings > Player Settings: the MPlayer settings window opens, saves a change and closes,
+    'and the settings window can be used again (Mono enables the windows a dialog disabled when it closes)
+    <Fact>
+    Public Sub AdvancedVideoSettingsOpenAndSaveAChange()
+        Dim fontCache As Boolean = p.Run(Function() Fm.frmAdvancedVideoSettings.chkMplayerDisableFontConfig.Checked)
+        Dim settingsEnabled As Boolean = False
+        AnswerDialogs(Of frmAdvancedVideoSettings)(p, Sub(f)
+                                                          f.chkMplayerDisableFontConfig.Checked = Not fontCache
+                                                          ClickOn(f.cbClose)
+                                                      End Sub)
+        AnswerDialogs(Of frmSettings)(p, Sub(f)
+                                             ClickOn(f.cbAdvancedVideoSettings)
+                                             settingsEnabled = f.Enabled
+                                             'a disabled window would not close
+                                             f.Enabled = True
+                                             f.Close()
+                                         End Sub)
+        Try
+            p.Run(Sub() ProgramFixture.Main.displaySettings(Asc("X")))
+            Assert.Equal(CStr(Not fontCache), StoredConfig(p, "v3fontconfig"))
+            Assert.True(settingsEnabled)
+        Finally
+            p.Run(Sub() Fm.frmAdvancedVideoSettings.chkMplayerDisableFontConfig.Checked = fontCache)
+        End Try
+    End Sub
+
     'Job 47 / issue 14: a colour chosen in Settings > Colors, saved as a theme and chosen again later paints
     'the windows in that colour, and the theme is what the database holds
     <Fact>
