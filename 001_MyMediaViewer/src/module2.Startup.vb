@@ -79,7 +79,12 @@ Partial Module module2
             frmMain.doLoadSidebarPanelSettings()
             frmMain.toggleMainPanel(True, True)
             refreshVideoRecordset(False, True)
-            frmMain.doGenerateVideoPage("ALL", 1, "", False, False, "", 0, False)
+            ' A new library opens on the video category page, which shows the setup wizard.
+            If getFirstTimeUserParam(0) <> "3" Then
+                frmMain.doGenerateVideoCategoryPage()
+            Else
+                frmMain.doGenerateVideoPage("ALL", 1, "", False, False, "", 0, False)
+            End If
             If lastPanelView = "1" Then
                 frmMain.toggleMainPanel(False, True)
                 frmMain.doHomePictures()

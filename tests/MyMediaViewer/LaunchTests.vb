@@ -17,6 +17,8 @@ Public Class LaunchTests
             ProgramProcess.Click(ProgramProcess.Windows("^Show database selection prompt on startup$").First, 8, 21)
             ProgramProcess.Click(ProgramProcess.Windows("^Switch database$").First, 20, 15)
             Assert.True(prog.WaitForMainWindow(p), "no main window" & vbLf & prog.Printed)
+            'the first page of a new library is the setup wizard
+            Assert.True(ProgramProcess.WaitFor(Function() File.ReadAllText(prog.FilePath("temp", "videolibrary.htm")).Contains("smartwizard")))
             Assert.Equal(0, CInt(prog.Query("mmvdb.sdf", "SELECT COUNT(*) FROM movies")))
             Assert.Equal("True", prog.GetUserSetting("BypassDBPrompt"))
             p.Kill()
