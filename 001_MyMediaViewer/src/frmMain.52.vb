@@ -130,7 +130,7 @@ Partial Public Class frmMain
 
                     ' The remaining key name is parsed as a Windows Forms Keys value, which is a
                     ' virtual-key code, and mapped to the WPF Key that isKeyPressed is given.
-                    Dim mykey As Windows.Input.Key = Windows.Input.KeyInterop.KeyFromVirtualKey(k.ConvertFromString(s))
+                    Dim mykey As Windows.Input.Key = [Enum].Parse(GetType(Windows.Input.Key), k.ConvertFromString(s).ToString, True)
                     If isKeyPressed(mykey) Then
                         ' True means the hotkey matched and is down. This holds even for a cmd
                         ' with no case below, such as 4, where nothing is run.

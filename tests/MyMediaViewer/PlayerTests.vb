@@ -199,6 +199,30 @@ Public Class PlayerTests
         End Try
     End Sub
 
+    'A key pressed in the focused window as a user presses it: held for a tick of the main window's timer,
+    'which reads the player's shortcuts
+    Private Shared Sub pressKey(ByVal key As String)
+        ProgramProcess.Xdotool("keydown " & key)
+        Threading.Thread.Sleep(100)
+        ProgramProcess.Xdotool("keyup " & key)
+    End Sub
+
+    'Issue 29 (job 53): the player's shortcuts: Space pauses, Right seeks forward by the small step
+    <Fact>
+    Public Sub SpacePausesAndRightSeeksInThePlayer()
+        Dim d As String = importVideos("keys", 30, "keys.mp4")
+        clickThumbnail(videoID(d, "keys.mp4"))
+        ProgramProcess.Xdotool("windowfocus " & p.Run(Function() Player.Handle.ToInt64))
+        pressKey("space")
+        Assert.True(waitFor(Function() playState() = WMPPlayState.wmppsPaused))
+        Dim pos As Double = position()
+        Dim jump As Integer = p.Run(Function() CInt(Forms.frmSettings.nhkForwardSmall.Value))
+        pressKey("Right")
+        'one step, or two when the key was read on two ticks
+        Assert.True(waitFor(Function() position() >= pos + jump - 1))
+        Assert.InRange(position(), pos + jump - 1, pos + 2 * jump + 1)
+    End Sub
+
     'Rows selected on the page: the page reports each selected row, then the whole selection
     Private Sub selectVideos(ParamArray ids() As Integer)
         p.Run(Sub()
