@@ -139,7 +139,6 @@ Partial Class frmParseFilenameToTags
         'cbParseFilename
         '
         Me.cbParseFilename.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.cbParseFilename.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cbParseFilename.Dock = System.Windows.Forms.DockStyle.Right
         Me.cbParseFilename.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cbParseFilename.Image = My.Resources.Resources.ezfp_command_import

@@ -125,15 +125,7 @@ Public Class TagTests
                                                                  f.chkParseFilename.Checked = True
                                                                  f.cmboParseFolderLevel.Text = "1"
                                                                  f.chkParseFolder.Checked = True
-                                                                 'Windows closes the dialog of a button's DialogResult after its Click
-                                                                 'handler, Mono's Form.DialogResult closes it (and empties its list)
-                                                                 'before: here the handler alone sets the result, as it does anyway
-                                                                 f.cbParseFilename.DialogResult = DialogResult.None
-                                                                 Try
-                                                                     SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() f.cbParseFilename.PerformClick())
-                                                                 Finally
-                                                                     f.cbParseFilename.DialogResult = DialogResult.OK
-                                                                 End Try
+                                                                 SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() f.cbParseFilename.PerformClick())
                                                              End Sub, Sub() tagMenuItem("Parse filename...").PerformClick())
         Finally
             p.Run(Sub()
