@@ -711,6 +711,15 @@ Partial Module module2
     ''' closeMainForm closes frmMain first, so it saves its window state.
     ''' </summary>
     Public Sub cleanupAndUnload(ByVal restart As String, Optional ByVal closeMainForm As Boolean = True)
+        ' The main window's state and place are kept as closing it keeps them (frmMain_FormClosing).
+        Try
+            If bLoadInitComplete AndAlso Application.OpenForms.OfType(Of frmMain).Any Then
+                saveFormPositions()
+                If hasMainContainer Then frmMain.saveFormProps()
+            End If
+        Catch ex As Exception
+        End Try
+
         ' Timers and workers stop at 99.
         g_ApplicationExit = 99
 

@@ -159,21 +159,53 @@ Public Class LaunchTests
             Assert.True(ProgramProcess.WaitFor(Function() File.Exists(prog.FilePath("applog.txt")) AndAlso File.ReadAllText(prog.FilePath("applog.txt")).Contains("Startup complete"), 60))
             '-logupdate logs the start
             Assert.Contains("Starting App: ", File.ReadAllText(prog.FilePath("applog.txt")))
-            'Movies (the new window is the top one, maximized), then the last item of its menu, Exit
-            ProgramProcess.Click(Nothing, 42, 13)
-            Dim menu As String = Nothing
-            Assert.True(ProgramProcess.WaitFor(Function()
-                                                   menu = ProgramProcess.Windows("^$").FirstOrDefault(Function(w)
-                                                                                                        Dim r As Rectangle = ProgramProcess.Geometry(w)
-                                                                                                        Return r.X < 20 AndAlso r.Y > 15 AndAlso r.Y < 45 AndAlso r.Width < 400 AndAlso r.Height > 100
-                                                                                                    End Function)
-                                                   Return menu IsNot Nothing
-                                               End Function, 15), "the menu did not open")
-            ProgramProcess.Click(menu, 20, ProgramProcess.Geometry(menu).Height - 12)
+            clickExit(ProgramProcess.Windows("EazyFlixPix$").First)
             Assert.True(p.WaitForExit(60000), "the program did not end")
             'cleanupAndUnload ended it: the run is marked complete for the next start, the side panels kept
             Assert.Equal("1", prog.Query("mmvdb.sdf", "SELECT value1 FROM configsettings WHERE parameter = 'applifecycle'"))
             Assert.NotNull(prog.Query("mmvdb.sdf", "SELECT value1 FROM configsettings WHERE parameter = 'sidebarpanelsettings'"))
+        End Using
+    End Sub
+
+    'Movies in the main window win, then the last item of its menu, Exit
+    Private Shared Sub clickExit(win As String)
+        Dim main As Rectangle = ProgramProcess.Geometry(win)
+        ProgramProcess.Click(win, 42, 13)
+        Dim menu As String = Nothing
+        Assert.True(ProgramProcess.WaitFor(Function()
+                                               menu = ProgramProcess.Windows("^$").FirstOrDefault(Function(w)
+                                                                                                    Dim r As Rectangle = ProgramProcess.Geometry(w)
+                                                                                                    Return r.X - main.X < 20 AndAlso r.Y - main.Y > 15 AndAlso r.Y - main.Y < 45 AndAlso r.Width < 400 AndAlso r.Height > 100
+                                                                                                End Function)
+                                               Return menu IsNot Nothing
+                                           End Function, 15), "the menu did not open")
+        ProgramProcess.Click(menu, 20, ProgramProcess.Geometry(menu).Height - 12)
+    End Sub
+
+    'Issue 29 (job 55): Exit keeps the main window's place as closing the window does: a window moved and
+    'ended with Exit has its new place saved for the next start
+    <Fact>
+    Public Sub ExitKeepsTheWindowWhereItWasLeft()
+        Using prog As New ProgramProcess
+            prog.AddDatabase("mmvdb")
+            prog.SetUserSetting("BypassDBPrompt", "True")
+            'A main window saved as a window of 640 x 480 at 20, 30
+            For Each kv In {({"formview0", "0:0:0:0:0"}), ({"containerleft", "20"}), ({"containertop", "30"}), ({"containerwidth", "640"}), ({"containerheight", "480"})}
+                prog.Execute("mmvdb.sdf", "INSERT INTO configsettings (parameter, value1) VALUES (@0, @1)", kv(0), kv(1))
+            Next
+            Dim p As Process = prog.Start("-logupdate")
+            Assert.True(ProgramProcess.WaitFor(Function() File.Exists(prog.FilePath("applog.txt")) AndAlso File.ReadAllText(prog.FilePath("applog.txt")).Contains("Startup complete"), 120), prog.Printed)
+            Dim win As String = Nothing
+            Assert.True(ProgramProcess.WaitFor(Function()
+                                                   win = ProgramProcess.Windows("EazyFlixPix$").FirstOrDefault(Function(x) ProgramProcess.Geometry(x).Size = New Size(640, 480))
+                                                   Return win IsNot Nothing
+                                               End Function, 15))
+            'moved as a window manager moves it
+            ProgramProcess.Xdotool("windowmove " & win & " 200 150")
+            Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Geometry(win).Location = New Point(200, 150), 10))
+            clickExit(win)
+            Assert.True(p.WaitForExit(60000), "the program did not end")
+            Assert.Equal({"0:0:0:0:0", "200", "150", "640", "480"}, {"formview0", "containerleft", "containertop", "containerwidth", "containerheight"}.Select(Function(n) CStr(prog.Query("mmvdb.sdf", "SELECT value1 FROM configsettings WHERE parameter = @0", n))))
         End Using
     End Sub
 End Class
