@@ -65,7 +65,7 @@ Partial Public Class frmMain
                     ' compared before the main key is tested.
                     If isValidHotKey(hotKeyCheck, bCtrlKeyPressed, bShiftKeyPressed, bAltKeyPressed) Then
                         'get key from hotkey string
-                        Dim hkey As System.Windows.Input.Key = System.Windows.Input.KeyInterop.KeyFromVirtualKey(kc.ConvertFromString(hotKeyCheck))
+                        Dim hkey As System.Windows.Input.Key = [Enum].Parse(GetType(System.Windows.Input.Key), kc.ConvertFromString(hotKeyCheck).ToString, True)
                         If isKeyPressed(hkey) Then
                             Select Case ezfpFocusedWindow
                                 ' When the player is maximized, the close hotkey only leaves full
@@ -327,7 +327,7 @@ Partial Public Class frmMain
                                         hotKeyCheck = eachhotkey.Value.hotkey
                                         If isValidHotKey(hotKeyCheck, bCtrlKeyPressed, bShiftKeyPressed, bAltKeyPressed) Then
                                             'get key from hotkey string
-                                            Dim hkey As System.Windows.Input.Key = System.Windows.Input.KeyInterop.KeyFromVirtualKey(kc.ConvertFromString(hotKeyCheck))
+                                            Dim hkey As System.Windows.Input.Key = [Enum].Parse(GetType(System.Windows.Input.Key), kc.ConvertFromString(hotKeyCheck).ToString, True)
                                             If isKeyPressed(hkey) Then
                                                 Dim processname As String = eachhotkey.Value.exename
                                                 Dim moviepath As String = ""
