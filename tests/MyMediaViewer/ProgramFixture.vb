@@ -20,6 +20,9 @@ Public Class ProgramFixture
     Private startError As Exception
 
     Public Sub New()
+        'As the README's run line: Mono's WebBrowser takes its engine (the stand-in mono-webkit beside the
+        'tests) from this variable when a browser is made
+        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
         Folder = Path.Combine(Path.GetTempPath(), "ezfp-tests", Guid.NewGuid.ToString("N"), "EazyFlixPix")
         Directory.CreateDirectory(Folder)
         'The programs the code starts live beside the exe: copy them into the program folder

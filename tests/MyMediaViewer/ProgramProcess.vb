@@ -49,6 +49,7 @@ Public Class ProgramProcess
         si.RedirectStandardOutput = True
         si.RedirectStandardError = True
         si.EnvironmentVariables("MONO_IOMAP") = "all"
+        si.EnvironmentVariables("MONO_BROWSER_ENGINE") = "webkit"
         Dim p As Process = Process.Start(si)
         AddHandler p.OutputDataReceived, AddressOf collect
         AddHandler p.ErrorDataReceived, AddressOf collect
