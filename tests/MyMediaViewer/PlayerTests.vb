@@ -99,31 +99,16 @@ Public Class PlayerTests
         Return cond()
     End Function
 
-    'Runs what the page calls as the pages it shows load; a command it queues for the navigation timer
-    '(doMovieNavigate) runs on the program's thread before this returns
+    'Runs what the page calls; a command it queues for the navigation timer (doMovieNavigate) runs on
+    'the program's thread before this returns
     Private Sub navigate(ByVal a As Action)
-        Dim tm As Timer = p.Run(Function() pagesLoad())
-        Try
-            p.Run(a)
-            Dim t As Timer = CType(GetType(frmMain).GetProperty("tmrNavMovies", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M), Timer)
-            Dim until As Date = Now.AddSeconds(60)
-            While p.Run(Function() t.Enabled OrElse New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "tmrNavMovies_Tick")) AndAlso Now < until
-                Threading.Thread.Sleep(100)
-            End While
-        Finally
-            p.Run(Sub() tm.Dispose())
-        End Try
+        p.Run(a)
+        Dim t As Timer = CType(GetType(frmMain).GetProperty("tmrNavMovies", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M), Timer)
+        Dim until As Date = Now.AddSeconds(60)
+        While p.Run(Function() t.Enabled OrElse New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "tmrNavMovies_Tick")) AndAlso Now < until
+            Threading.Thread.Sleep(100)
+        End While
     End Sub
-
-    'Mono's browser has no engine and raises no DocumentCompleted: a timer of the program's thread (it
-    'ticks in the program's loops that wait for a page) ends the wait for the page (bWebWait) as the
-    'browsers' DocumentCompleted handlers do. Dispose it when the step is over.
-    Private Shared Function pagesLoad() As Timer
-        Dim tm As New Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub() bWebWait = False
-        tm.Start()
-        Return tm
-    End Function
 
     Private Function playState() As WMPPlayState
         Return p.Run(Function() Player.mvplayer.playState)
@@ -327,7 +312,6 @@ Public Class PlayerTests
             Assert.Equal(one, p.Run(Function() EZFPGlobalMovieID))
             Assert.Equal(WMPPlayState.wmppsPlaying, playState())
             'rotation every second: the main window's timer goes on to the next video of the playlist
-            Dim tm As Timer = p.Run(Function() pagesLoad())
             Try
                 p.Run(Sub()
                           Player.nRotatePlaylist.Value = 1
@@ -340,7 +324,6 @@ Public Class PlayerTests
                 p.Run(Sub()
                           Player.chkRotatePlaylist.Checked = rotate
                           Player.nRotatePlaylist.Value = interval
-                          tm.Dispose()
                       End Sub)
             End Try
         Finally
@@ -348,16 +331,15 @@ Public Class PlayerTests
         End Try
     End Sub
 
-    'Runs action on the program's thread and answers each modal dialog it shows meanwhile with answer,
-    'as the pages it shows load: a timer of the program's thread ticks in the dialogs' modal loops too.
-    'After two minutes the dialogs still open are cancelled, so that none is left waiting.
+    'Runs action on the program's thread and answers each modal dialog it shows meanwhile with answer: a
+    'timer of the program's thread ticks in the dialogs' modal loops too. After two minutes the dialogs
+    'still open are cancelled, so that none is left waiting.
     Private Sub withDialogs(ByVal action As Action, ByVal answer As Action(Of Form))
         p.Run(Sub()
                   Dim handled As New List(Of Form)
                   Dim until As Date = Now.AddMinutes(2)
                   Dim tm As New Timer With {.Interval = 200}
                   AddHandler tm.Tick, Sub()
-                                          bWebWait = False
                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
                                               If Not f.Visible OrElse Not f.Modal Then Continue For
                                               If Now > until Then

@@ -89,8 +89,8 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            'A page the program waits for keeps its thread in a DoEvents loop (up to 4 s a page under Mono), which
-            'would take the quit message: the program ends from its own message loop
+            'A page the program waits for keeps its thread in a DoEvents loop, which would take the quit
+            'message: the program ends from its own message loop
             Dim until As Date = Now.AddSeconds(60)
             While Now < until AndAlso CBool(Main.Invoke(Function() New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "DoEvents")))
                 Thread.Sleep(250)
