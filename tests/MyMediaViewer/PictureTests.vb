@@ -44,13 +44,8 @@ Public Class PictureTests
                   M.doShowCategory(MyMediaViewer.My.MyProject.Forms.frmSettings.doCreateNewImageCategoryByFolder(d, False, "", True))
               End Sub)
         'A category of one folder opens that folder's pictures: the program navigates its picture page
-        'to the folder's "parsedata:" address, which IE reports to WebBrowser2_Navigating; Mono's
-        'browser reports no navigation, so the test reports it as IE would
+        'to the folder's "parsedata:" address, which the browser reports to WebBrowser2_Navigating
         Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalRootFolders.Count = 1 AndAlso addSlash(l_pictureFolderInfo.totalRootFolders(0)).Equals(addSlash(d), StringComparison.OrdinalIgnoreCase)), "category page")
-        p.Run(Sub()
-                  Dim url As String = setPNavData("SHOWIMGS", l_pictureFolderInfo.totalRootFolders(0), currentinavData.page, navData.backurl, "", 0, False, False)
-                  GetType(WebBrowser).GetMethod("OnNavigating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(M.WebBrowser2, {New WebBrowserNavigatingEventArgs(New Uri(url), "")})
-              End Sub)
         Assert.True(waitFor(p, Function() names.All(Function(n) tblPictures.Exists(Function(t) t.filename = n))), "picture page")
         'the page's thumbnails are made in the background
         Assert.True(waitFor(p, Function() thumbWorker.Count = 0), "thumbnails")
