@@ -486,7 +486,7 @@ Partial Public Class VideoSearch
     Private Sub loadPicTagPreset(Optional ByVal presetName As String = "")
         currentContentTagPreset = ""
         g_picturePresetKeywords.Clear()
-        wbMediaInfo.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('assignedkeywords').innerHTML = ''"))
+        execJSScript(wbMediaInfo, "document.getElementById('assignedkeywords').innerHTML = ''")
         If presetName <> "" And presetName <> "[new]" Then
             currentContentTagPreset = presetName
             Dim idxd As String = appendPreset & Trim(presetName)
@@ -500,7 +500,7 @@ Partial Public Class VideoSearch
     Private Sub loadVidTagPreset(Optional ByVal presetName As String = "")
         currentContentTagPreset = ""
         g_moviePresetKeywords.Clear()
-        wbMediaInfo.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('assignedkeywords').innerHTML = ''"))
+        execJSScript(wbMediaInfo, "document.getElementById('assignedkeywords').innerHTML = ''")
         If presetName <> "" And presetName <> "[new]" Then
             currentContentTagPreset = presetName
             Dim idxd As String = appendPreset & Trim(presetName)

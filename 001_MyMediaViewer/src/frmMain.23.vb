@@ -435,7 +435,7 @@ Partial Public Class frmMain
         If g_videoDisplayObject.lastPageID > -1 Then
             ' Scrolls back to the last viewed item only when it is off screen. Script errors are
             ' swallowed.
-            WebBrowser1.Document.Window.DomWindow.execScript("try{var pElement = document.getElementById(""" + CStr(g_videoDisplayObject.lastPageID) + "_mvtable""); if (!isScrolledIntoView(pElement)){scrollElementIntoViewFast('#" + CStr(g_videoDisplayObject.lastPageID) + "_target', 100);}}catch(e){}")
+            execJSScript(WebBrowser1, "try{var pElement = document.getElementById(""" + CStr(g_videoDisplayObject.lastPageID) + "_mvtable""); if (!isScrolledIntoView(pElement)){scrollElementIntoViewFast('#" + CStr(g_videoDisplayObject.lastPageID) + "_target', 100);}}catch(e){}", True)
         End If
     End Sub
 

@@ -487,7 +487,7 @@ Partial Public Class frmMain
         ' Focus goes back to the grid only when neither the full picture view nor the embedded
         ' player is showing, so it is not taken from them.
         If Not frmMaxPic.Visible And Not frmEmbeddedWMP.Visible Then
-            WebBrowser1.Document?.Window.DomWindow.execScript("window.focus()")
+            execJSScript(WebBrowser1, "window.focus()", True)
         End If
 
     End Sub

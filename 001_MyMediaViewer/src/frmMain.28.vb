@@ -469,9 +469,9 @@ Partial Public Class frmMain
             ' The normal path always scrolls to the item. When forced, or when list selection
             ' events are bypassed, it scrolls only if the item is not already in view.
             If Not bForce And Not bBypassListSelectionEvent Then
-                WebBrowser1.Document.Window.DomWindow.execScript("try{scrollElementIntoView('#" & url & "_target', 100);}catch(e){}") 'select first item
+                execJSScript(WebBrowser1, "try{scrollElementIntoView('#" & url & "_target', 100);}catch(e){}", True) 'select first item
             Else
-                WebBrowser1.Document.Window.DomWindow.execScript("try{var pElement = document.getElementById(""" & movieID & "_mvtable""); if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & url & "_target', 100);}}catch(e){}")
+                execJSScript(WebBrowser1, "try{var pElement = document.getElementById(""" & movieID & "_mvtable""); if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & url & "_target', 100);}}catch(e){}", True)
             End If
         End If
 

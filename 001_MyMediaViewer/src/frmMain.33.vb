@@ -247,7 +247,7 @@ Partial Public Class frmMain
                         ' area is then blanked, so no single file's keywords appear.
                         loadAssignedKeywords("", g_movieInfoKeywords, searchCrit, frmMediaInfo.wbMediaInfo, 2, True, False, "", False)
                         frmMediaInfo.doInitCastPage(1, "[NONE]", g_movieInfoKeywords)
-                        frmMediaInfo.wbMediaInfo.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('assignedkeywords').innerHTML = ''"))
+                        execJSScript(frmMediaInfo.wbMediaInfo, "document.getElementById('assignedkeywords').innerHTML = ''")
                         frmMediaInfo.txtMediaDetails.Text = ""
 
                         Dim sbf As New StringBuilder

@@ -247,7 +247,7 @@ Partial Public Class frmMain
 
                     ' A mixed selection has no single keyword set, so the assigned keyword list is
                     ' emptied.
-                    frmMediaInfo.wbMediaInfo.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('assignedkeywords').innerHTML = ''"))
+                    execJSScript(frmMediaInfo.wbMediaInfo, "document.getElementById('assignedkeywords').innerHTML = ''")
 
 
                     frmMediaInfo.txtMediaDetails.Text = ""

@@ -273,7 +273,7 @@ Partial Public Class frmMain
                 ' relies on this being the last index.
                 g_videoGridTotalItems = currId
 
-                WebBrowser1.Document?.Window.DomWindow.execScript(addExecScriptErrorHandling("doAddGridData(0);"))
+                execJSScript(WebBrowser1, "doAddGridData(0);")
 
                 g_EZFPMessage = frmEZFPProcessFiles.lvwProcessFiles.Items.Count & " video" & IIf(frmEZFPProcessFiles.lvwProcessFiles.Items.Count > 1, "s", "") & " deleted"
                 getMediaContentStats(2)

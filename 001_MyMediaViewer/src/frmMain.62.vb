@@ -436,12 +436,12 @@ Partial Public Class frmMain
                 ret = vPageHTML.ToString()
                 ret = Replace(ret, "\", "\\")
                 ret = Replace(Replace(ret, "'", "\'"), """", "\""")
-                WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('playlistmenudiv').innerHTML = '" & ret & "';"))
+                execJSScript(WebBrowser1, "document.getElementById('playlistmenudiv').innerHTML = '" & ret & "';")
 
                 ' WebBrowser3 holds its own copy of the playlist menu only while a playlist is
                 ' showing.
                 If bShowingPlaylist Then
-                    WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('playlistmenudiv').innerHTML = '" & ret & "';"))
+                    execJSScript(WebBrowser3, "document.getElementById('playlistmenudiv').innerHTML = '" & ret & "';")
                 End If
 
             Case 2
@@ -450,7 +450,7 @@ Partial Public Class frmMain
                 ret = vPageHTML.ToString()
                 ret = Replace(ret, "\", "\\")
                 ret = Replace(Replace(ret, "'", "\'"), """", "\""")
-                WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('searchmenudiv').innerHTML = '" & ret & "';"))
+                execJSScript(WebBrowser1, "document.getElementById('searchmenudiv').innerHTML = '" & ret & "';")
 
 
             Case 3
@@ -459,7 +459,7 @@ Partial Public Class frmMain
                 ret = vPageHTML.ToString()
                 ret = Replace(ret, "\", "\\")
                 ret = Replace(Replace(ret, "'", "\'"), """", "\""")
-                WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('searchmenudiv').innerHTML = '" & ret & "';"))
+                execJSScript(WebBrowser2, "document.getElementById('searchmenudiv').innerHTML = '" & ret & "';")
 
             Case 4
                 'slideshow (slideshow)
@@ -467,7 +467,7 @@ Partial Public Class frmMain
                 ret = vPageHTML.ToString()
                 ret = Replace(ret, "\", "\\")
                 ret = Replace(Replace(ret, "'", "\'"), """", "\""")
-                WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('slideshowmenudiv').innerHTML = '" & ret & "';"))
+                execJSScript(WebBrowser2, "document.getElementById('slideshowmenudiv').innerHTML = '" & ret & "';")
 
             Case 5
                 'run the quick search in the background worker

@@ -321,10 +321,10 @@ Partial Public Class frmMain
         domHTML = Replace(domHTML, "\", "\\")
         domHTML = Replace(Replace(domHTML, "'", "\'"), """", "\""")
         Dim execScript = "document.getElementById('tagmenudiv').innerHTML = '" & domHTML & "';"
-        WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+        execJSScript(WebBrowser1, execScript)
         ' WebBrowser3 gets the menu only while the clip or playlist view is showing.
         If bShowingPlaylist Or bShowingVideoClips Then
-            WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+            execJSScript(WebBrowser3, execScript)
         End If
         menuHTML.Clear()
         buildTagMenu(menuHTML, 1)
@@ -333,7 +333,7 @@ Partial Public Class frmMain
         domHTML = Replace(Replace(domHTML, "'", "\'"), """", "\""")
         execScript = "document.getElementById('tagmenudiv').innerHTML = '" & domHTML & "';"
         ' WebBrowser2 gets the menu built with mode 1 rather than mode 0.
-        WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+        execJSScript(WebBrowser2, execScript)
     End Sub
 
     Public Sub InitPlaylists()
@@ -343,9 +343,9 @@ Partial Public Class frmMain
         domHTML = Replace(domHTML, "\", "\\")
         domHTML = Replace(Replace(domHTML, "'", "\'"), """", "\""")
         Dim execScript = "document.getElementById('playlistmenudiv').innerHTML = '" & domHTML & "';"
-        WebBrowser1.Document?.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+        execJSScript(WebBrowser1, execScript)
         If bShowingPlaylist Or bShowingVideoClips Then
-            WebBrowser3.Document?.Window.DomWindow.execScript(addExecScriptErrorHandling(execScript))
+            execJSScript(WebBrowser3, execScript)
         End If
     End Sub
     Private Sub PlaylistMenuSettings(ByVal sender As Object, ByVal e As EventArgs)

@@ -217,8 +217,8 @@ Partial Public Class frmMain
 
                     doUpdateVideoClipObjectToCollection(key, 2)
 
-                    WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("removeIsotopeItem('" & key & "');"))
-                    frmEmbeddedWMP.WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("removeIsotopeItem('" & key & "');"))
+                    execJSScript(WebBrowser3, "removeIsotopeItem('" & key & "');")
+                    execJSScript(frmEmbeddedWMP.WebBrowser3, "removeIsotopeItem('" & key & "');")
                 End If
             Next idx
             selectedVideoClipKey = -1
@@ -277,10 +277,10 @@ Partial Public Class frmMain
                 ' The main browser is only updated when it lists playlists or clips; the embedded
                 ' player page is always updated.
                 If bShowingPlaylist Or bShowingVideoClips Then
-                    WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("removeIsotopeItem('" & g_ezfpVideoObject(key).clipid & "');"))
+                    execJSScript(WebBrowser3, "removeIsotopeItem('" & g_ezfpVideoObject(key).clipid & "');")
                 End If
 
-                frmEmbeddedWMP.WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("removeIsotopeItem('" & g_ezfpVideoObject(key).clipid & "');"))
+                execJSScript(frmEmbeddedWMP.WebBrowser3, "removeIsotopeItem('" & g_ezfpVideoObject(key).clipid & "');")
             End If
         Next idx
 
@@ -308,8 +308,8 @@ Partial Public Class frmMain
         End If
         ' The null check and try/catch let the call do nothing on a page that does not show this
         ' clip. Both the main page and the embedded player page are updated.
-        WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("try{var pElement = document.getElementById(""" & id & "_img"");if (pElement != null){pElement.src = """ & converted & """;}}catch(e){}"))
-        frmEmbeddedWMP.WebBrowser3.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("try{var pElement = document.getElementById(""" & id & "_img"");if (pElement != null){pElement.src = """ & converted & """;}}catch(e){}"))
+        execJSScript(WebBrowser3, "try{var pElement = document.getElementById(""" & id & "_img"");if (pElement != null){pElement.src = """ & converted & """;}}catch(e){}")
+        execJSScript(frmEmbeddedWMP.WebBrowser3, "try{var pElement = document.getElementById(""" & id & "_img"");if (pElement != null){pElement.src = """ & converted & """;}}catch(e){}")
     End Sub
     Public Sub updateClipThumbnailOnPage(clipid As String, id As String, isClip As Boolean)
         Dim converted As String

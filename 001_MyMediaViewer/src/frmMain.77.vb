@@ -523,26 +523,26 @@ Partial Public Class frmMain
         ' The menu's Tag names the browser that opened it. An unknown Tag does nothing.
         Select Case FolderPopUpMenu.Tag
             Case "wbFolderVids"
-                wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(true);"))
+                execJSScript(wbFolderVids, "expandcollapseAllNodes(true);")
             Case "wbFolderPics"
-                wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(true);"))
+                execJSScript(wbFolderPics, "expandcollapseAllNodes(true);")
             Case "wbTagsVids"
-                wbTagsVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(true);"))
+                execJSScript(wbTagsVids, "expandcollapseAllNodes(true);")
             Case "wbTagsPics"
-                wbTagsPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(true);"))
+                execJSScript(wbTagsPics, "expandcollapseAllNodes(true);")
         End Select
     End Sub
 
     Private Sub CollapseAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CollapseAllToolStripMenuItem.Click
         Select Case FolderPopUpMenu.Tag
             Case "wbFolderVids"
-                wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(false);"))
+                execJSScript(wbFolderVids, "expandcollapseAllNodes(false);")
             Case "wbFolderPics"
-                wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(false);"))
+                execJSScript(wbFolderPics, "expandcollapseAllNodes(false);")
             Case "wbTagsVids"
-                wbTagsVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(false);"))
+                execJSScript(wbTagsVids, "expandcollapseAllNodes(false);")
             Case "wbTagsPics"
-                wbTagsPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("expandcollapseAllNodes(false);"))
+                execJSScript(wbTagsPics, "expandcollapseAllNodes(false);")
         End Select
     End Sub
 #End Region

@@ -157,7 +157,7 @@ Partial Public Class frmMain
                     Dim dd As String = Replace(frmEZFPProcessFiles.dtpCreated.Value.ToShortDateString, "\", "\\")
                     dd = Replace(dd, "'", "\'")
                     dd = Replace(dd, """", "\""")
-                    WebBrowser2.Document.Window.DomWindow.execScript(module2.addExecScriptErrorHandling("try{$('." & pictureID & "_advdate').each(function(){$(this).html('" & dd & "');});}catch(e){}"))
+                    execJSScript(WebBrowser2, "try{$('." & pictureID & "_advdate').each(function(){$(this).html('" & dd & "');});}catch(e){}")
                     picturegrid_doUpdateData(pictureID, "filedate", frmEZFPProcessFiles.dtpCreated.Value, False)
                     ' The sort is applied again after every file, so the order stays current
                     ' during the loop.

@@ -444,9 +444,9 @@ Partial Public Class frmMain
         ' nothing.
         Select Case mediaType
             Case mediaTypes.movies
-                wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("doOpenFolderNodeInExplorer();"))
+                execJSScript(wbFolderVids, "doOpenFolderNodeInExplorer();")
             Case mediaTypes.pictures
-                wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("doOpenFolderNodeInExplorer();"))
+                execJSScript(wbFolderPics, "doOpenFolderNodeInExplorer();")
         End Select
 
     End Sub

@@ -193,7 +193,7 @@ Partial Public Class frmMain
 
     Public Sub videogrid_doAutoFitColumns()
         'make in-line call to setColumnWidthsToFit js function 
-        WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("doAutoFitColumns();"))
+        execJSScript(WebBrowser1, "doAutoFitColumns();")
     End Sub
 
     Public Sub videogrid_doGridToggleColumn(columnid As String, toggle As Integer)

@@ -122,7 +122,7 @@ Partial Public Class frmSettings
                 Call updateStarImageColor(url)
                 ' The random query string makes the page fetch the new star image instead of
                 ' reusing the cached one.
-                wbColorPicker.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('ezfpimagestar').src = 'ostar-on.png?" & getRnd(10000, True) & "';"))
+                execJSScript(wbColorPicker, "document.getElementById('ezfpimagestar').src = 'ostar-on.png?" & getRnd(10000, True) & "';")
                 Call doApplyColors()
             End If
             Exit Sub

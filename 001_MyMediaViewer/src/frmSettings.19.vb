@@ -331,7 +331,7 @@ Partial Public Class frmSettings
             setConfigValueByParam("recentlywatcheddays", txtRecentlyWatchedDays.Text, Nothing, False, False)
             ' Keeps the recently-watched button tooltip in the main browser in step with the saved
             ' number of days.
-            frmMain.WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('recentlywatched').title = 'Show recently watched in last " & txtRecentlyWatchedDays.Text & " days (Shift+R)';"))
+            execJSScript(frmMain.WebBrowser1, "document.getElementById('recentlywatched').title = 'Show recently watched in last " & txtRecentlyWatchedDays.Text & " days (Shift+R)';")
 
         End If
     End Sub

@@ -374,7 +374,7 @@ Partial Public Class frmSettings
             sScript = sScript + "             $(this).css('color', '#ffffff');"
             sScript = sScript + "         }); "
 
-            wbColorPicker.Document.Window.DomWindow.execScript(addExecScriptErrorHandling(sScript))
+            execJSScript(wbColorPicker, sScript)
         End If
     End Sub
 
