@@ -447,7 +447,8 @@ Partial Public Class frmMain
     End Sub
     Public Sub webnav(ByRef oWeb As EZFP_Webbrowser, url As String)
         Try
-            If oWeb.IsBusy = True Then
+            ' A browser that has shown no page yet is not loading one (Mono's WebBrowser counts it busy).
+            If oWeb.IsBusy = True AndAlso oWeb.ReadyState <> WebBrowserReadyState.Uninitialized Then
                 Dim startDt As Date = Now
                 While oWeb.IsBusy = True
                     Dim elapsed As TimeSpan = Now.Subtract(startDt)
