@@ -290,6 +290,37 @@ Public Class LibraryTests
         Assert.Equal(1, count("pictures", "filename = 'frog.jpg' AND fullpath = '" & sqlPath(Path.Combine(d, "pond")) & "' AND rootpath = '" & sqlPath(d) & "'"))
     End Sub
 
+    'Job 7: an image category of two folders shows a tile for each; a click on a tile (the page's handler:
+    'doValidateImageFolder, doSelectImageFolder, doNavigateImageFolder with the tile's data) shows that
+    'folder's pictures
+    <Fact>
+    Public Sub FolderTileOpensItsPictures()
+        Dim d As String = p.NewFolder("Tiles")
+        For Each f As String In {"north", "south"}
+            Directory.CreateDirectory(Path.Combine(d, f))
+            MakePicture(Path.Combine(d, f), f & ".jpg")
+        Next
+        p.Run(Sub()
+                  mediaType = mediaTypes.pictures
+                  M.toggleMainPanel(False)
+                  Dim cat As String = Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "north"), False, "", True)
+                  Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "south"), False, cat, True)
+                  M.doShowCategory(cat)
+              End Sub)
+        Assert.True(WaitFor(Function() ("" & p.Run(Function() M.WebBrowser2.Url?.ToString)).EndsWith("imagelibrary.htm")))
+        Dim tile As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")),
+            "data-fid='([^']*south_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
+        Assert.True(tile.Success)
+        Dim v As Func(Of Integer, Integer) = Function(i) CInt(tile.Groups(i).Value)
+        p.Run(Sub()
+                  M.doValidateImageFolder(tile.Groups(1).Value, v(2))
+                  M.doSelectImageFolder(v(2))
+                  M.doNavigateImageFolder(v(2), v(3), tile.Groups(1).Value, v(4), v(5))
+              End Sub)
+        Assert.True(WaitFor(Function() p.Run(Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "south.jpg"))))
+        Assert.DoesNotContain(p.Run(Function() tblPictures.ToList), Function(t) t.filename = "north.jpg")
+    End Sub
+
     'Job 8: library page, Add ▸ video files (nav 40): the files chosen in the open-file dialog are moved
     'into the library folder chosen in the folder browser and imported
     <Fact>

@@ -241,7 +241,7 @@ Public Class PlayerTests
 
     'Job 32: in the player, the start and end marks and "create clip" make a bookmark of the video with
     'its thumbnail; the video's clips page lists it and a click on it plays the video from its start to
-    'its end
+    'its end; the clip's "Delete" removes it with its thumbnail
     <Fact>
     Public Sub ClipMadeInThePlayerIsListedAndPlaysItsPart()
         Dim d As String = importVideos("clips", 30, "lecture.mp4")
@@ -270,6 +270,10 @@ Public Class PlayerTests
         Assert.InRange(position(), 3, 5)
         Assert.Equal(WMPPlayState.wmppsPlaying, playState())
         Assert.Equal(8, p.Run(Function() playerStopTime))
+
+        p.Run(Sub() M.doRemoveVideoClip())
+        Assert.Equal(0, CInt(scalar("SELECT COUNT(*) FROM videoclips WHERE ID = " & clipid)))
+        Assert.False(File.Exists(p.Run(Function() ezfpVideoClipFolder) & clipid & ".jpg"))
     End Sub
 
     'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
