@@ -27,8 +27,10 @@ Public Class LicenceTests
     Private Function answerMessage(result As DialogResult) As Func(Of String)
         Dim said As String = Nothing
         MediaInfoTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                               'the page shown: the box puts a later message into the page it has loaded
                                                                Dim page As String = Path.Combine(p.Folder, "temp", "message.htm")
-                                                               said = b.lblMessage.Text & " " & If(b.wbMessageText.Visible AndAlso File.Exists(page), File.ReadAllText(page), "")
+                                                               Dim shown As String = If(b.wbMessageText.Document IsNot Nothing, b.wbMessageText.DocumentText, If(File.Exists(page), File.ReadAllText(page), ""))
+                                                               said = b.lblMessage.Text & " " & If(b.wbMessageText.Visible, shown, "")
                                                                b.DialogResult = result
                                                            End Sub)
         Return Function() said
