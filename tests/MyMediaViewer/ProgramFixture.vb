@@ -20,6 +20,9 @@ Public Class ProgramFixture
     Private startError As Exception
 
     Public Sub New()
+        'As the README's run line: Mono's WebBrowser takes its engine (the stand-in mono-webkit beside the
+        'tests) from this variable when a browser is made
+        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
         Folder = Path.Combine(Path.GetTempPath(), "ezfp-tests", Guid.NewGuid.ToString("N"), "EazyFlixPix")
         Directory.CreateDirectory(Folder)
         'The programs the code starts live beside the exe: copy them into the program folder
@@ -90,8 +93,8 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            'A page the program waits for keeps its thread in a DoEvents loop (up to 4 s a page under Mono), which
-            'would take the quit message: the program ends from its own message loop
+            'A page the program waits for keeps its thread in a DoEvents loop, which would take the quit
+            'message: the program ends from its own message loop
             Dim until As Date = Now.AddSeconds(60)
             While Now < until AndAlso CBool(Main.Invoke(Function() New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "DoEvents")))
                 Thread.Sleep(250)
