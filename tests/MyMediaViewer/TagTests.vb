@@ -113,9 +113,8 @@ Public Class TagTests
         Dim folderTag As String = Path.GetFileName(removeSlash(d))
         SearchTests.ShowAndSelect(p, d, w & "_sun-beach.mp4")
         'the dialog keeps its options in the settings: put back afterwards
-        Dim params() As String = {"parsefilenameuseexisting", "filetagseparator", "filereplacechars", "fileexclusionchars"}
-        Dim saved() As String = p.Run(Function() params.Select(Function(n) getConfigValueByParam(n)).ToArray)
-        Try
+        keepingSettings({"parsefilenameuseexisting", "filetagseparator", "filereplacechars", "fileexclusionchars"},
+                        Sub()
             SearchTests.Answer(Of frmParseFilenameToTags)(p, Sub(f)
                                                                  f.chkUseExistingTags.Checked = False
                                                                  f.cmboTagSeparator.Text = "none"
@@ -127,13 +126,7 @@ Public Class TagTests
                                                                  f.chkParseFolder.Checked = True
                                                                  SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() f.cbParseFilename.PerformClick())
                                                              End Sub, Sub() tagMenuItem("Parse filename...").PerformClick())
-        Finally
-            p.Run(Sub()
-                      For i As Integer = 0 To params.Length - 1
-                          setConfigValueByParam(params(i), saved(i))
-                      Next
-                  End Sub)
-        End Try
+                        End Sub)
         Assert.Equal({"beach", folderTag, w, "sun"}.OrderBy(Function(s) s), tagsOf(d, w & "_sun-beach.mp4"))
     End Sub
 
@@ -148,6 +141,20 @@ Public Class TagTests
         p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
         Assert.Equal({"Ann " & w, "Coast" & w, "Drama" & w}, tagsOf(d, w & ".mp4"))
     End Sub
+    'The settings named are put back after the action, as it found them
+    Private Sub keepingSettings(params() As String, action As Action)
+        Dim saved() As String = p.Run(Function() params.Select(Function(n) getConfigValueByParam(n)).ToArray)
+        Try
+            action()
+        Finally
+            p.Run(Sub()
+                      For i As Integer = 0 To params.Length - 1
+                          setConfigValueByParam(params(i), saved(i))
+                      Next
+                  End Sub)
+        End Try
+    End Sub
+
     'Issue 31: "Import NFO data" on a video whose .nfo holds a title, a plot, a thumb and a fanart thumb
     '(pictures beside it), the boxes of Settings > Import Settings for title, description, thumbnail
     'and fan art set to ticked; the video's title, description, custom thumbnail and media art count
@@ -158,17 +165,10 @@ Public Class TagTests
         File.WriteAllText(Path.Combine(d, w & ".nfo"), "<movie><title>" & w & " title</title><plot>A " & w & " plot.</plot><thumb>poster.jpg</thumb><fanart><thumb>fan.jpg</thumb></fanart></movie>")
         SearchTests.ShowAndSelect(p, d, w & ".mp4")
         Dim params() As String = {"chkimportnfo_title", "chkimportnfo_description", "chkimportnfo_thumbnail", "chkimportnfo_fanart"}
-        Dim saved() As String = p.Run(Function() params.Select(Function(n) getConfigValueByParam(n)).ToArray)
-        Try
-            p.Run(Sub() params.ToList.ForEach(Sub(n) setConfigValueByParam(n, ticked)))
-            p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
-        Finally
-            p.Run(Sub()
-                      For i As Integer = 0 To params.Length - 1
-                          setConfigValueByParam(params(i), saved(i))
-                      Next
-                  End Sub)
-        End Try
+        keepingSettings(params, Sub()
+                                    p.Run(Sub() params.ToList.ForEach(Sub(n) setConfigValueByParam(n, ticked)))
+                                    p.Run(Sub() tagMenuItem("Import NFO data").PerformClick())
+                                End Sub)
         Return p.Run(Function()
                          Dim id As Integer = getMovieIDByName(d, w & ".mp4")
                          Return getRecordCountBySQL("movies", "ID = " & id & " AND title = '" & w & " title'") & "|" & getMediaDescription(mediaTypes.movie, "", id, False) & "|" &
