@@ -51,9 +51,10 @@ Public Class frmPluginSettings
     End Sub
 
     Private Sub frmPluginSettings_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is always cancelled, so Close never disposes this form and the same instance is
-        ' reused on the next show.
-        e.Cancel = True
+        ' Closing is cancelled, so Close never disposes this form and the same instance is
+        ' reused on the next show. Shown as a dialog it closes: Mono enables the windows its
+        ' ShowDialog disabled only then.
+        e.Cancel = Not Me.Modal
         Call doFadeOutForm(Me, False)
         If frmSettings.Visible Then frmSettings.BringToFront()
     End Sub

@@ -372,9 +372,19 @@ Public Class SettingsTests
                                                    f.txtMTNPath.Text = mine
                                                    ClickOn(f.cbClose)
                                                End Sub)
-        'Settings > Video Settings > Thumbnail Settings: Movie Thumbnailer
-        p.Run(Sub() ClickOn(Fm.frmSettings.cbMovieThumbnailer))
+        'Settings > Video Settings > Thumbnail Settings: Movie Thumbnailer; then Settings can be used and closed
+        '(issue 36: Mono enables the windows a dialog disabled only when it closes)
+        Dim settingsEnabled As Boolean = False
+        AnswerDialogs(Of frmSettings)(p, Sub(f)
+                                             ClickOn(f.cbMovieThumbnailer)
+                                             settingsEnabled = f.Enabled
+                                             'a disabled window would not close
+                                             f.Enabled = True
+                                             f.Close()
+                                         End Sub)
+        p.Run(Sub() ProgramFixture.Main.displaySettings(Asc("X")))
         Try
+            Assert.True(settingsEnabled)
             Assert.Equal(mine, p.Run(Function() getMTNPath()))
             Assert.Equal(mine, StoredConfig(p, "mtnpath"))
             Assert.Equal("", StoredConfig(p, "useprogrammtnpath"))
