@@ -16,6 +16,8 @@ Public Class frmAdvancedVideoSettings
                 lstvAudioCodec.SelectedItems.Clear()
                 lstvDemuxer.SelectedItems.Clear()
                 lstvVideoCodec.SelectedItems.Clear()
+                ' Fills the window from the saved settings and the lists of mplayer (or its cache).
+                doLoadMPlayerSettings(False)
                 doLoadUserSettings(isplayer)
                 Me.ShowDialog(ownerForm)
                 ' Matches rows by exact, case-sensitive text against the full movie path.

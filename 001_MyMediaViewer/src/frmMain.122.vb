@@ -276,10 +276,7 @@ Partial Public Class frmMain
             If str <> "" Then
                 frmAdvancedVideoSettings.txtv3MediaPlayerCommandLine.Text = str
             End If
-            str = getConfigValueByParam("v3outputdrivercmd")
-            If str <> "" Then
-                frmAdvancedVideoSettings.txtOutputDriverCmd.Text = str
-            End If
+            Dim cmd As String = getConfigValueByParam("v3outputdrivercmd")
             str = getConfigValueByParam("v3outputdriver")
             If str <> "" Then
                 frmAdvancedVideoSettings.cmboMplayerVideoOutputDriver.Text = str
@@ -291,6 +288,10 @@ Partial Public Class frmMain
                     frmAdvancedVideoSettings.cmboMplayerVideoOutputDriver.Text = "directx"
                     frmAdvancedVideoSettings.txtOutputDriverCmd.Text = "-vo directx"
                 End If
+            End If
+            ' After the driver, whose choice puts (and saves) its own command in the box.
+            If cmd <> "" Then
+                frmAdvancedVideoSettings.txtOutputDriverCmd.Text = cmd
             End If
 
             frmAdvancedVideoSettings.chkMplayerDisableFontConfig.Checked = getConfigValueBooleanByParam("v3fontconfig")

@@ -818,11 +818,11 @@ Partial Module module2
     ''' <summary>
     ''' Reads the demuxers and codecs of mplayer into g_MPlayerSettings (frmMain.bgwMPlayerSettings,
     ''' which fills the advanced settings) and caches them. resetCache reads mplayer again instead
-    ''' of the cache.
+    ''' of the cache. Without mplayer (nor its cache) the worker fills the saved settings all the
+    ''' same, and the lists with their "(none)" rows.
     ''' </summary>
     Public Sub doLoadMPlayerSettings(ByVal resetCache As Boolean)
         Dim mplayerPath As String = getMPlayerPath()
-        If mplayerPath.Trim.Length = 0 OrElse Not File.Exists(mplayerPath) Then Exit Sub
         If resetCache Then KillOneFile(ezfpCacheFolder & "\mplayer.bin")
         With frmMain.bgwMPlayerSettings
             If .IsBusy Then Exit Sub

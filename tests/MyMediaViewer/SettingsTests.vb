@@ -213,18 +213,36 @@ Public Class SettingsTests
     End Sub
 
     'Issue 29: Video Settings > Player Settings: the MPlayer settings window opens, saves a change and closes,
-    'and the settings window can be used again (Mono enables the windows a dialog disabled when it closes)
+    'and the settings window can be used again (Mono enables the windows a dialog disabled when it closes);
+    'issue 36: opened again after a restart (a new window), it shows what was saved, also without mplayer
     <Fact>
     Public Sub AdvancedVideoSettingsOpenAndSaveAChange()
-        Dim fontCache As Boolean = p.Run(Function() Fm.frmAdvancedVideoSettings.chkMplayerDisableFontConfig.Checked)
+        Dim saved() As String = {"v3fontconfig", "v3outputdriver", "v3outputdrivercmd", "v3commandline"}
+        Dim kept() As String = saved.Select(Function(s) StoredConfig(p, s)).ToArray
+        Dim fontCache As Boolean = (kept(0) = "True")
         Dim settingsEnabled As Boolean = False
+        Dim shown As String = ""
         AnswerDialogs(Of frmAdvancedVideoSettings)(p, Sub(f)
                                                           f.chkMplayerDisableFontConfig.Checked = Not fontCache
+                                                          f.cmboMplayerVideoOutputDriver.SelectedIndex = 4 'user defined
+                                                          f.txtOutputDriverCmd.Text = "-vo xv"
+                                                          f.txtv3MediaPlayerCommandLine.Text = "-nosound"
+                                                          ClickOn(f.cbClose)
+                                                      End Sub,
+                                                      Sub(f)
+                                                          shown = String.Join("|", f.chkMplayerDisableFontConfig.Checked, f.cmboMplayerVideoOutputDriver.Text, f.txtOutputDriverCmd.Text, f.txtv3MediaPlayerCommandLine.Text)
                                                           ClickOn(f.cbClose)
                                                       End Sub)
         AnswerDialogs(Of frmSettings)(p, Sub(f)
                                              ClickOn(f.cbAdvancedVideoSettings)
                                              settingsEnabled = f.Enabled
+                                             'a restart: a new MPlayer settings window, made as configuration() makes it
+                                             'at start (its colours), while saving is held off
+                                             bypassUpdateConfig = True
+                                             Fm.frmAdvancedVideoSettings.Dispose()
+                                             Fm.frmAdvancedVideoSettings.recolorMe()
+                                             bypassUpdateConfig = False
+                                             ClickOn(f.cbAdvancedVideoSettings)
                                              'a disabled window would not close
                                              f.Enabled = True
                                              f.Close()
@@ -233,8 +251,13 @@ Public Class SettingsTests
             p.Run(Sub() ProgramFixture.Main.displaySettings(Asc("X")))
             Assert.Equal(CStr(Not fontCache), StoredConfig(p, "v3fontconfig"))
             Assert.True(settingsEnabled)
+            Assert.Equal(String.Join("|", Not fontCache, "user defined", "-vo xv", "-nosound"), shown)
         Finally
-            p.Run(Sub() Fm.frmAdvancedVideoSettings.chkMplayerDisableFontConfig.Checked = fontCache)
+            p.Run(Sub()
+                      For i As Integer = 0 To saved.Length - 1
+                          setConfigValueByParam(saved(i), If(kept(i), ""), Nothing, False, False)
+                      Next
+                  End Sub)
         End Try
     End Sub
 
