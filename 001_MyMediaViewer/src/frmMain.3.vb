@@ -373,12 +373,12 @@ Partial Public Class frmMain
                 If typ = 1 Then
                     ' The random query forces loadStyleSheet to fetch the freshly written file
                     ' instead of a cached one.
-                    WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/slickgrid/slick.grid.eazyflixpix." & typ & ".css?" & getRnd(1000) & "');"))
+                    execJSScript(WebBrowser1, "loadStyleSheet('../plugins/slickgrid/slick.grid.eazyflixpix." & typ & ".css?" & getRnd(1000) & "');")
                 End If
                 ' The picture grid's page is only updated while iImagePage is 2; otherwise only
                 ' the file on disk changes.
                 If iImagePage = 2 And typ = 2 Then
-                    WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/slickgrid/slick.grid.eazyflixpix." & typ & ".css?" & getRnd(1000) & "');"))
+                    execJSScript(WebBrowser2, "loadStyleSheet('../plugins/slickgrid/slick.grid.eazyflixpix." & typ & ".css?" & getRnd(1000) & "');")
                 End If
 
                 ' Scrollbar colors are pushed only when smooth scrolling is enabled. They use the
@@ -386,10 +386,10 @@ Partial Public Class frmMain
                 ' and the header background.
                 If frmSettings.chkSmoothScrolling.Checked Then
                     If typ = 1 Then
-                        WebBrowser1.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
+                        execJSScript(WebBrowser1, "updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');")
                     End If
                     If iImagePage = 2 And typ = 2 Then
-                        WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
+                        execJSScript(WebBrowser2, "updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');")
                     End If
                 End If
             Catch ex As Exception

@@ -312,30 +312,30 @@ Partial Public Class frmMain : Inherits EZFPExtendedForm : Implements FormSnapTo
                 Try
                     ' The folder views load the "1" variant, which holds cdStrings(1). The tag
                     ' views and both settings trees load the plain file, which holds cdStrings(0).
-                    wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix1.css?" & getRnd(1000, True) & "');"))
-                    wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix1.css?" & getRnd(1000, True) & "');"))
-                    wbTagsVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');"))
+                    execJSScript(wbFolderVids, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix1.css?" & getRnd(1000, True) & "');")
+                    execJSScript(wbFolderPics, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix1.css?" & getRnd(1000, True) & "');")
+                    execJSScript(wbTagsVids, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');")
                     ' 2 follows the video tag view's reload, and 3 follows the picture tag view's
                     ' reload.
                     doToggleTagPageBackground(2)
-                    wbTagsPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');"))
+                    execJSScript(wbTagsPics, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');")
                     doToggleTagPageBackground(3)
 
-                    frmSettings.wbSettingsFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');"))
-                    frmSettings.wbSettingsFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');"))
+                    execJSScript(frmSettings.wbSettingsFolderVids, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');")
+                    execJSScript(frmSettings.wbSettingsFolderPics, "loadStyleSheet('../plugins/fancytree/skin-eazyflixpix/ui.fancytree.eazyflixpix.css?" & getRnd(1000, True) & "');")
 
                     ' These are the same colours used by the scrollbar-* properties above: the
                     ' track colour, the derived border colour and the header back colour.
                     ' g_highlightColor is passed without an added '#', here and in
                     ' scrollbar-track-color, so it must already carry its own prefix.
                     If frmSettings.chkSmoothScrolling.Checked = True Then
-                        wbFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
-                        wbFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
-                        wbTagsVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
-                        wbTagsPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
+                        execJSScript(wbFolderVids, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
+                        execJSScript(wbFolderPics, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
+                        execJSScript(wbTagsVids, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
+                        execJSScript(wbTagsPics, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
 
-                        frmSettings.wbSettingsFolderVids.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
-                        frmSettings.wbSettingsFolderPics.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');"))
+                        execJSScript(frmSettings.wbSettingsFolderVids, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
+                        execJSScript(frmSettings.wbSettingsFolderPics, "updateNiceScrollCSS('" & g_highlightColor & "', '" & actBorderColor & "', '#" & g_programColors.cPageHdrBackcolor & "');")
                     End If
 
 

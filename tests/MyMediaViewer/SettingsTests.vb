@@ -279,6 +279,23 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    'Job 47 / issue 34: a colour picked on the colour page (its "cp:" command) runs the colour change's
+    'page updates to their end, past the tag pages' backgrounds (doToggleTagPageBackground, a page script,
+    'which shows nothing where no script runs): the settings' folder trees are reloaded, its last step
+    <Fact>
+    Public Sub PickedColourReloadsTheSettingsFolderTrees()
+        Dim tree As WebBrowser = p.Run(Function() Fm.frmSettings.wbSettingsFolderVids)
+        p.Run(Sub() ProgramFixture.Main.doBuildFolderWebPage(mediaTypes.settingsmoviefolders))
+        Assert.True(LibraryTests.WaitFor(Function() p.Run(Function() tree.Document IsNot Nothing)))
+        Dim page As HtmlDocument = p.Run(Function() tree.Document)
+        Try
+            p.Run(Sub() If Fm.frmSettings.updateProgramColors("clightboxhighlightforecolor", "2a4d6e", False, False) Then Fm.frmSettings.doApplyColors())
+            Assert.NotSame(page, p.Run(Function() tree.Document))
+        Finally
+            p.Run(Sub() loadColorTheme(EZFP_DEFAULT_COLOR_THEME))
+        End Try
+    End Sub
+
     'Job 47 / issue 20: the DPI table loads for the DPI in use, and a custom scaling set in Settings picks
     'the table of that DPI at the next start (frmSplash.detectDPI)
     <Fact>
