@@ -391,13 +391,15 @@ Partial Module module2
     End Sub
 
     ''' <summary>
-    ''' Ends the mask of doMaskDisplayForNavigate. A panel that is not masked only loses a swipe box
-    ''' of frmMain still showing for its media type (0 video, 1 image). setFocus gives the browser
-    ''' the focus when its form is active.
+    ''' Ends the mask of doMaskDisplayForNavigate and shows wb, the browser whose page has loaded
+    ''' (the playlist page loads into WebBrowser3 while WebBrowser1 is shown). A panel that is not
+    ''' masked only loses a swipe box of frmMain still showing for its media type (0 video, 1 image).
+    ''' setFocus gives the browser the focus when its form is active.
     ''' </summary>
     Public Sub doUnMaskDisplayForNavigate(ByVal wb As WebBrowser, ByVal pnl As Control, Optional ByVal mtype As Integer = -1, Optional ByVal forceRedraw As Boolean = False, Optional ByVal setFocus As Boolean = True)
         Try
             If IsNothing(pnl) Then Exit Sub
+            If Not IsNothing(wb) Then wb.Visible = True
             Dim state As maskState = Nothing
             If maskedPanels.TryGetValue(pnl, state) Then
                 maskedPanels.Remove(pnl)

@@ -345,6 +345,8 @@ Public Class PlayerTests
 
         'the playlist chosen in the header's playlist menu
         navigate(Sub() M.doUserSelectPlaylist(-1, name))
+        'the playlist's page is the one shown: WebBrowser3, in front of the library's WebBrowser1
+        Assert.True(p.Run(Function() M.WebBrowser3.Visible AndAlso M.pnlVideoWeb.Controls.GetChildIndex(M.WebBrowser3) < M.pnlVideoWeb.Controls.GetChildIndex(M.WebBrowser1)))
         'the page's items, which the page adds to itself, are the playlist's videos in their order
         Assert.Equal({one, two}, p.Run(Function() g_ezfpVideoObject.Values.Select(Function(v) v.videoid).ToArray))
         Dim first As Integer = p.Run(Function() g_ezfpVideoObject.First(Function(v) v.Value.videoid = one).Key)
@@ -373,6 +375,9 @@ Public Class PlayerTests
                           Player.nRotatePlaylist.Value = interval
                       End Sub)
             End Try
+            'Home shows the library again
+            navigate(Sub() M.doNavHomeVideos())
+            Assert.True(p.Run(Function() M.WebBrowser1.Visible AndAlso Not M.WebBrowser3.Visible))
         Finally
             navigate(Sub() M.doShowVideoByPath(-1, 0, d))
         End Try
