@@ -456,7 +456,7 @@ Partial Public Class frmMain
                                             ' overwrites an existing output, and -vframes 1 writes
                                             ' a single frame at the computed size.
                                             .Arguments = "-loglevel quiet -y -ss " & hoverSecs & " -i """ &
-                                            g_videoThumbPreviewData.videoname & """ -s " & newThumbnailWidth & "x" & g_ezfpVideoSceneheight & " -f image2 -vframes 1 """ & g_movieThumbPreview.thumbnailname & """"
+                                            getNativePath(g_videoThumbPreviewData.videoname) & """ -s " & newThumbnailWidth & "x" & g_ezfpVideoSceneheight & " -f image2 -vframes 1 """ & getNativePath(g_movieThumbPreview.thumbnailname) & """"
                                             .CreateNoWindow = True
                                         End With
 

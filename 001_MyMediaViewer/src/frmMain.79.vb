@@ -190,7 +190,7 @@ Partial Public Class frmMain
                                     Using ms = New IO.MemoryStream(intImage)
 
                                         Using myImage = Image.FromStream(ms)
-                                            If Not IsNothing(myImage) Then myImage.Save(thumbnailname, imgformat)
+                                            If Not IsNothing(myImage) Then myImage.Save(getNativePath(thumbnailname), imgformat)
                                         End Using
 
                                     End Using

@@ -61,7 +61,7 @@ Partial Public Class frmSettings
             ' These keys have no pattern image, so nothing is written for them.
             Case "none", "custom", "choose"
             Case Else
-                Dim fp As String = LocalAppDataTempFolder & "\" & _key & ".png"
+                Dim fp As String = getNativePath(LocalAppDataTempFolder & "\" & _key & ".png")
                 ' An existing file is kept as it is; it is written only when missing.
                 If File.Exists(fp) = False Then
                     Select Case _key

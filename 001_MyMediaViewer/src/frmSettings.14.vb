@@ -298,7 +298,7 @@ Partial Public Class frmSettings
         ' The new star is written under a temporary name first. The old ostar-on.png is deleted
         ' only after that save succeeds, then the new file is renamed into place. RenameFile needs
         ' the target name to be free, which is why the delete comes first.
-        newbmpImage.Save(LocalAppDataFolder & "\plugins\jquery-colorpicker\ostar-on1.png", ImageFormat.Png)
+        newbmpImage.Save(getNativePath(LocalAppDataFolder & "\plugins\jquery-colorpicker\ostar-on1.png"), ImageFormat.Png)
         newbmpImage.Dispose()
         KillFiles(LocalAppDataFolder & "\plugins\jquery-colorpicker\ostar-on.png")
 

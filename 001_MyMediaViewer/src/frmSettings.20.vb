@@ -164,7 +164,7 @@ Partial Public Class frmSettings
         If g_ezfppagebackground <> "none" Or _g_ezfppagebackground.Length > 0 Then
             sBackgroundColor = ""
             sBackcolor = "#" + g_programColors.cPageBackcolor
-            ezfpWebBackground = LocalAppDataFolder & "\graphics\ezfp-background.png"
+            ezfpWebBackground = getNativePath(LocalAppDataFolder & "\graphics\ezfp-background.png")
 
             ' An explicit image path replaces the generated file and uses a fixed grey base
             ' instead of the theme's page colour.

@@ -501,7 +501,7 @@ Partial Public Class frmSettings
                         KillFiles(LocalAppDataTempFolder & "\tagimage.jpg")
                         'convert image to jpg for wmp display purposes
                         Using bmp As New Bitmap(imagepath)
-                            bmp.Save(LocalAppDataTempFolder & "\tagimage.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                            bmp.Save(getNativePath(LocalAppDataTempFolder & "\tagimage.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
                         End Using
                         imagepath = LocalAppDataTempFolder & "\tagimage.jpg"
                     End If

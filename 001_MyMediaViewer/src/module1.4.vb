@@ -351,7 +351,7 @@ Partial Module module1
         nagmsg = nagmsg.Replace(vbCrLf, "").Replace(vbTab, "")
 
         If File.Exists(LocalAppDataTempFolder & "\eazyflixpix_software_box_lightblue.png") = False Then
-            My.Resources.eazyflixpix_software_box_lightblue.Save(LocalAppDataTempFolder & "\eazyflixpix_software_box_lightblue.png", Imaging.ImageFormat.Png)
+            My.Resources.eazyflixpix_software_box_lightblue.Save(getNativePath(LocalAppDataTempFolder & "\eazyflixpix_software_box_lightblue.png"), Imaging.ImageFormat.Png)
         End If
 
         Dim win_w As Integer = CInt(getDPIElementValue(0, 0, "t_window_width"))
