@@ -29,7 +29,7 @@ Partial Public Class frmMain
                 subfolderDirs = doCombineFolders(subfolderDirs, activeNode)
 
                 For Each sf As Object In subfolderDirs
-                    sf = activeNode & If(activeNode.EndsWith("\"), "", "\") & sf
+                    sf = If(System.IO.Path.IsPathRooted(sf), sf, activeNode & If(activeNode.EndsWith("\"), "", "\") & sf)
                     gEZFP_MediaFolderCache.videoFoldersOnly_subfolderDirList.Add(sf & UDELIM & If(doesFolderHaveSubFolders(sf, mtype), "1", "0"))
                 Next
             End If
@@ -159,7 +159,7 @@ Partial Public Class frmMain
             subfolderDirs = doCombineFolders(subfolderDirs, activeNode)
 
             For Each sf As Object In subfolderDirs
-                sf = activeNode & If(activeNode.EndsWith("\"), "", "\") & sf
+                sf = If(System.IO.Path.IsPathRooted(sf), sf, activeNode & If(activeNode.EndsWith("\"), "", "\") & sf)
                 gEZFP_MediaFolderCache.videoFoldersOnly_subfolderDirList.Add(sf & UDELIM & If(doesFolderHaveSubFolders(sf, mtype), "1", "0"))
             Next
 
