@@ -35,7 +35,7 @@ Public Class ProgramFixture
             File.Copy(Path.Combine(build, "mtn.exe"), Path.Combine(Folder, "plugins", "mtn", "mtn.exe"))
         End If
         'The plugin folders the build makes beside the program (MakePluginFolders)
-        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images")}
+        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images"), Path.Combine("fancytree", "skin-eazyflixpix"), "slickgrid", "jquery-colorpicker"}
             Directory.CreateDirectory(Path.Combine(Folder, "plugins", d))
         Next
         uiThread = New Thread(AddressOf programThread)

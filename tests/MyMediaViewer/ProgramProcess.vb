@@ -32,7 +32,7 @@ Public Class ProgramProcess
             File.Copy(Path.Combine(build, "mtn.exe"), Path.Combine(Folder, "plugins", "mtn", "mtn.exe"))
         End If
         'The plugin folders the build makes beside the program (MakePluginFolders)
-        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images")}
+        For Each d As String In {"jquery.animateSprite", Path.Combine("colorbox", "images"), Path.Combine("fancytree", "skin-eazyflixpix"), "slickgrid", "jquery-colorpicker"}
             Directory.CreateDirectory(Path.Combine(Folder, "plugins", d))
         Next
         'frmSplash only checks that it is there
