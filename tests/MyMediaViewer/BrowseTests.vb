@@ -308,6 +308,32 @@ Public Class BrowseTests
         End Try
     End Sub
 
+    '15: hovering in "Image slideshow" mode makes the frames with ffmpeg and their videopreview rows; the next
+    'hover writes the frames (deleted when a preview ends) back from those rows
+    <Fact>
+    Public Sub HoverSlideshowMakesFramesAndTheirRows()
+        Dim d As String = p.NewFolder("slideshow")
+        makeVideo(Path.Combine(d, "slide video.mp4"), "testsrc=duration=20")
+        addFolder(d)
+        showFolder(d)
+        Dim id As Integer = videoID(d, "slide video.mp4")
+        Dim hover = Sub()
+                        p.Run(Sub() M.doMovieThumbPreview(1, id, M.videogrid_getIndexById(id, True)))
+                        Assert.True(LibraryTests.WaitFor(Function() p.Run(Function() M.bgwThumbPreview.IsBusy)))
+                        Assert.True(LibraryTests.WaitFor(Function() Not p.Run(Function() M.bgwThumbPreview.IsBusy)))
+                    End Sub
+        Dim before As Integer = p.Run(Function() videoThumbnailPreview)
+        Try
+            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", "Image slideshow"))
+            hover()
+            Assert.True(p.Run(Function() getRecordCountBySQL("videopreview", "videoid = " & id)) > 0)
+            hover()
+            Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
+        Finally
+            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", {"Off", "Image slideshow", "Video"}(before)))
+        End Try
+    End Sub
+
     '16: the lightbox of a video is filled from the video's details
     <Fact>
     Public Sub LightboxShowsTheVideosDetails()
@@ -363,5 +389,30 @@ Public Class BrowseTests
         Assert.Contains("Inaccessible Videos", page())
         Assert.Contains("gone video", pageVideos())
         Assert.DoesNotContain("here video", pageVideos())
+    End Sub
+
+    '13: the storage-location tree, from its root: ticking a folder lists its videos
+    <Fact>
+    Public Sub StorageTreeFolderListsItsVideos()
+        Dim d As String = p.NewFolder("storage")
+        Directory.CreateDirectory(Path.Combine(d, "Nature"))
+        makeVideo(Path.Combine(d, "Nature", "mountain sunrise.mp4"))
+        addFolder(d)
+        p.Run(Sub() refreshVidFolders())
+        Assert.True(LibraryTests.WaitFor(Function() p.Run(Function() gEZFP_MediaFolderCache.videoFoldersOnly_completefolderList.Cast(Of String).Any(Function(s) s.StartsWith(d)) AndAlso Not M.bwGetFolders.IsBusy)))
+        'The nodes the tree gets when a node is expanded (the page passes a node's tooltip back)
+        Dim children = Function(node As String) As List(Of String)
+                           p.Run(Sub() M.videoFoldersOnly_doFolderVidExpanded(node, mediaTypes.videofolders))
+                           Return Text.RegularExpressions.Regex.Matches(page("vidfoldersource.json"), """tooltip"": ""([^""]*)""").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value.Replace("\\", "\")).ToList
+                       End Function
+        Dim folder As String = children(children("Video Folders").Single).Single(Function(n) n.Contains(Path.GetFileName(d)))
+        Dim nature As String = children(folder).Single
+        Const classes As String = "ezfpcustomfolder ezfpselect ezfpfolderonlyview"
+        Try
+            navigate(Sub() M.doUpdateFolderSelected(nature, True, classes, False, "", "select", ""))
+            Assert.Equal({"mountain sunrise"}, pageVideos())
+        Finally
+            navigate(Sub() M.doUpdateFolderSelected(nature, False, classes, False, "", "select", ""))
+        End Try
     End Sub
 End Class

@@ -279,6 +279,31 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    'Job 47: the Colors tab builds its page with the background swatches, a background chosen there is written
+    'to graphics/ezfp-background.png, and the colours' CSS is in the plugin folders the build makes
+    <Fact>
+    Public Sub ColorsTabWritesItsPageSwatchesAndBackground()
+        Directory.CreateDirectory(Path.Combine(p.Folder, "graphics"))
+        Dim background As String = Path.Combine(p.Folder, "graphics", "ezfp-background.png")
+        File.Delete(background)
+        Dim before As Integer = p.Run(Function() g_pagebackgrounds.Keys.ToList.IndexOf(g_ezfppagebackground))
+        AnswerDialogs(Of frmSettings)(p, Sub(f)
+                                             f.doSetBackground(g_pagebackgrounds.Keys.ToList.IndexOf("grid"))
+                                             f.Close()
+                                         End Sub)
+        Try
+            p.Run(Sub() ProgramFixture.Main.displaySettingsByValue("Colors"))
+            Assert.True(File.Exists(Path.Combine(p.Folder, "temp", "ezfp_colorpicker.html")))
+            Assert.True(File.Exists(Path.Combine(p.Folder, "temp", "grid.png")))
+            Assert.True(File.Exists(background))
+            Assert.NotEmpty(Directory.GetFiles(Path.Combine(p.Folder, "plugins", "fancytree", "skin-eazyflixpix"), "*.css"))
+            Assert.NotEmpty(Directory.GetFiles(Path.Combine(p.Folder, "plugins", "slickgrid"), "*.css"))
+            Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
+        Finally
+            p.Run(Sub() Fm.frmSettings.doSetBackground(Math.Max(before, 0)))
+        End Try
+    End Sub
+
     'Job 47 / issue 20: the DPI table loads for the DPI in use, and a custom scaling set in Settings picks
     'the table of that DPI at the next start (frmSplash.detectDPI)
     <Fact>

@@ -104,6 +104,34 @@ Public Class TagTests
         Assert.Equal({w & "kept"}, tagsOf(d, w & ".mp4"))
     End Sub
 
+    'Job 22: a picture that is not a .jpg, chosen for a tag on its page ("Tag information"), is kept as the
+    'tag's picture (converted to .jpg in the tag pictures' folder)
+    <Fact>
+    Public Sub PngPictureChosenOnTheTagPageIsKept()
+        Dim tag As String = SearchTests.Word("puffin")
+        Dim pic As String = LibraryTests.MakePicture(p.NewFolder("tagpic"), tag & ".png")
+        p.Run(Sub()
+                  addNewTagValueToCategory(tag, "Actors", True, True)
+                  updateTagInformation(True)
+              End Sub)
+        MediaInfoTests.Answer(Of frmEditCast)(p, Sub(d)
+                                                     MediaInfoTests.Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                                                                        b.txtMediaArtFile.Text = pic
+                                                                                                        b.DialogResult = DialogResult.OK
+                                                                                                    End Sub)
+                                                     d.doUpdateTagImage(1)
+                                                     d.btnOk.PerformClick()
+                                                 End Sub)
+        p.Run(Sub()
+                  Dim catIdx As Integer = getTagCategoryIdxByName("Actors")
+                  M.doGenerateVideoTagCategoryPage(catIdx, 1)
+                  M.doVideoTagCategoryOptions(7, catIdx, Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = tag))
+              End Sub)
+        Assert.Equal(tag & ".jpg", p.Run(Function() getTagImageFilename("Actors", tag)))
+        Assert.True(File.Exists(Path.Combine(p.Folder, "tag_images", "Actors", tag & ".jpg")))
+        Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
+    End Sub
+
     'Job 23: "Parse filename..." lists the selected videos with the tags their file name (split at the
     'replaced characters) and their folder name give; the tags are added to the videos
     <Fact>
