@@ -21,6 +21,7 @@ Public Class WebBrowser
     Private historyIndex As Integer = -1
     ' Counts loads: a load that a later one overtook ends unseen
     Private loads As Integer
+    Private loading As Boolean
     Private closed As Boolean
 
     Public Event KeyDown As NodeEventHandler Implements IWebBrowser.KeyDown
@@ -147,13 +148,20 @@ Public Class WebBrowser
         End Get
     End Property
 
-    ' Reads the page again, without load events (as Internet Explorer's refresh, which the program's
-    ' DocumentCompleted handlers call under -forcerefresh)
+    ' Reads the page again. The control's Refresh, which Mono's control also calls itself each time its
+    ' form's Enabled changes (every ShowDialog), drops the control's document first; only LoadFinished
+    ' gives it back. As Internet Explorer's refresh, which keeps the document and raises no
+    ' DocumentCompleted (the program's DocumentCompleted handlers call Refresh under -forcerefresh), it
+    ' is LoadFinished without an address: the control marks its document ready, then fails to make
+    ' DocumentCompleted's Uri and raises none. A load under way gives the document back itself.
     Public Sub Reload(opt As ReloadOption) Implements INavigation.Reload
-        If page IsNot Nothing Then
-            Dim html As String = read(page.address)
-            If html IsNot Nothing Then page = New Document(page.address, html)
-        End If
+        If page Is Nothing OrElse loading Then Exit Sub
+        Dim html As String = read(page.address)
+        If html IsNot Nothing Then page = New Document(page.address, html)
+        Try
+            RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(Nothing))
+        Catch ex As ArgumentNullException
+        End Try
     End Sub
 
     ' A path becomes a file: address; a query after it stays the query
@@ -169,6 +177,7 @@ Public Class WebBrowser
     ' in its message loop, as an engine's pages do
     Private Sub open(address As String, addToHistory As Boolean)
         loads += 1
+        loading = True
         Dim load As Integer = loads
         RaiseEvent LoadStarted(Me, New LoadStartedEventArgs(address, ""))
         Dim ctx As SynchronizationContext = SynchronizationContext.Current
@@ -181,6 +190,7 @@ Public Class WebBrowser
 
     Private Sub finish(load As Integer, address As String, addToHistory As Boolean)
         If closed OrElse load <> loads Then Exit Sub
+        loading = False
         Dim html As String = read(address)
         If html Is Nothing Then
             ' An address no engine reads (the program's own commands, which its Navigating handlers
