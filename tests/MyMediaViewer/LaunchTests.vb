@@ -150,6 +150,22 @@ Public Class LaunchTests
         End Using
     End Sub
 
+    '-forcerefresh: the pages' DocumentCompleted handlers refresh their page; the program reaches its
+    'main window and then goes idle, not reloading its pages without end
+    <Fact>
+    Public Sub ForceRefreshSwitchStartsAndGoesIdle()
+        Using prog As New ProgramProcess
+            prog.SetUserSetting("BypassDBPrompt", "True")
+            Dim p As Process = prog.Start("-forcerefresh")
+            Assert.True(prog.WaitForMainWindow(p), prog.Printed)
+            Threading.Thread.Sleep(10000)
+            Dim cpu As TimeSpan = p.TotalProcessorTime
+            Threading.Thread.Sleep(5000)
+            Assert.False(p.HasExited, prog.Printed)
+            Assert.True((p.TotalProcessorTime - cpu).TotalSeconds < 1, "busy: " & (p.TotalProcessorTime - cpu).ToString)
+        End Using
+    End Sub
+
     'Job 52: Help > Check for updates > Update ends the program and starts PriveVan beside it, which installs
     'the update server's newer version (EZFPUtility renames its EazyFlixPix.tmp)
     <Fact>

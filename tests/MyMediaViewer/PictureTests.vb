@@ -276,4 +276,31 @@ Public Class PictureTests
                   End Sub)
         End Try
     End Sub
+    'Jobs 8 and 13: on the picture category page, after a message box has closed (the main window
+    'disabled and enabled again), a folder tile's calls select and open its folder (the page is read)
+    <Fact>
+    Public Sub FolderTileAfterAMessageBoxOpensItsFolder()
+        Dim d As String = p.NewFolder("Tiles")
+        For Each f As String In {"east", "west"}
+            makePicture(Directory.CreateDirectory(Path.Combine(d, f)).FullName, f & ".jpg", 300, 200)
+        Next
+        p.Run(Sub()
+                  mediaType = mediaTypes.pictures
+                  M.toggleMainPanel(False)
+                  Dim cat As String = LibraryTests.Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "east"), False, "", True)
+                  LibraryTests.Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "west"), False, cat, True)
+                  M.doShowCategory(cat)
+              End Sub)
+        Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalFolders.Count = 2 AndAlso M.WebBrowser2.Document IsNot Nothing), "category page")
+        SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() MyMediaViewer.My.MyProject.Forms.frmEZFPMessageBox.showEZFPMsgBox("Done"))
+        Dim tile As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")),
+            "data-fid='([^']*west_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
+        Dim v As Func(Of Integer, Integer) = Function(i) CInt(tile.Groups(i).Value)
+        p.Run(Sub()
+                  M.doValidateImageFolder(tile.Groups(1).Value, v(2))
+                  M.doSelectImageFolder(v(2))
+                  M.doNavigateImageFolder(v(2), v(3), tile.Groups(1).Value, v(4), v(5))
+              End Sub)
+        Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "west.jpg")), "folder page")
+    End Sub
 End Class

@@ -104,6 +104,29 @@ Public Class TagTests
         Assert.Equal({w & "kept"}, tagsOf(d, w & ".mp4"))
     End Sub
 
+    'Job 22: on a tag category page, Tag image ▸ From file with a .jpg: the picture is saved as the tag's
+    'image, then the page is updated (it reads the page's Document, after the file dialog has closed)
+    <Fact>
+    Public Sub TagImageFromFileGivesTheTagItsPicture()
+        Dim w As String = SearchTests.Word("wren")
+        Dim jpg As String = PictureTests.makePicture(p.NewFolder("tagimage"), "face.jpg", 120, 160)
+        Dim cat As Integer = p.Run(Function()
+                                       addNewTagValueToCategory(w, "Birds" & w, True, True)
+                                       updateTagInformation(True)
+                                       mediaType = 0
+                                       M.toggleMainPanel(True)
+                                       M.doGenerateVideoTagCategoryPage(getTagCategoryIdxByName("Birds" & w), 1)
+                                       Return getTagCategoryIdxByName("Birds" & w)
+                                   End Function)
+        Assert.True(SearchTests.WaitFor(Function() p.Run(Function() M.WebBrowser1.Document IsNot Nothing)))
+        Dim ofd As FileDialog = p.Run(Function() LibraryTests.Settings.SelectTagImageDialog)
+        LibraryTests.Answering(p, Sub()
+                                      M.doSelectVideoTagCategory(cat, Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = w), False, False)
+                                      M.TagImageFromFileToolStripMenuItem.PerformClick()
+                                  End Sub, LibraryTests.ChooseFiles(ofd, jpg))
+        Assert.True(File.Exists(Path.Combine(p.Folder, "tag_images", "Birds" & w, w & ".jpg")))
+    End Sub
+
     'Job 23: "Parse filename..." lists the selected videos with the tags their file name (split at the
     'replaced characters) and their folder name give; the tags are added to the videos
     <Fact>
