@@ -94,6 +94,9 @@ Partial Module module2
             NHpMmXPs93x7B8r2derJ1ntHX()
 
             bLoadInitComplete = True
+            ' "Always check for updates on startup" (Settings' "autoupdate", or the update window's box):
+            ' the background check, which speaks only of a newer version or of the server's error.
+            If frmSettings.chkAutoUpdate.Checked Then QwKSCCBioTljpLgpFZiGdZevj(False)
             LogIt("Startup complete", False, True)
 
             ' Started with a video file (-open FILE, or a file path): play it.

@@ -150,37 +150,50 @@ Public Class LaunchTests
         End Using
     End Sub
 
-    'Job 52: Help > Check for updates > Update ends the program and starts PriveVan beside it, which installs
-    'the update server's newer version (EZFPUtility renames its EazyFlixPix.tmp)
+    'Job 52: with "Always check for updates on startup" ticked (a new library's default), the start offers
+    'the update server's newer version; Update ends the program and starts PriveVan beside it, which installs
+    'it (EZFPUtility renames its EazyFlixPix.tmp)
     <Fact>
     Public Sub UpdateInstallsTheNewerVersionFromTheUpdateServer()
         Using prog As New ProgramProcess, web As New WebServicesStandIn, pv As New PriveVanProgram
             web.WriteFile("ezfpversion.txt", "99.9")
-            Dim config As String = File.ReadAllText(prog.FilePath("EazyFlixPix.exe.config"))
-            File.WriteAllText(prog.FilePath("EazyFlixPix.exe.config"), System.Text.RegularExpressions.Regex.Replace(config, "(""UpdateCheckServerURL""[^>]*>\s*<value>)[^<]*", "${1}" & web.URL))
+            pointUpdateCheckAt(prog, web)
             File.Copy(pv.FilePath("PriveVan.exe.config"), prog.FilePath("PriveVan.exe.config"))
             PriveVanProgram.MakeUpdateZip(Path.Combine(pv.ServerFolder, "ezfpclient_updates.zip"), "new")
             pv.StartServer()
             prog.SetUserSetting("BypassDBPrompt", "True")
             Dim p As Process = prog.Start()
             Assert.True(prog.WaitForMainWindow(p), prog.Printed)
-            'Help (the main window is maximized), then the fourth item of its menu
-            ProgramProcess.Click(Nothing, 241, 13)
-            Dim menu As String = Nothing
-            Assert.True(ProgramProcess.WaitFor(Function()
-                                                   menu = ProgramProcess.Windows("^$").FirstOrDefault(Function(w)
-                                                                                                        Dim r As Rectangle = ProgramProcess.Geometry(w)
-                                                                                                        Return r.X > 150 AndAlso r.X < 260 AndAlso r.Y > 15 AndAlso r.Y < 45 AndAlso r.Height > 100
-                                                                                                    End Function)
-                                                   Return menu IsNot Nothing
-                                               End Function, 15), "the menu did not open")
-            ProgramProcess.Click(menu, 40, 77)
             Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^Update$").Any, 60), "no update offered" & vbLf & prog.Printed)
             ProgramProcess.Click(ProgramProcess.Windows("^Update$").First, 20, 10)
             Assert.True(p.WaitForExit(60000), "the program did not end")
             Assert.True(ProgramProcess.WaitFor(Function() File.ReadAllText(prog.FilePath("EazyFlixPix.exe")) = "new", 60), "the update was not installed")
             Assert.Equal("plugins new", File.ReadAllText(prog.FilePath("plugins", "readme.txt")))
         End Using
+    End Sub
+
+    'The box unticked ("autoupdate" False): the start asks the update server nothing, though it has a newer
+    'version ("Startup complete" is logged after the start's check)
+    <Fact>
+    Public Sub StartMakesNoUpdateCheckWhenTheBoxIsUnticked()
+        Using prog As New ProgramProcess, web As New WebServicesStandIn
+            web.WriteFile("ezfpversion.txt", "99.9")
+            pointUpdateCheckAt(prog, web)
+            prog.AddDatabase("mmvdb")
+            prog.Execute("mmvdb.sdf", "INSERT INTO configsettings (parameter, value1) VALUES (@0, @1)", "autoupdate", "False")
+            prog.SetUserSetting("BypassDBPrompt", "True")
+            Dim p As Process = prog.Start("-logupdate")
+            Dim checkLog As String = Path.Combine(web.Folder, "ezfpcheckupdates.log")
+            Assert.True(ProgramProcess.WaitFor(Function() File.Exists(checkLog) OrElse File.Exists(prog.FilePath("applog.txt")) AndAlso File.ReadAllText(prog.FilePath("applog.txt")).Contains("Startup complete"), 120), prog.Printed)
+            Assert.False(File.Exists(checkLog), "an update check was made")
+            Assert.False(p.HasExited)
+        End Using
+    End Sub
+
+    'EazyFlixPix.exe.config's UpdateCheckServerURL pointed at the web services stand-in
+    Private Shared Sub pointUpdateCheckAt(prog As ProgramProcess, web As WebServicesStandIn)
+        Dim config As String = File.ReadAllText(prog.FilePath("EazyFlixPix.exe.config"))
+        File.WriteAllText(prog.FilePath("EazyFlixPix.exe.config"), System.Text.RegularExpressions.Regex.Replace(config, "(""UpdateCheckServerURL""[^>]*>\s*<value>)[^<]*", "${1}" & web.URL))
     End Sub
 
     'The status bar's database name opens the database's folder in Explorer: the stand-in beside the
