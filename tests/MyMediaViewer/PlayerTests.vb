@@ -184,12 +184,24 @@ Public Class PlayerTests
         End Try
     End Sub
 
-    'A key pressed in the focused window as a user presses it: held for a tick of the main window's timer,
-    'which reads the player's shortcuts
-    Private Shared Sub pressKey(ByVal key As String)
-        ProgramProcess.Xdotool("keydown " & key)
-        Threading.Thread.Sleep(100)
-        ProgramProcess.Xdotool("keyup " & key)
+    'A key pressed in the focused window as a user presses it, held until the main window's timer, which
+    'reads the player's shortcuts, has done what the key does (done, checked after each tick); the shortcuts
+    'then wait until the program has seen the key come up, so that the key acts once however busy the machine
+    Private Sub pressKey(ByVal key As String, ByVal done As Func(Of Boolean))
+        Dim acted As EventHandler = Sub() If done() Then g_bypassKeyboardShortcuts = True
+        p.Run(Sub() AddHandler M.Timer1.Tick, acted)
+        Try
+            ProgramProcess.Xdotool("keydown " & key)
+            Assert.True(waitFor(Function() p.Run(Function() g_bypassKeyboardShortcuts)), key & " did nothing")
+        Finally
+            ProgramProcess.Xdotool("keyup " & key)
+            Dim k As Keys = CType([Enum].Parse(GetType(Keys), key, True), Keys)
+            waitFor(Function() p.Run(Function() Win32.GetAsyncKeyState(k) = 0))
+            p.Run(Sub()
+                      RemoveHandler M.Timer1.Tick, acted
+                      g_bypassKeyboardShortcuts = False
+                  End Sub)
+        End Try
     End Sub
 
     'Issue 29 (job 53): the player's shortcuts: Space pauses, Right seeks forward by the small step
@@ -198,14 +210,11 @@ Public Class PlayerTests
         Dim d As String = importVideos("keys", 30, "keys.mp4")
         clickThumbnail(videoID(d, "keys.mp4"))
         ProgramProcess.Xdotool("windowfocus " & p.Run(Function() Player.Handle.ToInt64))
-        pressKey("space")
-        Assert.True(waitFor(Function() playState() = WMPPlayState.wmppsPaused))
+        pressKey("space", Function() playState() = WMPPlayState.wmppsPaused)
         Dim pos As Double = position()
         Dim jump As Integer = p.Run(Function() CInt(Forms.frmSettings.nhkForwardSmall.Value))
-        pressKey("Right")
-        'one step, or two when the key was read on two ticks
-        Assert.True(waitFor(Function() position() >= pos + jump - 1))
-        Assert.InRange(position(), pos + jump - 1, pos + 2 * jump + 1)
+        pressKey("Right", Function() position() >= pos + jump - 1)
+        Assert.InRange(position(), pos + jump - 1, pos + jump + 1)
     End Sub
 
     'Rows selected on the page: the page reports each selected row, then the whole selection
