@@ -181,8 +181,13 @@ Public Class LaunchTests
             Dim p As Process = prog.Start()
             Assert.True(prog.WaitForMainWindow(p), prog.Printed)
             Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^Update$").Any, 60), "no update offered" & vbLf & prog.Printed)
-            ProgramProcess.Click(ProgramProcess.Windows("^Update$").First, 20, 10)
-            Assert.True(p.WaitForExit(60000), "the program did not end")
+            'Update, clicked again until the program ends (the offer comes while the start is still busy)
+            Assert.True(ProgramProcess.WaitFor(Function()
+                                                   For Each w As String In ProgramProcess.Windows("^Update$")
+                                                       ProgramProcess.Click(w, 20, 10)
+                                                   Next
+                                                   Return p.WaitForExit(2000)
+                                               End Function, 60), "the program did not end")
             Assert.True(ProgramProcess.WaitFor(Function() File.ReadAllText(prog.FilePath("EazyFlixPix.exe")) = "new", 60), "the update was not installed")
             Assert.Equal("plugins new", File.ReadAllText(prog.FilePath("plugins", "readme.txt")))
         End Using
