@@ -291,18 +291,25 @@ Public Class BrowseTests
         addFolder(d)
         showFolder(d)
         Dim id As Integer = videoID(d, "hover video.mp4")
+        withHoverMode("Video", Sub()
+                                   Assert.True(p.Run(Function() isVideoThumbnailPreview()))
+                                   p.Run(Sub() M.doMovieThumbPreview(1, id, M.videogrid_getIndexById(id, True)))
+                                   Dim exists As Boolean = False
+                                   Dim until As Date = Now.AddSeconds(60)
+                                   While Not exists AndAlso Now < until
+                                       Threading.Thread.Sleep(200)
+                                       p.Run(Sub() getVideoThumbnailPreviewFilename(addSlash(d) & "hover video.mp4", exists))
+                                   End While
+                                   Assert.True(exists)
+                               End Sub)
+    End Sub
+
+    'The hover thumbnails' mode ("Off", "Image slideshow" or "Video") set for the action, then put back
+    Private Sub withHoverMode(mode As String, action As Action)
         Dim before As Integer = p.Run(Function() videoThumbnailPreview)
         Try
-            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", "Video"))
-            Assert.True(p.Run(Function() isVideoThumbnailPreview()))
-            p.Run(Sub() M.doMovieThumbPreview(1, id, M.videogrid_getIndexById(id, True)))
-            Dim exists As Boolean = False
-            Dim until As Date = Now.AddSeconds(60)
-            While Not exists AndAlso Now < until
-                Threading.Thread.Sleep(200)
-                p.Run(Sub() getVideoThumbnailPreviewFilename(addSlash(d) & "hover video.mp4", exists))
-            End While
-            Assert.True(exists)
+            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", mode))
+            action()
         Finally
             p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", {"Off", "Image slideshow", "Video"}(before)))
         End Try
@@ -322,16 +329,12 @@ Public Class BrowseTests
                         Assert.True(LibraryTests.WaitFor(Function() p.Run(Function() M.bgwThumbPreview.IsBusy)))
                         Assert.True(LibraryTests.WaitFor(Function() Not p.Run(Function() M.bgwThumbPreview.IsBusy)))
                     End Sub
-        Dim before As Integer = p.Run(Function() videoThumbnailPreview)
-        Try
-            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", "Image slideshow"))
-            hover()
-            Assert.True(p.Run(Function() getRecordCountBySQL("videopreview", "videoid = " & id)) > 0)
-            hover()
-            Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
-        Finally
-            p.Run(Sub() M.setDisplayOptionValue("ezfp-displayoptions-hoverthumbnails", {"Off", "Image slideshow", "Video"}(before)))
-        End Try
+        withHoverMode("Image slideshow", Sub()
+                                             hover()
+                                             Assert.True(p.Run(Function() getRecordCountBySQL("videopreview", "videoid = " & id)) > 0)
+                                             hover()
+                                             Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
+                                         End Sub)
     End Sub
 
     '16: the lightbox of a video is filled from the video's details
