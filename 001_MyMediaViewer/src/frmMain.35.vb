@@ -282,8 +282,9 @@ Partial Public Class frmMain
                                     ' Any other flag matches the exact fullpath only.
                                     If pathArray(1) = "True" Then
                                         ' Single quotes are doubled so a path containing an
-                                        ' apostrophe stays inside the SQL string literal.
-                                        currentpathsubfilter += "fullpath like '" + pathArray(0).Replace("'", "''") + "%'"
+                                        ' apostrophe stays inside the SQL string literal. The native form also
+                                        ' matches sub-folders on Linux, stored as "/a/b/c\" under "/a/b\".
+                                        currentpathsubfilter += "(fullpath like '" + pathArray(0).Replace("'", "''") + "%' OR fullpath like '" + getNativePath(pathArray(0)).Replace("'", "''") + "%')"
                                     Else
                                         currentpathsubfilter += "fullpath = '" + pathArray(0).Replace("'", "''") + "'"
                                     End If

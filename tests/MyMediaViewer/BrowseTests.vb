@@ -394,12 +394,16 @@ Public Class BrowseTests
         Assert.DoesNotContain("here video", pageVideos())
     End Sub
 
-    '13: the storage-location tree, from its root: ticking a folder lists its videos
+    '13: the storage-location tree, from its root: ticking a folder lists its videos and its sub-folder's, each once (not a sibling's)
     <Fact>
     Public Sub StorageTreeFolderListsItsVideos()
         Dim d As String = p.NewFolder("storage")
-        Directory.CreateDirectory(Path.Combine(d, "Nature"))
+        Directory.CreateDirectory(Path.Combine(d, "Nature", "Birds"))
+        Directory.CreateDirectory(Path.Combine(d, "Nature2"))
         makeVideo(Path.Combine(d, "Nature", "mountain sunrise.mp4"))
+        makeVideo(Path.Combine(d, "Nature", "Birds", "sparrow nest.mp4"), "testsrc=duration=2")
+        makeVideo(Path.Combine(d, "Nature", "Birds", "owl flight.mp4"), "testsrc=duration=3")
+        makeVideo(Path.Combine(d, "Nature2", "river bend.mp4"), "testsrc=duration=4")
         addFolder(d)
         p.Run(Sub() refreshVidFolders())
         Assert.True(LibraryTests.WaitFor(Function() p.Run(Function() gEZFP_MediaFolderCache.videoFoldersOnly_completefolderList.Cast(Of String).Any(Function(s) s.StartsWith(d)) AndAlso Not M.bwGetFolders.IsBusy)))
@@ -409,13 +413,19 @@ Public Class BrowseTests
                            Return Text.RegularExpressions.Regex.Matches(page("vidfoldersource.json"), """tooltip"": ""([^""]*)""").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value.Replace("\\", "\")).ToList
                        End Function
         Dim folder As String = children(children("Video Folders").Single).Single(Function(n) n.Contains(Path.GetFileName(d)))
-        Dim nature As String = children(folder).Single
+        Dim nature As String = children(folder).Single(Function(n) n.EndsWith("Nature"))
+        Dim birds As String = children(nature).Single
         Const classes As String = "ezfpcustomfolder ezfpselect ezfpfolderonlyview"
-        Try
-            navigate(Sub() M.doUpdateFolderSelected(nature, True, classes, False, "", "select", ""))
-            Assert.Equal({"mountain sunrise"}, pageVideos())
-        Finally
-            navigate(Sub() M.doUpdateFolderSelected(nature, False, classes, False, "", "select", ""))
-        End Try
+        'The page passes haschildren True for a node with sub-folders (lazy), False for a leaf
+        Dim tick = Function(node As String, hasSub As Boolean) As List(Of String)
+                       Try
+                           navigate(Sub() M.doUpdateFolderSelected(node, True, classes, hasSub, "", "select", ""))
+                           Return pageVideos().OrderBy(Function(v) v).ToList
+                       Finally
+                           navigate(Sub() M.doUpdateFolderSelected(node, False, classes, hasSub, "", "select", ""))
+                       End Try
+                   End Function
+        Assert.Equal({"mountain sunrise", "owl flight", "sparrow nest"}, tick(nature, True))
+        Assert.Equal({"owl flight", "sparrow nest"}, tick(birds, False))
     End Sub
 End Class
