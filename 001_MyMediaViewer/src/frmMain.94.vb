@@ -186,7 +186,7 @@ Partial Public Class frmMain
             Case 1
                 ' A single root is replaced by its subfolders. If it has none, its images are
                 ' shown directly and no navigation level is pushed.
-                l_pictureFolderInfo.totalFolders = Directory.GetDirectories(l_pictureFolderInfo.totalRootFolders(0)).ToList
+                l_pictureFolderInfo.totalFolders = Directory.GetDirectories(getNativePath(l_pictureFolderInfo.totalRootFolders(0))).ToList
                 Select Case l_pictureFolderInfo.totalFolders.Count
                     Case 0
                         '' Set the image navigation back to the root folder.

@@ -276,22 +276,22 @@ Public Class PictureTests
                   End Sub)
         End Try
     End Sub
-    'Jobs 8 and 13: on the picture category page, after a message box has closed (the main window
-    'disabled and enabled again), a folder tile's calls select and open its folder (the page is read)
+    'Jobs 8 and 13: on the page of a picture category of one folder (its own picture and two
+    'sub-folders' tiles), after a message box has closed (the main window disabled and enabled again),
+    'a sub-folder tile's calls select and open its folder (the page is read)
     <Fact>
     Public Sub FolderTileAfterAMessageBoxOpensItsFolder()
         Dim d As String = p.NewFolder("Tiles")
+        makePicture(d, "own.jpg", 300, 200)
         For Each f As String In {"east", "west"}
             makePicture(Directory.CreateDirectory(Path.Combine(d, f)).FullName, f & ".jpg", 300, 200)
         Next
         p.Run(Sub()
                   mediaType = mediaTypes.pictures
                   M.toggleMainPanel(False)
-                  Dim cat As String = LibraryTests.Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "east"), False, "", True)
-                  LibraryTests.Settings.doCreateNewImageCategoryByFolder(Path.Combine(d, "west"), False, cat, True)
-                  M.doShowCategory(cat)
+                  M.doShowCategory(LibraryTests.Settings.doCreateNewImageCategoryByFolder(d, False, "", True))
               End Sub)
-        Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalFolders.Count = 2 AndAlso M.WebBrowser2.Document IsNot Nothing), "category page")
+        Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalFolders.Count = 3 AndAlso M.WebBrowser2.Document IsNot Nothing), "category page")
         SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() MyMediaViewer.My.MyProject.Forms.frmEZFPMessageBox.showEZFPMsgBox("Done"))
         Dim tile As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")),
             "data-fid='([^']*west_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
