@@ -30,7 +30,7 @@ Partial Public Class frmSettings
         Using conn As New SqlCeConnection
             conn.ConnectionString = CType(db.Connection, EntityConnection).StoreConnection.ConnectionString
             Using cmd As New SqlCeCommand("SELECT * FROM paths WHERE mtype = @mtype AND path = @path", conn)
-                cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.movie)
+                cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.video)
                 cmd.Parameters.Add("@path", SqlDbType.NVarChar, 300).Value = newPath
                 conn.Open()
                 Using rs As SqlCeDataReader = cmd.ExecuteResultSet(ResultSetOptions.Scrollable)
@@ -60,12 +60,12 @@ Partial Public Class frmSettings
             ' With the path check bypassed and newPath already stored, the oldPath row is deleted
             ' rather than renamed, so the table does not end up with two rows for the same folder.
             If newPathExists Then
-                ExecSQL("DELETE FROM paths WHERE mtype = {0} AND path = {1}", CInt(mediaTypes.movie), oldPath)
+                ExecSQL("DELETE FROM paths WHERE mtype = {0} AND path = {1}", CInt(mediaTypes.video), oldPath)
             Else
                 Using conn As New SqlCeConnection
                     conn.ConnectionString = CType(db.Connection, EntityConnection).StoreConnection.ConnectionString
                     Using cmd As New SqlCeCommand("SELECT * FROM paths WHERE mtype = @mtype AND path like @path", conn)
-                        cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.movie)
+                        cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.video)
                         ' The LIKE prefix also matches subfolders of oldPath. The trailing slash
                         ' keeps "C:\Vids\" from matching "C:\Videos\".
                         cmd.Parameters.Add("@path", SqlDbType.NVarChar, 300).Value = oldPath & "%"
@@ -142,7 +142,7 @@ Partial Public Class frmSettings
         Using conn As New SqlCeConnection
             conn.ConnectionString = CType(db.Connection, EntityConnection).StoreConnection.ConnectionString
             Using cmd As New SqlCeCommand("SELECT * FROM paths WHERE mtype = @mtype AND path like @path", conn)
-                cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.picture)
+                cmd.Parameters.Add("@mtype", SqlDbType.SmallInt).Value = CInt(mediaTypes.pictures)
                 cmd.Parameters.Add("@path", SqlDbType.NVarChar, 300).Value = oldPath & "%"
                 conn.Open()
                 Using rs As SqlCeResultSet = cmd.ExecuteResultSet(ResultSetOptions.Updatable Or ResultSetOptions.Scrollable)
@@ -167,13 +167,15 @@ Partial Public Class frmSettings
             ' This collects every stored subfolder under oldPath. Each one becomes its own
             ' exact-match update below.
             Using cmd As New SqlCeCommand("SELECT DISTINCT fullpath FROM pictures WHERE fullpath like @fullpath", conn)
-                cmd.Parameters.Add("@fullpath", SqlDbType.NVarChar, 300).Value = oldPath & "%"
+                ' On Linux a subfolder is stored natively below the folder ("/Pics/Garden/pond\" under
+                ' "/Pics/Garden\"), so the prefix is matched without its "\" and checked below.
+                cmd.Parameters.Add("@fullpath", SqlDbType.NVarChar, 300).Value = removeSlash(oldPath) & "%"
                 conn.Open()
                 Using rs As SqlCeResultSet = cmd.ExecuteResultSet(ResultSetOptions.Scrollable)
                     If rs.HasRows Then
                         While rs.Read()
                             ' The same folder must not be updated twice.
-                            If imagesToUpdate.Contains(rs("fullpath").ToString()) = False Then
+                            If imagesToUpdate.Contains(rs("fullpath").ToString()) = False AndAlso getNativePath(rs("fullpath").ToString()).StartsWith(getNativePath(oldPath), StringComparison.OrdinalIgnoreCase) Then
                                 imagesToUpdate.Add(rs("fullpath").ToString())
                             End If
                         End While
@@ -193,6 +195,7 @@ Partial Public Class frmSettings
         For Each folder In imagesToUpdate
             ' Get updated folder path
             Dim folderToUpdate As String = Microsoft.VisualBasic.Strings.Replace(folder.ToString(), oldPath, newPath,,, CompareMethod.Text)
+            If folderToUpdate = folder Then folderToUpdate = Microsoft.VisualBasic.Strings.Replace(folder.ToString(), getNativePath(oldPath), getNativePath(newPath),,, CompareMethod.Text)
 
             Dim oFolder As String = folder.ToString()
 
