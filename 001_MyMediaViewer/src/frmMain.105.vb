@@ -108,10 +108,11 @@ Partial Public Class frmMain
         ' The trailing slash is removed first so the last split part is the folder name itself.
         existingFolderName = removeSlash(existingFolderName)
 
-        ' Only a path with at least one backslash is handled. A bare name does nothing.
-        If existingFolderName.Contains("\") Then
+        ' Only a path with at least one separator is handled. A bare name does nothing. On Linux the
+        ' stored form is native but for its trailing "\" (e.g. "/media/Shows\"), so it is split natively.
+        If getNativePath(existingFolderName).Contains(Path.DirectorySeparatorChar) Then
             Dim entireName As String = existingFolderName, newFolderName As String = ""
-            Dim splitNames() As String = Split(existingFolderName, "\")
+            Dim splitNames() As String = Split(getNativePath(existingFolderName), Path.DirectorySeparatorChar)
             existingFolderName = splitNames(splitNames.Length - 1)
 
             ' A name passed in skips the prompt.
@@ -141,9 +142,10 @@ Partial Public Class frmMain
                     ' For example, "D:\Media\Old" renamed to "New" gives "D:\Media\Old\" and
                     ' "D:\Media\New\".
                     For x As Integer = 0 To splitNames.Length - 1
-                        If oldfolder.Length > 0 Then oldfolder &= "\"
+                        ' x > 0 keeps the leading "/" of "/media/Old" (its first part is empty).
+                        If x > 0 Then oldfolder &= Path.DirectorySeparatorChar
                         oldfolder &= splitNames(x)
-                        If newFolder.Length > 0 Then newFolder &= "\"
+                        If x > 0 Then newFolder &= Path.DirectorySeparatorChar
                         If x = splitNames.Length - 1 Then
                             newFolder &= newFolderName
                         Else
@@ -155,14 +157,14 @@ Partial Public Class frmMain
                     oldfolder &= "\"
                     newFolder &= "\"
 
-                    If Directory.Exists(oldfolder) And Not Directory.Exists(newFolder) Then
+                    If Directory.Exists(getNativePath(oldfolder)) And Not Directory.Exists(getNativePath(newFolder)) Then
 
                         ' The folder is moved on disk first. The catalogue is only rewritten if
                         ' the new folder exists afterwards.
-                        Directory.Move(oldfolder, newFolder)
+                        Directory.Move(getNativePath(oldfolder), getNativePath(newFolder))
                         doUpdateQAImageFolders(oldfolder, newFolder)
 
-                        If Directory.Exists(newFolder) Then
+                        If Directory.Exists(getNativePath(newFolder)) Then
                             'update images
                             frmSettings.doUpdateImageFolderPath(oldfolder, newFolder, True, True, False)
 

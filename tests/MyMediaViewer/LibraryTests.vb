@@ -412,6 +412,39 @@ Public Class LibraryTests
         End Try
     End Sub
 
+    'Job 11: a library folder renamed on its tile of the folder page (window.external.doEZFPEditableUpdate) is
+    'renamed on disk, its videos and its library path follow and the page shows the new name; a name already
+    'taken is refused
+    <Fact>
+    Public Sub RenameAFolderOnItsTile()
+        Dim a As String = p.NewFolder("Alpha"), b As String = p.NewFolder("Beta")
+        MakeVideo(a, "a.mp4")
+        MakeVideo(b, "b.mp4")
+        Dim cat As String = Path.GetFileName(a)
+        Assert.True(Answered(p, Function() Settings.doAddMoviePath(a, "", False, False, True) AndAlso Settings.doAddMoviePath(b, cat, False, False, True)))
+        Answering(p, Sub() M.doRefreshMediaContent(0))
+        Assert.True(WaitFor(Function() count("movies", "fullpath = '" & sqlPath(a) & "'") = 1))
+        p.Run(Sub()
+                  mediaType = mediaTypes.movies
+                  M.toggleMainPanel(True)
+                  M.doShowVideoByCategory(-1, cat)
+              End Sub)
+        Assert.True(WaitFor(Function() p.Run(Function() iVideoPage = 1 AndAlso l_videoFolderInfo.totalFolders.Count = 2)))
+        Dim tile As Integer = p.Run(Function() l_videoFolderInfo.totalFolders.IndexOf(addSlash(a)))
+        Dim said As String = ""
+        Answering(p, Sub() M.doEZFPEditableUpdate(tile, 0, "x", 0, Path.GetFileName(b)), Answer(Of frmEZFPMessageBox)(Sub(f)
+                                                                                                                        said = f.lblMessage.Text
+                                                                                                                        f.DialogResult = DialogResult.OK
+                                                                                                                    End Sub))
+        Assert.Equal(addSlash(b) & " already exists", said)
+        Dim renamed As String = a & " two"
+        Answering(p, Sub() M.doEZFPEditableUpdate(tile, 0, "x", 0, Path.GetFileName(renamed)))
+        Assert.True(File.Exists(Path.Combine(renamed, "a.mp4")) AndAlso Not Directory.Exists(a))
+        Assert.Equal(1, count("movies", "filename = 'a.mp4' AND fullpath = '" & sqlPath(renamed) & "'"))
+        Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(renamed) & "'"))
+        Assert.Contains(Path.GetFileName(renamed), File.ReadAllText(Path.Combine(p.Folder, "temp", "videolibrary.htm")))
+    End Sub
+
     'Adding a folder that is already in the library is refused with a message and adds nothing
     <Fact>
     Public Sub AddingALibraryFolderTwiceIsRefused()
