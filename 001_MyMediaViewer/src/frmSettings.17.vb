@@ -419,7 +419,9 @@ Partial Public Class frmSettings
                     If updateByID Then
                         CE_Command.Parameters.Add("@ID", SqlDbType.Int).Value = ID
                     Else
-                        CE_Command.Parameters.Add("@oldPath", SqlDbType.NVarChar, 255).Value = oldPath & "%"
+                        ' On Linux a subfolder is stored natively below the folder ("/media/Nature/Birds\" under
+                        ' "/media/Nature\"), so the prefix is matched without its "\" and checked below.
+                        CE_Command.Parameters.Add("@oldPath", SqlDbType.NVarChar, 255).Value = removeSlash(oldPath) & "%"
                     End If
 
                     dbc.Open()
@@ -429,9 +431,13 @@ Partial Public Class frmSettings
                             ' Capture the old value before the row is rewritten; the folder-level
                             ' updates below need it.
                             Dim dbFullPath As String = rs("fullpath").ToString()
+                            ' A sibling whose name merely starts the same ("/media/Nature2\") is left alone.
+                            If Not getNativePath(dbFullPath).StartsWith(getNativePath(oldPath), StringComparison.OrdinalIgnoreCase) Then Continue While
+                            Dim newDbFullPath As String = Replace(dbFullPath, oldPath, newPath, , , CompareMethod.Text)
+                            If newDbFullPath = dbFullPath Then newDbFullPath = Replace(dbFullPath, getNativePath(oldPath), getNativePath(newPath), , , CompareMethod.Text)
 
                             'Replacing fullpath
-                            rs.SetValue(rs.GetOrdinal("fullpath"), Replace(dbFullPath, oldPath, newPath, , , CompareMethod.Text))
+                            rs.SetValue(rs.GetOrdinal("fullpath"), newDbFullPath)
                             rs.Update()
 
                             'Update thumbnail video name
@@ -444,7 +450,7 @@ Partial Public Class frmSettings
                                 If Not appliedUpdates.Contains(dbFullPath) Then
                                     appliedUpdates.Add(dbFullPath)
 
-                                    Dim newFullPath As String = Replace(dbFullPath, oldPath, newPath, , , CompareMethod.Text)
+                                    Dim newFullPath As String = newDbFullPath
                                     Dim oldFullPath As String = dbFullPath
 
                                     frmMain.displayStatus("Updating: " & dbFullPath, False, -1, False)

@@ -643,14 +643,13 @@ Partial Module module2
     ''' <summary>
     ''' After picture folders or categories changed: reloads the folder lists, drops the cached
     ''' category counts, imports the pictures of the categories marked for refresh and (unless
-    ''' bypassPageRebuild) shows the picture page again. folderRenamed also drops the folder
-    ''' navigation levels, whose paths are no longer valid.
+    ''' bypassPageRebuild) shows the picture page again. folderRenamed skips that import; the
+    ''' folder navigation is kept, as the renaming caller rebuilds the page on it.
     ''' </summary>
     Public Sub doImageFoldersUpdated(Optional ByVal folderRenamed As Boolean = False, Optional ByVal bypassPageRebuild As Boolean = False, Optional ByVal pathsRefreshed As Boolean = False)
         Try
             If Not pathsRefreshed Then refreshPaths(3, False)
             removeCategoryCounts(g_imgFolderCount)
-            If folderRenamed Then doClearNavigationImageDataCache(False)
             If Not folderRenamed Then
                 For Each cat As String In g_pictureCategoriesNeedRefresh.Keys.ToList
                     frmMain.doRefreshCategoryContent(cat)

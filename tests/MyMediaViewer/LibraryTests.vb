@@ -413,17 +413,18 @@ Public Class LibraryTests
     End Sub
 
     'Job 11: a library folder renamed on its tile of the folder page (window.external.doEZFPEditableUpdate) is
-    'renamed on disk, its videos and its library path follow and the page shows the new name; a name already
-    'taken is refused
+    'renamed on disk, its videos (its sub-folder's too) and its library path follow and the page shows the new
+    'name; a name already taken is refused; a picture folder renamed on its tile likewise
     <Fact>
     Public Sub RenameAFolderOnItsTile()
         Dim a As String = p.NewFolder("Alpha"), b As String = p.NewFolder("Beta")
         MakeVideo(a, "a.mp4")
+        MakeVideo(Directory.CreateDirectory(Path.Combine(a, "sub")).FullName, "s.mp4")
         MakeVideo(b, "b.mp4")
         Dim cat As String = Path.GetFileName(a)
         Assert.True(Answered(p, Function() Settings.doAddMoviePath(a, "", False, False, True) AndAlso Settings.doAddMoviePath(b, cat, False, False, True)))
         Answering(p, Sub() M.doRefreshMediaContent(0))
-        Assert.True(WaitFor(Function() count("movies", "fullpath = '" & sqlPath(a) & "'") = 1))
+        Assert.True(WaitFor(Function() count("movies", "fullpath = '" & sqlPath(a) & "' OR fullpath = '" & sqlPath(Path.Combine(a, "sub")) & "'") = 2))
         p.Run(Sub()
                   mediaType = mediaTypes.movies
                   M.toggleMainPanel(True)
@@ -441,8 +442,24 @@ Public Class LibraryTests
         Answering(p, Sub() M.doEZFPEditableUpdate(tile, 0, "x", 0, Path.GetFileName(renamed)))
         Assert.True(File.Exists(Path.Combine(renamed, "a.mp4")) AndAlso Not Directory.Exists(a))
         Assert.Equal(1, count("movies", "filename = 'a.mp4' AND fullpath = '" & sqlPath(renamed) & "'"))
+        Assert.Equal(1, count("movies", "filename = 's.mp4' AND fullpath = '" & sqlPath(Path.Combine(renamed, "sub")) & "'"))
         Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(renamed) & "'"))
         Assert.Contains(Path.GetFileName(renamed), File.ReadAllText(Path.Combine(p.Folder, "temp", "videolibrary.htm")))
+
+        Dim g As String = p.NewFolder("Gamma")
+        MakePicture(g, "g.jpg")
+        MakePicture(Directory.CreateDirectory(Path.Combine(g, "pond")).FullName, "frog.jpg")
+        p.Run(Sub()
+                  mediaType = mediaTypes.pictures
+                  M.toggleMainPanel(False)
+                  M.doShowCategory(Settings.doCreateNewImageCategoryByFolder(g, False, "", True))
+              End Sub)
+        Assert.True(WaitFor(Function() p.Run(Function() iImagePage = 1 AndAlso l_pictureFolderInfo.totalFolders.Count = 2)))
+        tile = p.Run(Function() l_pictureFolderInfo.totalFolders.IndexOf(EZFP_ROOT_FOLDER & addSlash(g)))
+        renamed = g & " two"
+        Answering(p, Sub() M.doEZFPEditableUpdate(tile, 0, "x", 0, Path.GetFileName(renamed)))
+        Assert.Equal(1, count("pictures", "filename = 'frog.jpg' AND fullpath = '" & sqlPath(Path.Combine(renamed, "pond")) & "'"))
+        Assert.True(WaitFor(Function() File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")).Contains(Path.GetFileName(renamed))))
     End Sub
 
     'Adding a folder that is already in the library is refused with a message and adds nothing
