@@ -35,6 +35,9 @@ Partial Module module2
             ' configsettings rows; only after it may changed settings be written back.
             doStartupStatus("Loading settings")
             frmSettings.configuration()
+            ' The Movie Thumbnailer window, made by configuration()'s recolouring with "Plugin
+            ' directory" ticked, shows and applies the saved choice; with none saved it keeps that.
+            If getConfigValueByParam("mtnpath") <> "" OrElse getConfigValueByParam("useprogrammtnpath") <> "" Then doLoadMTNSettings()
             bypassUpdateConfig = False
             doLoadGridColumnData()
 

@@ -463,6 +463,29 @@ Public Class SettingsTests
         Assert.Equal("X", StoredConfig(p, "useprogrammtnpath"))
     End Sub
 
+    'Issue 40: a saved Custom Movie Thumbnailer copy is shown and used after a start, whose recolouring
+    'makes the plugin settings window anew with "Plugin directory" ticked
+    <Fact>
+    Public Sub MovieThumbnailerPathSavedIsUsedAfterAStart()
+        Dim mine As String = Path.Combine(p.NewFolder("mtn"), "mtn.exe")
+        File.Copy(Path.Combine(p.Folder, "plugins", "mtn", "mtn.exe"), mine)
+        Try
+            p.Run(Sub()
+                      setConfigValueByParam("mtnpath", mine)
+                      setConfigValueByParam("useprogrammtnpath", "")
+                      'as frmSplash starts the program, with the windows made anew
+                      bypassUpdateConfig = True
+                      Fm.frmSettings.Dispose()
+                      Fm.frmPluginSettings.Dispose()
+                      MainStartup()
+                  End Sub)
+            Assert.Equal(mine, p.Run(Function() getMTNPath()))
+            Assert.True(p.Run(Function() Fm.frmPluginSettings.rbMovieThumbnailerPath2.Checked AndAlso Fm.frmPluginSettings.txtMTNPath.Text = mine))
+        Finally
+            p.Run(Sub() Fm.frmPluginSettings.rbMovieThumbnailerPath1.Checked = True)
+        End Try
+    End Sub
+
     'Job 54: About shows the version, a tip page is written with its picture, and the tag usage report
     'counts the library's tags
     <Fact>
