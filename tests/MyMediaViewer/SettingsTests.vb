@@ -473,6 +473,8 @@ Public Class SettingsTests
             p.Run(Sub()
                       setConfigValueByParam("mtnpath", mine)
                       setConfigValueByParam("useprogrammtnpath", "")
+                      'the last run showed the videos (the start opens on the panel shown last)
+                      setConfigValueByParam("ezfppanelview", "0")
                       'as frmSplash starts the program, with the windows made anew
                       bypassUpdateConfig = True
                       Fm.frmSettings.Dispose()
