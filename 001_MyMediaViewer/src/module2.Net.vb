@@ -251,12 +251,15 @@ Partial Module module2
         End If
     End Sub
 
-    ''' <summary>Shows the stored mtn settings in frmPluginSettings and applies them.</summary>
+    ''' <summary>
+    ''' Shows the stored mtn settings in frmPluginSettings and applies them. With nothing stored (a
+    ''' new library) the plugin copy stays in use, as the window's default.
+    ''' </summary>
     Public Sub doLoadMTNSettings()
         Dim bypass As Boolean = bypassUpdateConfig
         bypassUpdateConfig = True
         Try
-            Dim useProgram As Boolean = getConfigValueByParam("useprogrammtnpath") = "X"
+            Dim useProgram As Boolean = getConfigValueByParam("useprogrammtnpath") = "X" OrElse getConfigValueByParam("mtnpath") = ""
             frmPluginSettings.txtMTNPath.Text = getConfigValueByParam("mtnpath")
             frmPluginSettings.rbMovieThumbnailerPath1.Checked = useProgram
             frmPluginSettings.rbMovieThumbnailerPath2.Checked = Not useProgram

@@ -36,8 +36,8 @@ Partial Module module2
             doStartupStatus("Loading settings")
             frmSettings.configuration()
             ' The Movie Thumbnailer window, made by configuration()'s recolouring with "Plugin
-            ' directory" ticked, shows and applies the saved choice; with none saved it keeps that.
-            If getConfigValueByParam("mtnpath") <> "" OrElse getConfigValueByParam("useprogrammtnpath") <> "" Then doLoadMTNSettings()
+            ' directory" ticked, shows and applies the saved choice.
+            doLoadMTNSettings()
             bypassUpdateConfig = False
             doLoadGridColumnData()
 
