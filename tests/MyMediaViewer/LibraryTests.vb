@@ -18,7 +18,7 @@ Public Class LibraryTests
         Assert.True(left = "", "dialogs left open: " & left)
     End Sub
 
-    Private ReadOnly Property M As frmMain
+    Private Shared ReadOnly Property M As frmMain
         Get
             Return ProgramFixture.Main
         End Get
@@ -308,8 +308,15 @@ Public Class LibraryTests
                   M.doShowCategory(cat)
               End Sub)
         Assert.True(WaitFor(Function() ("" & p.Run(Function() M.WebBrowser2.Url?.ToString)).EndsWith("imagelibrary.htm")))
+        ClickFolderTile(p, "south")
+        Assert.True(WaitFor(Function() p.Run(Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "south.jpg"))))
+        Assert.DoesNotContain(p.Run(Function() tblPictures.ToList), Function(t) t.filename = "north.jpg")
+    End Sub
+
+    'Clicks the tile of the picture folder named folder on the category page, as the page's script does
+    Friend Shared Sub ClickFolderTile(p As ProgramFixture, folder As String)
         Dim tile As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")),
-            "data-fid='([^']*south_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
+            "data-fid='([^']*" & folder & "_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
         Assert.True(tile.Success)
         Dim v As Func(Of Integer, Integer) = Function(i) CInt(tile.Groups(i).Value)
         p.Run(Sub()
@@ -317,8 +324,6 @@ Public Class LibraryTests
                   M.doSelectImageFolder(v(2))
                   M.doNavigateImageFolder(v(2), v(3), tile.Groups(1).Value, v(4), v(5))
               End Sub)
-        Assert.True(WaitFor(Function() p.Run(Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "south.jpg"))))
-        Assert.DoesNotContain(p.Run(Function() tblPictures.ToList), Function(t) t.filename = "north.jpg")
     End Sub
 
     'Job 8: library page, Add ▸ video files (nav 40): the files chosen in the open-file dialog are moved

@@ -293,14 +293,7 @@ Public Class PictureTests
               End Sub)
         Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalFolders.Count = 3 AndAlso M.WebBrowser2.Document IsNot Nothing), "category page")
         SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() MyMediaViewer.My.MyProject.Forms.frmEZFPMessageBox.showEZFPMsgBox("Done"))
-        Dim tile As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(p.Folder, "temp", "imagelibrary.htm")),
-            "data-fid='([^']*west_td)' data-position='(\d+)' data-multi='(\d+)' data-root='(\d+)' data-page='(\d+)'")
-        Dim v As Func(Of Integer, Integer) = Function(i) CInt(tile.Groups(i).Value)
-        p.Run(Sub()
-                  M.doValidateImageFolder(tile.Groups(1).Value, v(2))
-                  M.doSelectImageFolder(v(2))
-                  M.doNavigateImageFolder(v(2), v(3), tile.Groups(1).Value, v(4), v(5))
-              End Sub)
+        LibraryTests.ClickFolderTile(p, "west")
         Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "west.jpg")), "folder page")
     End Sub
 End Class
