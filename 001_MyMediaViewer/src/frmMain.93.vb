@@ -435,7 +435,7 @@ Partial Public Class frmMain
                     .use = True
                     ' backurl must be set first because it is passed into the navigation data.
                     navData.backurl = gCategory
-                    webnav(WebBrowser2, setPNavData("SHOWIMGS", l_pictureFolderInfo.totalFolders.Item(rpos), 1, navData.backurl))
+                    webnav(WebBrowser2, setPNavData("SHOWIMGS", .fpath, 1, navData.backurl))
                 End With
             Case 1
                 doShowImageLibraryFolders("", l_pictureFolderInfo.totalFolders.Item(rpos), 1, True, selectedfolderid)

@@ -278,7 +278,8 @@ Public Class PictureTests
     End Sub
     'Jobs 8 and 13: on the page of a picture category of one folder (its own picture and two
     'sub-folders' tiles), after a message box has closed (the main window disabled and enabled again),
-    'a sub-folder tile's calls select and open its folder (the page is read)
+    'a sub-folder tile's calls select and open its folder (the page is read), and the folder's own tile
+    'opens the pictures at its top level
     <Fact>
     Public Sub FolderTileAfterAMessageBoxOpensItsFolder()
         Dim d As String = p.NewFolder("Tiles")
@@ -295,5 +296,9 @@ Public Class PictureTests
         SearchTests.Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.OK, Sub() MyMediaViewer.My.MyProject.Forms.frmEZFPMessageBox.showEZFPMsgBox("Done"))
         LibraryTests.ClickFolderTile(p, "west")
         Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "west.jpg")), "folder page")
+        p.Run(Sub() M.doShowCategory(currentinavData.category))
+        Assert.True(waitFor(p, Function() ("" & M.WebBrowser2.Url?.ToString).EndsWith("imagelibrary.htm")), "category page again")
+        LibraryTests.ClickFolderTile(p, Path.GetFileName(d).Replace("-", ""))
+        Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Count = 1 AndAlso tblPictures(0).filename = "own.jpg"), "own tile")
     End Sub
 End Class
