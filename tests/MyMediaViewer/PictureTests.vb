@@ -298,7 +298,7 @@ Public Class PictureTests
         Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Exists(Function(t) t.filename = "west.jpg")), "folder page")
         p.Run(Sub() M.doShowCategory(currentinavData.category))
         Assert.True(waitFor(p, Function() ("" & M.WebBrowser2.Url?.ToString).EndsWith("imagelibrary.htm")), "category page again")
-        LibraryTests.ClickFolderTile(p, Path.GetFileName(d).Replace("-", ""))
+        LibraryTests.ClickFolderTile(p, stripCharacters(Path.GetFileName(d)))
         Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Count = 1 AndAlso tblPictures(0).filename = "own.jpg"), "own tile")
     End Sub
 End Class
