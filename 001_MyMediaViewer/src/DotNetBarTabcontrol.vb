@@ -149,8 +149,9 @@ Friend Class DotNetBarTabcontrol
                 If Not Me.ImageList Is Nothing Then
 
                     Try
-                        If Not Me.ImageList.Images(TabPages(i).ImageIndex) Is Nothing Then
-                            g.DrawImage(Me.ImageList.Images(TabPages(i).ImageIndex), New Point(Rectangle.Location.X + 8, Rectangle.Location.Y + 6))
+                        Using tabIcon As Image = Me.ImageList.Images(TabPages(i).ImageIndex)
+                        If Not tabIcon Is Nothing Then
+                            g.DrawImage(tabIcon, New Point(Rectangle.Location.X + 8, Rectangle.Location.Y + 6))
 
                             Using p = New SolidBrush(ColorTranslator.FromHtml(col3))
                                 Using sf = New StringFormat() With {
@@ -177,6 +178,7 @@ Friend Class DotNetBarTabcontrol
 
 
                         End If
+                        End Using
                     Catch ex As Exception
 
                         'image may be no longer there, etc
@@ -229,8 +231,9 @@ Friend Class DotNetBarTabcontrol
                 If Not Me.ImageList Is Nothing Then
 
                     Try
-                        If Not Me.ImageList.Images(TabPages(i).ImageIndex) Is Nothing Then
-                            g.DrawImage(Me.ImageList.Images(TabPages(i).ImageIndex), New Point(Rectang.Location.X + 8, Rectang.Location.Y + 6))
+                        Using tabIcon As Image = Me.ImageList.Images(TabPages(i).ImageIndex)
+                        If Not tabIcon Is Nothing Then
+                            g.DrawImage(tabIcon, New Point(Rectang.Location.X + 8, Rectang.Location.Y + 6))
 
                             Using p = New SolidBrush(ColorTranslator.FromHtml(col3))
                                 Using sf = New StringFormat() With {
@@ -252,6 +255,7 @@ Friend Class DotNetBarTabcontrol
 
 
                         End If
+                        End Using
                     Catch ex As Exception
 
                         'image may be no longer there, etc
@@ -279,7 +283,7 @@ Friend Class DotNetBarTabcontrol
                 End If
             End If
         Next
-        e.Graphics.DrawImage(b.Clone(), 0, 0)
+        e.Graphics.DrawImage(b, 0, 0)
         g.Dispose()
         b.Dispose()
 
