@@ -405,7 +405,7 @@ Public Class EZFPManagedContainer : Inherits EZFPExtendedForm : Implements FormS
         If calcOpposite Then
             ' Dark colours flip the direction: "#202020" with incr 40 sums to 96, so it lightens
             ' to (72,72,72) instead of clamping to black.
-            If mColor.R + mColor.G + mColor.B < 200 Then
+            If CInt(mColor.R) + CInt(mColor.G) + CInt(mColor.B) < 200 Then
                 incr = incr * -1
             End If
         End If
