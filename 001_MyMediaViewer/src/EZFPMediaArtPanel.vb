@@ -127,7 +127,9 @@ Public Class EZFPMediaArtPanel
         ' Raised before currentimagetype is updated, so the flag can compare against the previous
         ' type. updateCast is True when the new or old index is 4 or 5 ("Actor"/"Actress" in the
         ' designer list), e.g. switching from Actor (4) to Poster (3).
-        doRaiseEventCommand(3, cmboMediaArtImageType.SelectedIndex = 4 Or cmboMediaArtImageType.SelectedIndex = 5 Or currentimagetype = 4 Or currentimagetype = 5)
+        If init = True Then
+            doRaiseEventCommand(3, cmboMediaArtImageType.SelectedIndex = 4 Or cmboMediaArtImageType.SelectedIndex = 5 Or currentimagetype = 4 Or currentimagetype = 5)
+        End If
         currentimagetype = cmboMediaArtImageType.SelectedIndex
     End Sub
 
