@@ -46,7 +46,7 @@ Public Class EZFP_BorderPanel
         ' Dark colours (R+G+B below 200) get lightened instead. Example: (30,30,30), incr 40 gives
         ' (70,70,70).
         If calcOpposite Then
-            Dim total As Integer = outColor.R + outColor.G + outColor.B
+            Dim total As Integer = CInt(outColor.R) + CInt(outColor.G) + CInt(outColor.B)
             If total < 200 Then incr = incr * -1
         End If
         If incr < 0 Then
