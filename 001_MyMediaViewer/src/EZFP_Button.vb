@@ -23,6 +23,7 @@ Public Class EZFP_Button
     Dim _AlwaysShowDropdownMenu As Boolean
     Dim _leftPadding As Integer = 0
     Dim disabledImage As Image = Nothing
+    Dim disabledImageSource As Image = Nothing
     Dim baseFontSize As Integer = 9
 
     Public Sub New()
@@ -219,9 +220,10 @@ Public Class EZFP_Button
 
             'get icon, if enabled, else use disabled icon
             If Not (IsNothing(Me.Image)) Then
-                ' The disabled image is built once, from the Image present at the first paint that
-                ' has one. In design mode it is a plain clone, not a doRecolorImage result.
-                If IsNothing(disabledImage) Then
+                ' The disabled image is built from the current Image and rebuilt when Image is
+                ' replaced. In design mode it is a plain clone, not a doRecolorImage result.
+                If IsNothing(disabledImage) OrElse disabledImageSource IsNot Me.Image Then
+                    disabledImageSource = Me.Image
                     If Me.DesignMode Then
                         disabledImage = CType(Me.Image.Clone, Image)
                     Else
