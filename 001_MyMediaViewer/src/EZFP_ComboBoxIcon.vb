@@ -35,6 +35,7 @@ Public Class EZFP_ComboBoxIcon
         B = ListaImg1.ImageSize
         Dim R As New Rectangle
         R = e.Bounds
+        Using Br As New SolidBrush(e.ForeColor)
         Try
             'you may want to extend the combobox and enter
             'an imageindex for each item when you add items so
@@ -45,19 +46,20 @@ Public Class EZFP_ComboBoxIcon
             ' gives text without an image.
             If A.ImageIndex <> -1 Then
                 ImageList.Draw(e.Graphics, R.Left, R.Top, A.ImageIndex)
-                e.Graphics.DrawString(A.Text, e.Font, New SolidBrush(e.ForeColor), R.Left + B.Width, R.Top)
+                e.Graphics.DrawString(A.Text, e.Font, Br, R.Left + B.Width, R.Top)
             Else
-                e.Graphics.DrawString(A.Text, e.Font, New SolidBrush(e.ForeColor), R.Left, R.Top)
+                e.Graphics.DrawString(A.Text, e.Font, Br, R.Left, R.Top)
             End If
         Catch ex As Exception
             ' Items that are not ComboBoxIconItem, and index -1 (the edit area with no item), fail
             ' the cast and are drawn here as plain text.
             If e.Index <> -1 Then
-                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, New SolidBrush(e.ForeColor), R.Left, R.Top)
+                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, Br, R.Left, R.Top)
             Else
-                e.Graphics.DrawString(Text, e.Font, New SolidBrush(e.ForeColor), R.Left, R.Top)
+                e.Graphics.DrawString(Text, e.Font, Br, R.Left, R.Top)
             End If
         End Try
+        End Using
         MyBase.OnDrawItem(e)
     End Sub
 
