@@ -60,7 +60,9 @@ Public Class EZFP_DateTimePicker
         End If
         g.FillRectangle(bb, 0, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height)
         ' Text is drawn at (0, 2) with CalendarForeColor whether the control is enabled or not.
-        g.DrawString(Me.Text, Me.Font, New SolidBrush(Me.CalendarForeColor), 0, 2)
+        Using textBrush As New SolidBrush(Me.CalendarForeColor)
+            g.DrawString(Me.Text, Me.Font, textBrush, 0, 2)
+        End Using
         ComboBoxRenderer.DrawDropDownButton(g, rect, state)
         ControlPaint.DrawBorder(g, Me.ClientRectangle, borderColor, 1, ButtonBorderStyle.Solid, borderColor, 1, ButtonBorderStyle.Solid, borderColor, 1, ButtonBorderStyle.Solid, borderColor, 1, ButtonBorderStyle.Solid)
 
