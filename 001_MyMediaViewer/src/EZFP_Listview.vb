@@ -219,7 +219,9 @@ Public Class EZFP_Listview
                 e.Graphics.DrawImage(If(e.Item.Checked, _CheckBoxOnImg, _CheckBoxOffImg), itemLoc.X, itemLoc.Y, _IconSize, _IconSize)
             Else
                 ' ImageList must be set whenever ImageIndex is not -1, or this lookup fails.
-                e.Graphics.DrawImage(e.Item.ImageList.Images(e.Item.ImageIndex), itemLoc.X, itemLoc.Y, _IconSize, _IconSize)
+                Using itemIcon As Image = e.Item.ImageList.Images(e.Item.ImageIndex)
+                    e.Graphics.DrawImage(itemIcon, itemLoc.X, itemLoc.Y, _IconSize, _IconSize)
+                End Using
             End If
             itemLoc.X = itemLoc.X + _IconSize + 10
         End If
