@@ -13,6 +13,7 @@ Public Class EZFP_MediaButton
     Dim _UseCustomTooltip As Boolean
     Dim _CustomTooltip As String = ""
     Dim bHighlightMe As Boolean
+    Dim highlightColorArg As String = ""
     ''' <summary>
     ''' Underline width in pixels. 0 draws nothing; the animation moves it between 0 and Width -
     ''' aniwidth in steps of 2.
@@ -133,6 +134,7 @@ Public Class EZFP_MediaButton
     Public Sub highlightMe(Optional ByVal hcolor As String = "")
         If bHighlightMe = False Then
             bHighlightMe = True
+            highlightColorArg = hcolor
             If hcolor.Length = 0 Then
                 hcolor = "#" & g_programColors.cPageHdrSelected
             End If
@@ -164,6 +166,17 @@ Public Class EZFP_MediaButton
         mouseoverImage = Nothing
         disabledImage = Nothing
         initMouseImages()
+        If bHighlightMe = True AndAlso IsNothing(Me.Image) = False Then
+            Dim hcolor As String = highlightColorArg
+            If hcolor.Length = 0 Then
+                hcolor = "#" & g_programColors.cPageHdrSelected
+            End If
+            If hcolor.StartsWith("#") = False Then
+                hcolor = "#" & hcolor
+            End If
+            calcMyBaseColor()
+            highlightImage = doRecolorImage(DirectCast(Me.Image.Clone(), Bitmap), ColorTranslator.FromHtml(myBaseColorCode), ColorTranslator.FromHtml(hcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
+        End If
     End Sub
 
     ''' <summary>
@@ -294,7 +307,7 @@ Public Class EZFP_MediaButton
                 Dim r As New Rectangle(0, 0, Me.Width, Me.Height)
                 ' Uses the nearest non-transparent ancestor color, and Clear fills the whole
                 ' client area with it.
-                Dim cgn As Color = doGetParentBackColor(Me.Parent)
+                Dim cgn As Color = doGetParentBackColor(Me)
                 Dim c As Color = cgn
                 Dim bDoneIcon As Boolean = False
                 initMouseImages()
@@ -344,7 +357,9 @@ Public Class EZFP_MediaButton
                 Else
                     i = disabledImage
                 End If
-                Me.ForeColor = fc
+                If g_ezfpColorizeEZFPPlayer = True Then
+                    Me.ForeColor = fc
+                End If
 
                 Dim bdc As Color = c
                 ' Draws the 1-pixel edge in the background color.
@@ -377,7 +392,7 @@ Public Class EZFP_MediaButton
                             iconSize = Me.customImageWidth
                         End If
                         iconSize = iconSize * iconSizeDPIMultiplier
-                        Using f As New Font("Arial", baseFontSize, Me.Font.Style, GraphicsUnit.Pixel)
+                        Using f As New Font("Arial", baseFontSize, Me.Font.Style, GraphicsUnit.Point)
                             Dim stringSize As SizeF = e.Graphics.MeasureString(Me.Text, f)
                             textWidth = stringSize.Width
                             Dim textHeight As Integer = stringSize.Height
