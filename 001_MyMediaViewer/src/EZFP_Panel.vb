@@ -41,9 +41,11 @@ Public Class EZFP_Panel
     Public Overridable Sub EZFP_Panel_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         ' Width and height are reduced by the border width so the right and bottom edges stay
         ' in view. For example, 100 wide with border 4 draws 96.
-        e.Graphics.DrawRectangle(New Pen(bColor, bWidth) _
-            , New Rectangle(0, 0, MyBase.ClientRectangle.Width - bWidth _
-                            , MyBase.ClientRectangle.Height - bWidth))
+        Using borderPen As New Pen(bColor, bWidth)
+            e.Graphics.DrawRectangle(borderPen _
+                , New Rectangle(0, 0, MyBase.ClientRectangle.Width - bWidth _
+                                , MyBase.ClientRectangle.Height - bWidth))
+        End Using
     End Sub
 
 End Class
