@@ -139,9 +139,9 @@ Public Class EZFP_Webbrowser
                     ' The percentage scales the global zoom. For example, global 125 at 80%
                     ' gives 100.
                     If _CustomZoomPercentage > 0 Then
-                        If _UseCustomPercentageHighDPIOnly = True Then
-                            ' With this flag set, the percentage is ignored and the zoom
-                            ' follows the DPI. For example, 144 dpi gives 150.
+                        If _UseCustomPercentageHighDPIOnly = True AndAlso EZFP_DPI <= 96 Then
+                            ' With this flag set and a DPI of 96 or less, the percentage is
+                            ' ignored and the zoom follows the DPI. For example, 96 dpi gives 100.
                             setMyZoom(CInt(EZFP_DPI / 96 * 100))
                         Else
                             setMyZoom(CInt(EZFP_WEB_ZOOM * (_CustomZoomPercentage / 100)))
