@@ -59,15 +59,17 @@ Public Class ImageArchiveTools
                         End If
 
                         If imgArchiveExists Then
-                            ' The archive is recorded before it is opened, and this also runs in
+                            ' The archive is recorded before it is opened, except in
                             ' check-only mode.
-                            Select Case ImageArchiveSetting
-                                Case 2, 3
-                                    insertArchiveMain(imgArchive, ImageArchiveSetting, archivefileSize)
-                                Case 4
-                                    insertArchiveMain(imgArchive, ImageArchiveSetting, archivefileSize)
-                                    DoToggleCleanUpArchiveFlag()
-                            End Select
+                            If Not checkForImageArchiveOnly Then
+                                Select Case ImageArchiveSetting
+                                    Case 2, 3
+                                        insertArchiveMain(imgArchive, ImageArchiveSetting, archivefileSize)
+                                    Case 4
+                                        insertArchiveMain(imgArchive, ImageArchiveSetting, archivefileSize)
+                                        DoToggleCleanUpArchiveFlag()
+                                End Select
+                            End If
 
                             Try
 
