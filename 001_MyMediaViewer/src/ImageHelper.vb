@@ -22,7 +22,10 @@ Public Class ImageHelper
     ''' </summary>
     Public Shared Function ImageFromBase64String(base64 As String)
         Using ms As MemoryStream = New MemoryStream(Convert.FromBase64String(base64))
-            Dim img As Image = Image.FromStream(ms)
+            Dim img As Image
+            Using source As Image = Image.FromStream(ms)
+                img = New Bitmap(source)
+            End Using
 
             ms.Close()
 
