@@ -152,7 +152,7 @@ Friend Class MyListView
                         End If
                     Next
                     If columnIdx < MyBase.Columns.Count Then
-                        If MyBase.Columns(columnIdx).Tag.ToString.Length > 0 Then
+                        If MyBase.Columns(columnIdx).Tag IsNot Nothing AndAlso MyBase.Columns(columnIdx).Tag.ToString.Length > 0 Then
                             ' The tooltip is re-shown only when it is hidden or the column
                             ' changed, not on every move.
                             If Not frmEZFPTooltip.Visible Or Not columnIdx = previousColIdx Then
