@@ -29,7 +29,17 @@ Public Class PlayVideoMenuStrip
         Dim appicons As Image
         Dim cnt As Integer = 0
 
+        Dim oldItems As New List(Of ToolStripItem)
+        For Each itm As ToolStripItem In playCustomizableContextMenuStrip.Items
+            oldItems.Add(itm)
+        Next
         playCustomizableContextMenuStrip.Items.Clear()
+        ' Custom player icons and the checkbox image are shared, so only the other images are released.
+        For Each itm As ToolStripItem In oldItems
+            Dim t As String = TryCast(itm.Tag, String)
+            If Not IsNothing(itm.Image) AndAlso (t Is Nothing OrElse Not t.StartsWith("CUSTOM", StringComparison.Ordinal)) Then itm.Image.Dispose()
+            itm.Dispose()
+        Next
         ' Both menu items are detached from the strip before it is refilled, and attached again at
         ' the end of this method.
 
