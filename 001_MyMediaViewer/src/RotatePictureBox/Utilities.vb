@@ -66,7 +66,7 @@ Namespace RotatePictureBox
 
             Dim bmpRet As Bitmap
             Try
-                Dim mtrxRotate As New Matrix
+                Using mtrxRotate As New Matrix
                 ' Centers the image on the origin so rotation is about its middle, e.g. 200x100
                 ' shifts by (-100, -50).
                 mtrxRotate.Translate(bmpSrc.Width / -2, bmpSrc.Height / -2, MatrixOrder.Append)
@@ -81,13 +81,15 @@ Namespace RotatePictureBox
                     bmpRet = New Bitmap(rectDest.Width, rectDest.Height)
                     Using grfx As Graphics = Graphics.FromImage(bmpRet)
                         ' draw source into dest
-                        Dim mtrxTranslate As New Matrix
+                        Using mtrxTranslate As New Matrix
                         ' Rotated points are centered on the origin, so shift by half the new size
                         ' to land inside the bitmap.
                         mtrxTranslate.Translate(bmpRet.Width / 2, bmpRet.Height / 2, MatrixOrder.Append)
                         grfx.Transform = (mtrxTranslate)
                         grfx.DrawImage(bmpSrc, pts)
+                        End Using
                     End Using
+                End Using
                 End Using
             Catch exc As Exception
                 ' Any failure returns Nothing instead of throwing; callers must check the result.
@@ -106,9 +108,10 @@ Namespace RotatePictureBox
             pt4 = New Point(imgRect.Left, imgRect.Bottom)
             Dim ptArr() As Point = {pt1, pt2, pt3, pt4}
             Dim ptByteArr() As Byte = {0, 1, 1, 1}
-            Dim gPath As New GraphicsPath(ptArr, ptByteArr)
-            gPath.Transform(matrix)
-            Return Rectangle.Round(gPath.GetBounds)
+            Using gPath As New GraphicsPath(ptArr, ptByteArr)
+                gPath.Transform(matrix)
+                Return Rectangle.Round(gPath.GetBounds)
+            End Using
         End Function
     End Class
 
