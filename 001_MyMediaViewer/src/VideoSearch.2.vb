@@ -152,6 +152,7 @@ Partial Public Class VideoSearch
         End If
         ' In exclusive mode tagExists is cleared below, so the flagging and restore only run for a
         ' normal-mode search whose tags are all exclude tags.
+        If exclusiveSearch = True Then tagExists = False
         If tagExists = True Then
             ' Keywords are flagged by their index in the key list sorted ascending. The same sort
             ' is repeated after the search, so both passes use the same indexes.
