@@ -148,19 +148,24 @@ Partial Public Class VideoSearch
 
         showCursor(1)
 
+        Dim bSaveFailed As Boolean = False
         For Each tpf As TagCriteria In tagpresetfilter
             Dim nid As Integer = getNextSearchCriteriaId()
+            Dim sc As searchcriteria = Nothing
             Try
-                Dim sc As searchcriteria = searchcriteria.Createsearchcriteria(nid, presetName, tpf.category)
+                sc = searchcriteria.Createsearchcriteria(nid, presetName, tpf.category)
 
                 sc.value1 = tpf.value
 
                 db.searchcriteria.AddObject(sc)
-                ' Each row is saved on its own, so a row that fails is skipped by the empty Catch
+                ' Each row is saved on its own, so a row that fails is detached and skipped
                 ' while earlier rows stay committed.
                 db.SaveChanges()
             Catch ex As Exception
-
+                bSaveFailed = True
+                If sc IsNot Nothing AndAlso sc.EntityState <> System.Data.EntityState.Detached Then
+                    db.searchcriteria.Detach(sc)
+                End If
             End Try
         Next
 
@@ -169,6 +174,14 @@ Partial Public Class VideoSearch
         saveDBConn(True, False, False, False)
 
         showCursor(0)
+
+        If bSaveFailed Then
+            frmEZFPMessageBox.showEZFPMsgBox("Some entries of preset '" & presetName & "' could not be saved.", _
+                                             MsgBoxStyle.Exclamation, _
+                                             MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", _
+                                             False, 0, False, 0, Nothing, False, False, Nothing, False, "", _
+                                             False, False, "", False, False, False, False)
+        End If
     End Sub
 
     ''' <summary>
@@ -184,9 +197,8 @@ Partial Public Class VideoSearch
                     For Each kvp As KeyValuePair(Of String, String) In g_moviePresetKeywords
                         Dim ft As String = formatTag(kvp.Value.ToString, False)
                         ' The formatted tag is both key and value, so two preset values that
-                        ' format to the same tag make Add throw. Nothing in this method catches
-                        ' that.
-                        newTags.Add(ft, ft)
+                        ' format to the same tag end up as a single entry.
+                        newTags(ft) = ft
                     Next
                     frmMediaInfo.addTagsToMovie(newTags, False)
                     ' The window closes only after tags were handed over.
@@ -197,7 +209,7 @@ Partial Public Class VideoSearch
                     newTags = New Dictionary(Of String, String)
                     For Each kvp As KeyValuePair(Of String, String) In g_picturePresetKeywords
                         Dim ft As String = formatTag(kvp.Value.ToString, False)
-                        newTags.Add(ft, ft)
+                        newTags(ft) = ft
                     Next
                     frmMediaInfo.addTagsToPicture(newTags, False)
                     Me.Close()
