@@ -62,10 +62,10 @@ Partial Public Class VideoSearch
             If (Trim(newCatName).Length > 0 And Not (newCatName.Equals(currentContentTagPreset))) Then
                 found = False
                 For fpIndex = 0 To lstPicTagPresets.Items.Count - 1
-                    ' This comparison is case-sensitive, unlike the one used when creating a
-                    ' group, so a name that differs from an existing one only in case is not
-                    ' reported here.
-                    If String.Compare(lstPicTagPresets.Items(fpIndex).ToString(), newCatName, False) = 0 Then
+                    ' This comparison is case-insensitive, like the one used when creating a
+                    ' group. The group being renamed is skipped, so a change of case alone is
+                    ' still allowed.
+                    If String.Compare(lstPicTagPresets.Items(fpIndex).ToString(), newCatName, True) = 0 AndAlso lstPicTagPresets.Items(fpIndex).ToString() <> currentContentTagPreset Then
                         found = True
                         Exit For
                     End If
@@ -103,8 +103,12 @@ Partial Public Class VideoSearch
                 ' back in here.
                 currentContentTagPreset = newCatName
 
-                initContentTagPresets("")
-                loadVidTagPreset(currentContentTagPreset)
+                initContentTagPresets(currentContentTagPreset)
+                If (appendPreset = EZFP_VIDEO_TAG_GROUP) Then
+                    loadVidTagPreset(currentContentTagPreset)
+                Else
+                    loadPicTagPreset(currentContentTagPreset)
+                End If
             End If
         End If
     End Sub
@@ -206,7 +210,20 @@ Partial Public Class VideoSearch
         cms.ShowCheckMargin = False
         cms.ShowImageMargin = False
         cms.BackColor = Color.White
+        Dim oldCms As ToolStripDropDown = Nothing
+        If AddExistingCategoryToolStripMenuItem.HasDropDown Then
+            oldCms = AddExistingCategoryToolStripMenuItem.DropDown
+        End If
         AddExistingCategoryToolStripMenuItem.DropDown = cms
+        If oldCms IsNot Nothing Then
+            For Each oldItem As ToolStripItem In oldCms.Items
+                Dim oldDdi As ToolStripDropDownItem = TryCast(oldItem, ToolStripDropDownItem)
+                If oldDdi IsNot Nothing AndAlso oldDdi.HasDropDown Then
+                    oldDdi.DropDown.Dispose()
+                End If
+            Next
+            oldCms.Dispose()
+        End If
     End Sub
 
     Sub doRefreshVideoSearchFolders()
@@ -217,7 +234,7 @@ Partial Public Class VideoSearch
         Dim i As Integer
         Dim itm As Integer
         For i = 0 To chkListDirectory.Items.Count - 1
-            If (chkListDirectory.GetItemChecked(i)) Then
+            If (chkListDirectory.GetItemChecked(i)) AndAlso Not itemsChecked.Contains(chkListDirectory.Items(i).ToString()) Then
                 itemsChecked.Add(item:=chkListDirectory.Items(i), key:=chkListDirectory.Items(i))
             End If
         Next
