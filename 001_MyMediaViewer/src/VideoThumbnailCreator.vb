@@ -292,7 +292,9 @@ Public Class VideoThumbnailCreator
                                 ' decides whether the grid gives up the header band.
                                 If Trim(sbDuration.ToString) <> "" Then
                                     bDurationPresent = True
-                                    g.DrawString(sbDuration.ToString, fontTSHeaderRtn, New SolidBrush(System.Drawing.ColorTranslator.FromHtml(vtc.headerforecolor)), rectTSHeaderRtn, strFormat)
+                                    Using headerBrush As SolidBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(vtc.headerforecolor))
+                                        g.DrawString(sbDuration.ToString, fontTSHeaderRtn, headerBrush, rectTSHeaderRtn, strFormat)
+                                    End Using
                                 End If
                             End Using
                         End If
@@ -324,7 +326,7 @@ Public Class VideoThumbnailCreator
                             ' The GUID prefix keeps each run's frame files apart. They are all
                             ' removed by the wildcard once the grid is built.
                             Dim jpgName As String = LocalAppDataTempFolder & "\" & tempname & "_" & _thumbNumber & ".jpg"
-                            Dim objProcess As Process = New Process()
+                            Using objProcess As Process = New Process()
                             With objProcess.StartInfo
                                 .FileName = EZFPThumbnailPreviewPath
                                 .WindowStyle = ProcessWindowStyle.Hidden
@@ -335,6 +337,7 @@ Public Class VideoThumbnailCreator
                             End With
                             objProcess.Start()
                             objProcess.WaitForExit()
+                            End Using
                             If File.Exists(jpgName) Then
                                 bSuccess = True
                                 ' Only the cell position is needed here. imgW and imgH keep the
@@ -344,11 +347,13 @@ Public Class VideoThumbnailCreator
                                 ' px for borders of 3 to 5. Thinner borders get no shadow. The
                                 ' shadow is drawn first so the frame covers all but the offset
                                 ' strip.
-                                If vtc.borderwidth > 5 Then
-                                    g.FillRectangle(New SolidBrush(backcolorobj), imgX + vtc.borderwidth + 5, imgY + vtc.borderwidth + 5, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
-                                ElseIf vtc.borderwidth > 2 Then
-                                    g.FillRectangle(New SolidBrush(backcolorobj), imgX + vtc.borderwidth + 2, imgY + vtc.borderwidth + 2, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
-                                End If
+                                Using shadowBrush As SolidBrush = New SolidBrush(backcolorobj)
+                                    If vtc.borderwidth > 5 Then
+                                        g.FillRectangle(shadowBrush, imgX + vtc.borderwidth + 5, imgY + vtc.borderwidth + 5, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
+                                    ElseIf vtc.borderwidth > 2 Then
+                                        g.FillRectangle(shadowBrush, imgX + vtc.borderwidth + 2, imgY + vtc.borderwidth + 2, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
+                                    End If
+                                End Using
                                 'padding code
                                 sourceRectangle = New Rectangle(0, 0, imgW, imgH)
                                 destinationRectangle = New Rectangle(imgX + vtc.borderwidth, imgY + vtc.borderwidth, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
@@ -391,12 +396,12 @@ Public Class VideoThumbnailCreator
                                         strFormat.Alignment = IIf(vtc.timestamp = 2 Or vtc.timestamp = 4, StringAlignment.Far, StringAlignment.Near)
                                         strFormat.LineAlignment = IIf(vtc.timestamp = 3 Or vtc.timestamp = 4, StringAlignment.Far, StringAlignment.Near)
                                         Dim rectTS As RectangleF = New RectangleF(imgX + vtc.borderwidth + 2, imgY + vtc.borderwidth + 2, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
-                                        g.DrawString(convertSecondsToDuration(startTime, False, False), fontTS, New SolidBrush(Color.Black), rectTS, strFormat)
+                                        g.DrawString(convertSecondsToDuration(startTime, False, False), fontTS, Brushes.Black, rectTS, strFormat)
 
                                         strFormat.Alignment = IIf(vtc.timestamp = 2 Or vtc.timestamp = 4, StringAlignment.Far, StringAlignment.Near)
                                         strFormat.LineAlignment = IIf(vtc.timestamp = 3 Or vtc.timestamp = 4, StringAlignment.Far, StringAlignment.Near)
                                         rectTS = New RectangleF(imgX + vtc.borderwidth, imgY + vtc.borderwidth, imgW - (vtc.borderwidth * 2), imgH - (vtc.borderwidth * 2))
-                                        g.DrawString(convertSecondsToDuration(startTime, False, False), fontTS, New SolidBrush(Color.White), rectTS, strFormat)
+                                        g.DrawString(convertSecondsToDuration(startTime, False, False), fontTS, Brushes.White, rectTS, strFormat)
                                     End Using
                                 End If
 
