@@ -226,7 +226,7 @@ Public Class VideoThumbnailTools
                                     If IsDBNull(dr.Item("img")) = False Then
                                         Dim imageData As Byte() = dr.Item("img")
                                         Using ms As New MemoryStream(imageData)
-                                            Dim stream As Image = System.Drawing.Image.FromStream(ms)
+                                            Using stream As Image = System.Drawing.Image.FromStream(ms)
                                             If IsNothing(stream) = False Then
                                                 Dim myImageCodecInfo As Imaging.ImageCodecInfo
                                                 myImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
@@ -238,6 +238,7 @@ Public Class VideoThumbnailTools
                                                     End If
                                                 End Using
                                             End If
+                                            End Using
                                         End Using
                                     End If
                                 Catch ex As Exception
@@ -370,7 +371,7 @@ Public Class VideoThumbnailTools
                                     If Not IsDBNull(dr.Item("img")) Then
                                         Dim imageData As Byte() = dr.Item("img")
                                         Using ms As New MemoryStream(imageData)
-                                            Dim stream As Image = System.Drawing.Image.FromStream(ms)
+                                            Using stream As Image = System.Drawing.Image.FromStream(ms)
                                             Dim _tn As String = getVideoThumbnailNameById(_vFull, _mID, False, False, False, False)
                                             ' Must run before addNewThumbnail, which returns
                                             ' without inserting when a row already exists.
@@ -384,6 +385,7 @@ Public Class VideoThumbnailTools
                                                 End Using
                                             End If
                                             addNewThumbnail(_vFull, _mID, _tn, True, False)
+                                            End Using
                                         End Using
                                     End If
                                 End If
