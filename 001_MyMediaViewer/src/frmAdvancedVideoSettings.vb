@@ -4,9 +4,8 @@ Public Class frmAdvancedVideoSettings
 #Region "            main functions"
 
     ''' <summary>
-    ''' Entry point for showing the dialog. ShowDialog blocks, so the loop that selects the current
-    ''' movie's row runs only after the dialog is dismissed. Any exception in the whole sequence is
-    ''' swallowed.
+    ''' Entry point for showing the dialog. The current movie's row is selected before the dialog
+    ''' is shown. Any exception in the whole sequence is reported in a message box.
     ''' </summary>
     Public Sub doLoadAndShowMe(ByRef ownerForm As Form, ByVal isplayer As Boolean)
         If Me.Visible = False Then
@@ -19,7 +18,6 @@ Public Class frmAdvancedVideoSettings
                 ' Fills the window from the saved settings and the lists of mplayer (or its cache).
                 doLoadMPlayerSettings(False)
                 doLoadUserSettings(isplayer)
-                Me.ShowDialog(ownerForm)
                 ' Matches rows by exact, case-sensitive text against the full movie path.
                 If EZFPGlobalMovieName <> "" Then
                     For Each item As Object In lstvUser.Items
@@ -29,8 +27,9 @@ Public Class frmAdvancedVideoSettings
                         End If
                     Next
                 End If
+                Me.ShowDialog(ownerForm)
             Catch ex As Exception
-
+                frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
             End Try
         End If
     End Sub
@@ -143,7 +142,9 @@ Public Class frmAdvancedVideoSettings
         End If
         ' Assigning Text fires txtOutputDriverCmd_TextChanged, which stores the command unless
         ' bypassUpdateConfig is set.
-        txtOutputDriverCmd.Text = CType(driverValues(cmboMplayerVideoOutputDriver.SelectedIndex + 1), String)
+        If cmboMplayerVideoOutputDriver.SelectedIndex >= 0 Then
+            txtOutputDriverCmd.Text = CType(driverValues(cmboMplayerVideoOutputDriver.SelectedIndex + 1), String)
+        End If
     End Sub
 
     Private Sub txtOutputDriverCmd_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOutputDriverCmd.LostFocus
@@ -220,6 +221,10 @@ Public Class frmAdvancedVideoSettings
         ' This separate connection reuses the Entity Framework store connection string. It is
         ' closed and disposed at the end of the method.
         Dim conn As New Data.SqlServerCe.SqlCeConnection
+        Dim cmd2 As Data.SqlServerCe.SqlCeCommand = Nothing
+        Dim cmd As Data.SqlServerCe.SqlCeCommand = Nothing
+        Dim sdr3 As Data.SqlServerCe.SqlCeDataReader = Nothing
+        Try
         Dim storeConnection As Data.EntityClient.EntityConnection = DirectCast(db.Connection, Data.EntityClient.EntityConnection)
 
         conn.ConnectionString = storeConnection.StoreConnection.ConnectionString
@@ -228,7 +233,7 @@ Public Class frmAdvancedVideoSettings
         ' Makes sure the current movie has a row of its own, so it is listed before any settings
         ' are applied. The count check keeps repeated opens from inserting duplicates.
         If EZFPGlobalMovieName <> "" Then
-            Dim cmd2 As New Data.SqlServerCe.SqlCeCommand("SELECT count(*) FROM videosettings WHERE itype = 'f' and item = @item", conn)
+            cmd2 = New Data.SqlServerCe.SqlCeCommand("SELECT count(*) FROM videosettings WHERE itype = 'f' and item = @item", conn)
             cmd2.Parameters.AddWithValue("@item", EZFPGlobalMovieName)
             If CType(cmd2.ExecuteScalar, Integer) = 0 Then
                 ExecSQL("INSERT INTO videosettings (item,itype) VALUES ('" & Replace(EZFPGlobalMovieName, "'", "''") & "','f')")
@@ -240,8 +245,8 @@ Public Class frmAdvancedVideoSettings
         End If
 
         'now get specific video data
-        Dim cmd As New Data.SqlServerCe.SqlCeCommand("SELECT * FROM videosettings WHERE itype = 'f' ORDER BY item asc", conn)
-        Dim sdr3 As Data.SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
+        cmd = New Data.SqlServerCe.SqlCeCommand("SELECT * FROM videosettings WHERE itype = 'f' ORDER BY item asc", conn)
+        sdr3 = cmd.ExecuteReader
         Do While sdr3.Read
             advsettings.media = sdr3("item").ToString
             advsettings.itype = sdr3("itype").ToString
@@ -274,9 +279,13 @@ Public Class frmAdvancedVideoSettings
         Loop
         sdr3.Close()
 
-        conn.Close()
-        conn.Dispose()
-        cmd.Dispose()
+        Finally
+            If sdr3 IsNot Nothing Then sdr3.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cmd2 IsNot Nothing Then cmd2.Dispose()
+            conn.Close()
+            conn.Dispose()
+        End Try
     End Sub
 
     Private Sub cbApplySettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbApplySettings.Click
