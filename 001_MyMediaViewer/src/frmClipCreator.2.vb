@@ -484,7 +484,9 @@ Partial Public Class frmClipCreator
         Next
       End If
     Catch ex As Exception
-
+      isNextJob = False
+      canceled = True
+      frmEZFPMessageBox.showEZFPMsgBox(ex.Message, vbCritical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
     End Try
 
     bypassCommandLineRefresh = False
