@@ -86,7 +86,7 @@ Partial Public Class frmClipCreator
                             Dim randomMax As Integer = movie(0).length
                             randomMax = randomMax - uf
                             Dim r As New Random
-                            us = r.Next(1, randomMax)
+                            us = r.Next(1, Math.Max(1, randomMax))
                         End If
 
 
@@ -188,7 +188,7 @@ Partial Public Class frmClipCreator
             _file = getNewDestinationFilename(i)
         Loop
 
-        Do While doesQueueFilenameExist(_file)
+        Do While doesQueueFilenameExist(_file) OrElse IO.File.Exists(_file)
             i = i + 1
             _file = getNewDestinationFilename(i)
         Loop
