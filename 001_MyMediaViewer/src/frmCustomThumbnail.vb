@@ -19,9 +19,10 @@ Public Class frmCustomThumbnail
                     If getFontFile(.Font.Name) <> "" Then
                         txtThumbFont.Font = .Font
                         ' Setting Text triggers txtThumbFont_TextChanged, which updates the
-                        ' visible display box. If only the style changes, the text is the same and
-                        ' that handler does not run.
+                        ' visible display box. If only the style changes, the text is the same, so
+                        ' that handler is also called directly.
                         txtThumbFont.Text = .Font.Name + " " + CStr(.Font.Size) + "pt"
+                        txtThumbFont_TextChanged(txtThumbFont, EventArgs.Empty)
                     Else
                         frmEZFPMessageBox.showEZFPMsgBox("Unable to map font, please choose a different font.", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
                     End If
@@ -502,7 +503,7 @@ Public Class frmCustomThumbnail
             .FileName = ""
             ' Turns the semicolon list into a dialog filter. Example: "mp4;avi" gives
             ' "Videos|*.mp4;*.avi".
-            .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(";", ";*.")
+            .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(" ", "").Replace(".", "").Replace(";", ";*.")
             .FilterIndex = 1
             .Title = "Select Video"
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -510,7 +511,7 @@ Public Class frmCustomThumbnail
                 ' loses its spaces and dots, becomes ".mp4;.avi" in lower case, then splits to
                 ' {".mp4", ".avi"}, which matches the form Path.GetExtension returns.
                 sc = Split("." & frmSettings.txtVideoFileTypes.Text.Replace(" ", "").Replace(".", "").Replace(";", ";.").ToLower(Globalization.CultureInfo.InvariantCulture), ";")
-                Dim ssf As String = System.IO.Path.GetExtension(.FileName)
+                Dim ssf As String = System.IO.Path.GetExtension(.FileName).ToLower(Globalization.CultureInfo.InvariantCulture)
                 ' A file whose extension is not in the list leaves the video name unchanged and
                 ' shows no message.
                 If sc.Contains(ssf) Then txtVideoName.Text = .FileName
