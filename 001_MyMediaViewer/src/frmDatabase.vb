@@ -243,10 +243,12 @@ Public Class frmDatabase
                                     g_ezfpDatabases.Remove(getSelectedDBName)
                                 End If
                                 doAddDBToGlobalObject(splitFileAndPath(strFilename, True), splitFileAndPath(strFilename, False))
+                                If dbChecked = True Then
+                                    ezfpDBName = strFilename
+                                End If
                                 initMyDatabases()
 
                                 If dbChecked = True Then
-                                    ezfpDBName = strFilename
                                     connectDatabase(db, False)
                                 End If
 
@@ -256,6 +258,10 @@ Public Class frmDatabase
 
                             Catch ex As Exception
                                 frmMain.displayStatus("", False, -1, False)
+
+                                If dbChecked = True AndAlso db.Connection.State <> System.Data.ConnectionState.Open Then
+                                    connectDatabase(db, False)
+                                End If
 
                                 frmEZFPMessageBox.showEZFPMsgBox("Error moving database!", vbCritical, vbOKOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
                             End Try
