@@ -71,7 +71,7 @@ Public Class frmEZFPEditSettings
                     If Trim(newname) <> "" Then
                         Dim newexists As Boolean = False
                         For Each li In lstPlaylists.Items
-                            If li.ToString = newname Then
+                            If li.ToString = Trim(newname) Then
                                 newexists = True
                                 Exit For
                             End If
