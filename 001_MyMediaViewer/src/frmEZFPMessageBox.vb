@@ -198,6 +198,7 @@ Public Class frmEZFPMessageBox
 
         _showHTMLMsg = showHTMLMsg
 
+        Dim comboText As String = cmboSelect.Text
         setupMsgBoxStyles(msgBoxImage, msgBoxButtons)
         txtAutoComplete.Visible = False
         If isNumSelection Then
@@ -220,6 +221,7 @@ Public Class frmEZFPMessageBox
             nClipPosition.Visible = False
             txtHotKey.Visible = False
             cmboSelect.Visible = True
+            cmboSelect.Text = comboText
         ElseIf isAutoCompletePrompt Then
 
             txtAutoComplete.Visible = True
