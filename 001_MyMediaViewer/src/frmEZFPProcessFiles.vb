@@ -465,7 +465,7 @@ Public Class frmEZFPProcessFiles
                         sb.Append("<center><span class='ezfp-noimage glyphicons glyphicons-film'></span></center>")
                     End If
                 Case Else
-                    sb.Append("<center><img class='ezfp-vgenimgp' " & If(Not doShowThumbImgBorder, "style='border:1px solid #C7C7C7;' ", "") & "src=""" & System.Net.WebUtility.HtmlEncode(thumb) & """></center>")
+                    sb.Append("<center><img class='ezfp-vgenimgp' " & If(doShowThumbImgBorder, "style='border:1px solid #C7C7C7;' ", "") & "src=""" & System.Net.WebUtility.HtmlEncode(thumb) & """></center>")
             End Select
             sb.Append("</td>")
             sb.Append("<td width='" & If(doSelectSearchResults, "84", "80") & "%'>")
