@@ -393,6 +393,10 @@ Partial Public Class frmMain
             Else
                 thumb = result & thumb
                 getPictureDimensions(thumb, iWidth, iHeight, Nothing)
+                If iWidth <= 0 Or iHeight <= 0 Then
+                    iWidth = 100
+                    iHeight = 100
+                End If
             End If
         Else
             If thumb = "" Then
@@ -401,6 +405,10 @@ Partial Public Class frmMain
             Else
                 If isTagImage Then
                     getPictureDimensions(thumb, iWidth, iHeight, Nothing)
+                    If iWidth <= 0 Or iHeight <= 0 Then
+                        iWidth = 100
+                        iHeight = 100
+                    End If
 
                     AppendDebugInfo("Image dimensions = " & iWidth & " x " & iHeight & vbCrLf)
 
@@ -424,6 +432,10 @@ Partial Public Class frmMain
                     getDimensionsFromThumb(thumb, iWidth, iHeight, ezfpImageFoldersThumbnailSize)
                     If iWidth <= 0 Or iHeight <= 0 Then
                         getPictureDimensions(ezfpImageThumbFolder & thumb, iWidth, iHeight, Nothing)
+                    End If
+                    If iWidth <= 0 Or iHeight <= 0 Then
+                        iWidth = 100
+                        iHeight = 100
                     End If
                 End If
             End If
