@@ -101,7 +101,8 @@ Partial Public Class frmMain
                                     displayStatus("")
                                     rebuildPicturePage(1)
                                 Catch ex As Exception
-
+                                    displayStatus("")
+                                    frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
                                 End Try
                         End Select
                 End Select
