@@ -473,6 +473,7 @@ Partial Public Class frmMain
             If frmEZFPMessageBox.showEZFPMsgBox("Clear video navigation history?", vbQuestion, vbYesNo, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False) = MsgBoxResult.Yes Then
                 If ezfp_VideoHistoryCollection.Count > 0 Then
                     'start of the new history collection....we only want recent searches to follow
+                    If ezfp_VideoHistoryPosition = -1 Then ezfp_VideoHistoryPosition = ezfp_VideoHistoryCollection.Count - 1
                     t_VideoHistoryObj = ezfp_VideoHistoryCollection(ezfp_VideoHistoryPosition)
                     ezfp_VideoHistoryCollection.Clear()
                     ezfp_VideoHistoryPosition = 0
@@ -498,6 +499,7 @@ Partial Public Class frmMain
 
                 If ezfp_ImageHistoryCollection.Count > 0 Then
                     'start of the new history collection....we only want recent searches to follow
+                    If ezfp_ImageHistoryPosition = -1 Then ezfp_ImageHistoryPosition = ezfp_ImageHistoryCollection.Count - 1
                     t_ImageHistoryObj = ezfp_ImageHistoryCollection(ezfp_ImageHistoryPosition)
                     ezfp_ImageHistoryCollection.Clear()
                     ezfp_ImageHistoryPosition = 0
