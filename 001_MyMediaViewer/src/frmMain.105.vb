@@ -363,9 +363,8 @@ Partial Public Class frmMain
             ' of the outer loop.
             For Each iProp As ezfpImageProps In g_ezfpImageProps.Values.ToList
                 Try
-                    ' Positions past the end of tblPictures are skipped and stay unprocessed. An
-                    ' entry whose lookup throws also stays unprocessed and is tried again on the
-                    ' next pass.
+                    ' Positions past the end of tblPictures are skipped and marked processed. An
+                    ' entry whose lookup throws is also marked processed and is not tried again.
                     If iProp.position <= tblPictures.Count - 1 AndAlso Not iProp.processed Then
                         iProp.ptags = ""
                         iProp.ptitle = ""
@@ -391,11 +390,16 @@ Partial Public Class frmMain
                     End If
                 Catch ex As Exception
                     'do nothing
+                Finally
+                    If Not iProp.processed Then
+                        iProp.processed = True
+                        g_ezfpImageProps(iProp.position) = iProp
+                    End If
                 End Try
                 If iImagePage <> 2 OrElse bgwImageProps.CancellationPending Then Exit For
             Next
 
-            If bgwImageProps.CancellationPending Then Exit Do
+            If iImagePage <> 2 OrElse bgwImageProps.CancellationPending Then Exit Do
         Loop
         e.Cancel = bgwImageProps.CancellationPending
     End Sub
