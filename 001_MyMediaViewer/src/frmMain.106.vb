@@ -238,7 +238,7 @@ Partial Public Class frmMain
                         parentFolder = parentFolder.Replace(EZFP_MULTI_FOLDER, "").Replace(EZFP_ROOT_FOLDER, "")
                         parentFolder = addSlash(parentFolder)
                         cat = getFolderNameByPosition(id, eMediaType.VIDEO)
-                        If cat <> value Then
+                        If Trim(value) <> "" And cat <> value Then
                             doRenameFolder(parentFolder, value)
                             Return
                         Else
@@ -311,7 +311,7 @@ Partial Public Class frmMain
                         parentFolder = parentFolder.Replace(EZFP_MULTI_FOLDER, "").Replace(EZFP_ROOT_FOLDER, "")
                         parentFolder = addSlash(parentFolder)
                         cat = getFolderNameByPosition(id, eMediaType.IMAGE)
-                        If cat <> value Then
+                        If Trim(value) <> "" And cat <> value Then
                             doRenameFolder(parentFolder, value)
                             Return
                         Else
@@ -478,7 +478,8 @@ Partial Public Class frmMain
                         bgwVideoProps.ReportProgress(0, vp)
                     End If
                 Catch ex As Exception
-
+                    vp.processed = True
+                    g_ezfpVideoProps(vp.position) = vp
                 End Try
                 ' Cancellation is checked after every item and after every pass. e.Cancel then
                 ' tells RunWorkerCompleted to empty the queue.
