@@ -345,7 +345,7 @@ Partial Public Class frmMain
                 tCastImage = ""
                 Dim stagcategorytdid As String = sFilesPerPage & "_td"
 
-                Dim bSelectedFolder As Boolean = g_selectedImageFolders.Contains(stagcategory)
+                Dim bSelectedFolder As Boolean = g_selectedImageTagCategories.Contains(itagcategory_idx - 1)
 
                 ' The outer div id ends in "_td_td" because stagcategorytdid already ends in
                 ' "_td". doesTagIDExist and the scroll lookup after a prepend both depend on this
@@ -376,7 +376,7 @@ Partial Public Class frmMain
                 ' centered without clipping.
                 If tCastImage.Trim.Length = 0 Then
                     tCastImage = getLocalTagCastImage(stagcategory)
-                    imgLinkA.Append("<div id='" & sFilesPerPage & "_imgdiv' style='position:absolute; top:" & CInt((isFileWidth - iWidth) / 2) & "px; left:" & CInt((isFileHeight - iHeight) / 2) & "px;'>")
+                    imgLinkA.Append("<div id='" & sFilesPerPage & "_imgdiv' style='position:absolute; top:" & CInt((isFileHeight - iHeight) / 2) & "px; left:" & CInt((isFileWidth - iWidth) / 2) & "px;'>")
                 Else
                     imgLinkA.Append("<div id='" & sFilesPerPage & "_imgdiv' style='position:absolute; clip:rect(" & rct & "px " & rcw & "px " & rcbh & "px " & rcl & "px); top:" & -actDivHeight & "px; left:" & -actDivTop & "px;'>")
                 End If
