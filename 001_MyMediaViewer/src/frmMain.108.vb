@@ -306,7 +306,7 @@ Partial Public Class frmMain
 
                 Dim _divid As String = ""
                 _divid = sFirstImg & "_td"
-                Dim bSelected As Boolean = g_selectedVideoFolders.Contains(fname)
+                Dim bSelected As Boolean = g_selectedVideoTagCategories.Contains(startTagPosition - 1)
                 ' The element id ends in "_td" twice because _divid already carries one.
                 ' doesTagIDExist and the scroll after a prepend both add "_td" to _divid to find
                 ' the tile.
@@ -326,12 +326,12 @@ Partial Public Class frmMain
                 tHTML.Append("<div class='main-ezfpimagefolder' style='width:" & newActorImageWidth & "px; height:" & newActorImageHeight & "px;'>")
                 If actorImage.Trim.Length = 0 Then
                     actorImage = getLocalTagCastImage(fname)
-                    tHTML.Append("<div id='" & sFirstImg & "_imgdiv' style='position:absolute; top:" & CInt((newActorImageWidth - OLDActorImageWidth) / 2) & "px; left:" & CInt((newActorImageHeight - OLDActorImageHeight) / 2) & "px;'>")
+                    tHTML.Append("<div id='" & sFirstImg & "_imgdiv' style='position:absolute; top:" & CInt((newActorImageHeight - OLDActorImageHeight) / 2) & "px; left:" & CInt((newActorImageWidth - OLDActorImageWidth) / 2) & "px;'>")
                 Else
                     tHTML.Append("<div id='" & sFirstImg & "_imgdiv' style='position:absolute; clip:rect(" & actorCropX & "px " & actorCropY & "px " & actorCropWidth & "px " & actorCropHeight & "px); top:" & -actorCropScaleX & "px; left:" & -actorCropScaleY & "px;'>")
                 End If
 
-                tHTML.Append("<IMG id=""" & sFirstImg & "_img"" data-fid=""" & _divid & """ class=""ezfp-imgfolder ezfp-hover-image"" title=""show " & fname & """ style=""width:" & OLDActorImageWidth & "px; height:" & OLDActorImageHeight & "px; vertical-align: bottom;"" src=""" & actorImage & """>")
+                tHTML.Append("<IMG id=""" & sFirstImg & "_img"" data-fid=""" & _divid & """ class=""ezfp-imgfolder ezfp-hover-image"" title=""show " & System.Net.WebUtility.HtmlEncode(fname) & """ style=""width:" & OLDActorImageWidth & "px; height:" & OLDActorImageHeight & "px; vertical-align: bottom;"" src=""" & actorImage & """>")
 
                 tHTML.Append("<div class='ezfp-centerme ezfp-img-centerdiv' id='f_" & _divid & "_img_overlay'></div>")
                 tHTML.Append("</div>")
@@ -362,8 +362,8 @@ Partial Public Class frmMain
                     sItemHTML.Append("</div>")
 
                 sItemHTML.Append("</div>")
-                sItemHTML.Append("<div id=""" & _divid & "_fldr"" class=""ezfpfoldername ezfp-editable"" style=""width:" & newActorImageWidth + 30 & "px;"" title=""" & fname & """ data-position=""" & startTagPosition - 1 & """>")
-                sItemHTML.Append(fname)
+                sItemHTML.Append("<div id=""" & _divid & "_fldr"" class=""ezfpfoldername ezfp-editable"" style=""width:" & newActorImageWidth + 30 & "px;"" title=""" & System.Net.WebUtility.HtmlEncode(fname) & """ data-position=""" & startTagPosition - 1 & """>")
+                sItemHTML.Append(System.Net.WebUtility.HtmlEncode(fname))
 
 
                 sItemHTML.Append("</div>")
