@@ -306,7 +306,7 @@ Partial Public Class frmMain
                     ' thumbnail is cropped to the tile with clip:rect and shifted up and left by
                     ' fIncrease and hIncrease pixels, e.g. fIncrease 12 gives top:-12px.
                     If thumb.Trim.Length = 0 Then
-                        ezfpImageTemp.Append("<div id='" & escapedCategoryName & "_imgdiv' style='position:absolute; top:" & CInt((thumbWidth - newWidth) / 2) & "px; left:" & CInt((thumbHeight - newHeight) / 2) & "px;'>")
+                        ezfpImageTemp.Append("<div id='" & escapedCategoryName & "_imgdiv' style='position:absolute; top:" & CInt((thumbHeight - newHeight) / 2) & "px; left:" & CInt((thumbWidth - newWidth) / 2) & "px;'>")
                     Else
                         ezfpImageTemp.Append("<div id='" & escapedCategoryName & "_imgdiv' style='position:absolute; clip:rect(" & y & "px " & clipRight & "px " & clipBottom & "px " & clipLeft & "px); top:" & -fIncrease & "px; left:" & -hIncrease & "px;'>") 'centered
                     End If
