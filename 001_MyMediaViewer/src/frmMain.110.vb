@@ -296,7 +296,7 @@ Partial Public Class frmMain
                 ' thumbnail, it is clipped with rect(top right bottom left) and shifted by the
                 ' negative crop offsets.
                 If imgfolder.Trim.Length = 0 Then
-                    sb.Append("<div id='" & trimmedcatname & "_imgdiv' style='position:absolute; top:" & CInt((adjustedimgwidth - calcwidth) / 2) & "px; left:" & CInt((adjustedimgheight - calcheight) / 2) & "px;'>")
+                    sb.Append("<div id='" & trimmedcatname & "_imgdiv' style='position:absolute; top:" & CInt((adjustedimgheight - calcheight) / 2) & "px; left:" & CInt((adjustedimgwidth - calcwidth) / 2) & "px;'>")
                 Else
                     sb.Append("<div id='" & trimmedcatname & "_imgdiv' style='position:absolute; clip:rect(" & croph & "px " & cropw & "px " &
                               resizeh & "px " & clipw & "px); top:" & -cattop & "px; left:" & -catleft & "px;'>")
