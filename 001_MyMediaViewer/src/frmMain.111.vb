@@ -26,6 +26,7 @@ Partial Public Class frmMain
 
     Private ifolderCountWorkers As Integer
     Private vfolderCountWorkers As Integer
+    Private ReadOnly folderCountProgressLock As New Object
 
     Private folderImageCountWorkers() As System.ComponentModel.BackgroundWorker
     Private categoryImageCountWorker As System.ComponentModel.BackgroundWorker
@@ -121,7 +122,7 @@ Partial Public Class frmMain
                 End If
                 DoEvents(False)
             End While
-            bCancelFolderVideoCounts = False
+            If areFolderVideoCountsRunning() = False Then bCancelFolderVideoCounts = False
             displayStatus("", False, -1, False)
             Me.Enabled = True
         End If
@@ -195,7 +196,9 @@ Partial Public Class frmMain
 
                     ' This is counted before the position and category checks, so skipped and
                     ' category folders still advance the bar and a full pass can reach totalcount.
-                    l_videofolderInfoProgress.processcount += 1
+                    SyncLock folderCountProgressLock
+                        l_videofolderInfoProgress.processcount += 1
+                    End SyncLock
                     ' Positions at or before g_CurrentVideoFolderPosition are left out of the
                     ' scan.
                     If tfpos > g_CurrentVideoFolderPosition Then
@@ -439,7 +442,9 @@ Partial Public Class frmMain
 
             If tfpos = ePosition Then
                 ePosition = ePosition + ifolderCountWorkers + 1
-                l_imagefolderInfoProgress.processcount += 1
+                SyncLock folderCountProgressLock
+                    l_imagefolderInfoProgress.processcount += 1
+                End SyncLock
 
                 If tfpos > g_CurrentImageFolderPosition Then
                     'display category folder name
@@ -533,7 +538,7 @@ Partial Public Class frmMain
 
             'display category folder name
             doGetFolderStatsForVideos(cfile, cpconfigthumb, cpfoldername, cpcount, cpfolderid, cHasData, cHasMultiFolders, bHasDefaultFolderThumb, cpthumb, cpfoldername2, gCategory, bIsMultFolderFirstFolder, EZFP_FOLDER_THUMB, True, True, False)
-            doUpdateFolderVideoTotalsUI(cpfolderid, cpcount, cHasMultiFolders, cHasData, cpfoldername2, cfile, bHasDefaultFolderThumb)
+            doUpdateFolderVideoTotalsUI(cpfolderid, formatMediaCount(cpcount, mediaTypes.movie), cHasMultiFolders, cHasData, cpfoldername2, cfile, bHasDefaultFolderThumb)
 
         Catch ex As Exception
         End Try
@@ -559,7 +564,7 @@ Partial Public Class frmMain
             Dim cfile As String = l_pictureFolderInfo.totalFolders(rpos)
             'display category folder name
             doGetFolderStatsForImages(cfile, cpconfigthumb, cpfoldername, cpcount, cpfolderid, cHasData, cHasMultiFolders, bHasDefaultFolderThumb, cpthumb, cpfoldername2, gCategory, bIsMultFolderFirstFolder, EZFP_FOLDER_THUMB, True, True, False)
-            doUpdateFolderImageTotalsUI(cpfolderid, cpcount, cHasMultiFolders, cHasData, cpfoldername2, cfile, bHasDefaultFolderThumb)
+            doUpdateFolderImageTotalsUI(cpfolderid, formatMediaCount(cpcount, mediaTypes.picture), cHasMultiFolders, cHasData, cpfoldername2, cfile, bHasDefaultFolderThumb)
 
         Catch ex As Exception
         End Try
