@@ -39,7 +39,9 @@ Partial Public Class frmMain
             ' every worker's snapshot holds the same entries in the same sorted order.
             If threadCounter = threadSkip Then
                 threadSkip += (videoThumbnailWorkersCnt + 1)
-                l_videoThumbnailProgress.processcount += 1
+                SyncLock myDataLock
+                    l_videoThumbnailProgress.processcount += 1
+                End SyncLock
 
                 ' Any exception is dropped for this item. mto.processed then stays False, so the
                 ' item is left in the shared collection and picked up again when the run is
@@ -199,7 +201,7 @@ Partial Public Class frmMain
             .FileName = ""
             ' Types come from the settings text, so "avi;mp4" gives the filter
             ' "Videos|*.avi;*.mp4".
-            .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(";", ";*.")
+            .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(" ", "").Replace(".", "").Replace(";", ";*.")
             .FilterIndex = 1
 
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -518,7 +520,7 @@ Partial Public Class frmMain
                 doVideoScenes_DeleteCache()
                 doGenerateVideoScenesPage()
             Catch ex As Exception
-
+                frmEZFPMessageBox.showEZFPMsgBox("Unable to delete video scenes: " & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Me, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
             End Try
         End If
     End Sub
