@@ -313,6 +313,15 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
+            Try
+                For ndx As Integer = 0 To EZProcVideoSceneCount - 1
+                    If Not IsNothing(EZProcVideoScenes(ndx)) Then EZProcVideoScenes(ndx).IsBusy = False
+                Next
+                If Not g_VideoScenesMultipleProcessing Then
+                    doGenerateVideoScenesPage(g_VideoSceneID)
+                End If
+            Catch ex2 As Exception
+            End Try
         End Try
 
     End Sub
@@ -584,9 +593,12 @@ Partial Public Class frmMain
         Static img As Bitmap
         If Not lBGCol.Equals(g_programColors.cPageHdrForecolor) Or IsNothing(img) Then
             lBGCol = g_programColors.cPageHdrForecolor
-            Using chImg As Bitmap = doRecolorImage(My.Resources.vertical_text_videotags, ColorTranslator.FromHtml("#000000"), ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), My.Resources.vertical_text_videotags.Width * getDPIElementValue(25), My.Resources.vertical_text_videotags.Height * getDPIElementValue(25))
-                ' Cloned because the Using block disposes chImg.
-                img = chImg.Clone
+            Using srcImg As Bitmap = My.Resources.vertical_text_videotags
+                Using chImg As Bitmap = doRecolorImage(srcImg, ColorTranslator.FromHtml("#000000"), ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor), srcImg.Width * getDPIElementValue(25), srcImg.Height * getDPIElementValue(25))
+                    ' Cloned because the Using block disposes chImg.
+                    If Not IsNothing(img) Then img.Dispose()
+                    img = chImg.Clone
+                End Using
             End Using
         End If
         If Not IsNothing(img) Then
