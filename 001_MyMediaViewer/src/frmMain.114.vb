@@ -52,11 +52,11 @@ Partial Public Class frmMain
 
     Private Sub wbVideoScenes_DocumentCompleted(sender As System.Object, e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles wbVideoScenes.DocumentCompleted
 
-        Static bindingDone As Boolean = False
-        ' Handlers are attached only on the first completed document, so repeated
+        Static boundDocument As System.Windows.Forms.HtmlDocument = Nothing
+        ' Handlers are attached once per loaded document, so repeated
         ' DocumentCompleted events do not stack duplicate handlers.
-        If Not (bindingDone) And Not IsNothing(wbVideoScenes.Document) Then
-            bindingDone = True
+        If Not IsNothing(wbVideoScenes.Document) AndAlso (IsNothing(boundDocument) OrElse boundDocument <> wbVideoScenes.Document) Then
+            boundDocument = wbVideoScenes.Document
             AddHandler wbVideoScenes.Document.MouseOver, AddressOf myWebbrowser_MouseOver
             AddHandler wbVideoScenes.Document.MouseLeave, AddressOf myWebbrowser_MouseLeave
         End If
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                 doVideoScenes_Generate(curVideoID, False, True, True, False)
             End If
         Catch ex As Exception
-
+            frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
         End Try
         ' The status is cleared whether the interval changed, stayed the same or failed.
         displayStatus("", False)
@@ -411,10 +411,10 @@ Partial Public Class frmMain
                 ' Paste replaces the selection, or inserts at the caret when start equals end. For
                 ' example "abcdef" with selection 2..4 and clipboard "X" gives "abXef".
                 pasteContents = fieldcontents.Substring(0, selstart) & Clipboard.GetText & fieldcontents.Substring(selend)
-                ' Double quotes are escaped because the value is placed inside a double-quoted JS
-                ' string literal.
-                pasteContents = pasteContents.Replace("""", "\""")
-                remainingContents = remainingContents.Replace("""", "\""")
+                ' Backslashes, double quotes and line breaks are escaped because the value is placed
+                ' inside a double-quoted JS string literal.
+                pasteContents = pasteContents.Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n")
+                remainingContents = remainingContents.Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n")
 
                 Select Case sender.text
                     Case Is = "Copy"
