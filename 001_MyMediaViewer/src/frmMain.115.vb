@@ -116,10 +116,10 @@ Partial Public Class frmMain
             slideShowSQl = folderSQL & categorySQL
             If categoryIDs.Length > 0 Then
                 slideShowSQl &= " UNION "
-                ' In the favorites and quick-access case, the category half is padded with an
+                ' The category half is padded with an
                 ' empty tmpkeyword column. This matches the extra column that the join adds to
                 ' SELECT *, since UNION needs equal column counts.
-                slideShowSQl &= "SELECT *" & If(g_slideshowParams.category.Equals(EZFP_FAVORITE_FOLDERS) Or g_slideshowParams.category.Equals(EZFP_QUICKACCESS_FOLDERS), ", '' as tmpkeyword", "") & " FROM pictures WHERE (" & categoryIDs & ")"
+                slideShowSQl &= "SELECT *" & ", '' as tmpkeyword" & " FROM pictures WHERE (" & categoryIDs & ")"
             End If
         End If
         Return slideShowSQl
