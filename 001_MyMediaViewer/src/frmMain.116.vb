@@ -160,6 +160,7 @@ Partial Public Class frmMain
                                     End If
                                 End If
                                 If bbypass Then
+                                    Dim bmoved As Boolean = False
                                     If System.IO.File.Exists(m.fullpath & m.filename) And Not System.IO.File.Exists(filemoveobj.moveDirectory & m.filename) Then
                                         g_VideoThumbnailTools.updateThumbnailVideoname(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename)
                                         ' Names longer than 30 characters are cut to their first
@@ -176,18 +177,24 @@ Partial Public Class frmMain
                                             doUpdateMyTaskbarProgress(True, i, filemoveobj.mediaCollection.Count, msgdisplay)
                                             bgwFileMove.ReportProgress(0, msgdisplay)
                                             System.IO.File.Move(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename)
+                                            bmoved = True
                                         Else
-                                            processMediaFile(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename, ezfpFileOperations.move, msgdisplay, True, True)
+                                            bmoved = processMediaFile(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename, ezfpFileOperations.move, msgdisplay, True, True)
                                         End If
                                     End If
 
-                                    ExecSQL("UPDATE movies SET fullpath = {0}, categoryid = {1} where ID = {2}", New Object() {filemoveobj.moveDirectory, filemoveobj.categoryid, m.ID})
-                                    filemoveobj.totalMoved += 1
+                                    If bmoved Then
+                                        ExecSQL("UPDATE movies SET fullpath = {0}, categoryid = {1} where ID = {2}", New Object() {filemoveobj.moveDirectory, filemoveobj.categoryid, m.ID})
+                                        filemoveobj.totalMoved += 1
+                                    Else
+                                        filemoveobj.moveerrors += "Unable to move: " & m.filename & vbCrLf
+                                    End If
                                 End If
                             Else
                                 filemoveobj.moveerrors += "Destination folder is the same: " & m.filename & vbCrLf
                             End If
                         Catch ex As Exception
+                            filemoveobj.moveerrors += "Unable to move: " & m.filename & " - " & ex.Message & vbCrLf
                         End Try
                     Next
                 Case mediaTypes.pictures
@@ -236,7 +243,7 @@ Partial Public Class frmMain
                                             bgwFileMove.ReportProgress(0, msgdisplay)
                                             System.IO.File.Move(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename)
                                         Else
-                                            processMediaFile(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename, ezfpFileOperations.move, msgdisplay, True, True)
+                                            If Not processMediaFile(m.fullpath & m.filename, filemoveobj.moveDirectory & m.filename, ezfpFileOperations.move, msgdisplay, True, True) Then Throw New System.IO.IOException("the file was not moved")
                                         End If
 
                                         ' A categoryid of -1 leaves the picture's category as it
@@ -264,6 +271,7 @@ Partial Public Class frmMain
                                 filemoveobj.moveerrors += "Destination folder is the same: " & m.filename & vbCrLf
                             End If
                         Catch ex As Exception
+                            filemoveobj.moveerrors += "Unable to move: " & m.filename & " - " & ex.Message & vbCrLf
                         End Try
                     Next
             End Select
@@ -563,9 +571,9 @@ Partial Public Class frmMain
                                     ' The third argument is True for every folder but the last, so
                                     ' the follow-up work for the batch is done once, at the final
                                     ' folder.
-                                    If frmSettings.doAddPicturePath(Files(i), defCat, IIf(i = Files.Length - 1, False, True), False) Then isMediaImported = True
+                                    If frmSettings.doAddPicturePath(Files(i), defCat, IIf(i = frmSettings.getLastFolderIndex(Files), False, True), False) Then isMediaImported = True
                                 Case Else
-                                    If Not frmSettings.doCreateNewImageCategoryByFolder(Files(i), IIf(i = Files.Length - 1, False, True), defCat, False) = "" Then isMediaImported = True
+                                    If Not frmSettings.doCreateNewImageCategoryByFolder(Files(i), IIf(i = frmSettings.getLastFolderIndex(Files), False, True), defCat, False) = "" Then isMediaImported = True
                             End Select
                         End If
                     End If
@@ -607,7 +615,7 @@ Partial Public Class frmMain
                         If System.IO.Directory.Exists(Files(i)) Then
                             ' The collection is keyed by path. A duplicate path in the drop makes
                             ' Add throw, which is caught, so each folder is listed once.
-                            If frmSettings.doAddMoviePath(Files(i), defCat, IIf(i = Files.Length - 1, False, True), False, False) Then _
+                            If frmSettings.doAddMoviePath(Files(i), defCat, IIf(i = frmSettings.getLastFolderIndex(Files), False, True), False, False) Then _
                                 al.Add(Files(i), Files(i))
                         End If
                     End If
