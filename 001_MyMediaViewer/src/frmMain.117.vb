@@ -330,6 +330,9 @@ Partial Public Class frmMain
             showCursor(0)
 
         Catch ex As Exception
+            showCursor(0)
+            doCancelClipboardImageCutOperation()
+            frmEZFPMessageBox.showEZFPMsgBox("Unable to place the selected image(s) on the clipboard." & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly, "RenreTec", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
         End Try
     End Sub
 
@@ -515,17 +518,20 @@ Partial Public Class frmMain
                         ' remove the ezfp memory clipboard image so that cut thumbnails are no longer marked
                         EZFPHasClipboardImage = 0
                         ezfpFileOperationType = ezfpFileOperations.copy
-                        ' This counts the whole list, including entries that fail to copy below,
-                        ' so the notification reports the list size. Files from the list are
-                        ' always copied, never moved.
+                        ' This counts the whole list; each entry that fails to copy below is taken
+                        ' off again. Files from the list are always copied, never moved.
                         pastedImageCount = Clipboard.GetFileDropList.Count
                         For Each fileName As String In Clipboard.GetFileDropList
                             Try
                                 Dim newFilebPath As String = newImgFolderPath & Path.GetFileName(fileName)
                                 newFilebPath = ensureUniqueDownloadFileName(newFilebPath, False)
-                                processMediaFile(fileName, newFilebPath, ezfpFileOperations.copy, "Copying: " & Path.GetFileName(fileName), False, False)
-                                isImagePasted = True
+                                If processMediaFile(fileName, newFilebPath, ezfpFileOperations.copy, "Copying: " & Path.GetFileName(fileName), False, False) Then
+                                    isImagePasted = True
+                                Else
+                                    pastedImageCount -= 1
+                                End If
                             Catch ex As Exception
+                                pastedImageCount -= 1
                                 ' a paste may not be successful, do nothing, an example may be if the file is locked by another process
                             End Try
                         Next
