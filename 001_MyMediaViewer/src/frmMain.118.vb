@@ -170,9 +170,9 @@ Partial Public Class frmMain
                 'did path get renamed?
                 For Each kvp As KeyValuePair(Of String, String) In ezfpQuickAccessImageFolders
                     Dim keyPath As String = kvp.Value
-                    If LCase(keyPath).Contains(LCase(oldpath)) Then
+                    If LCase(keyPath) = LCase(oldpath) OrElse LCase(keyPath).StartsWith(LCase(oldpath).TrimEnd("\"c) & "\") Then
                         'update it
-                        keyPath = keyPath.Replace(oldpath, newpath)
+                        keyPath = newpath & keyPath.Substring(oldpath.Length)
                         ExecSQL("UPDATE qa_imagefolders SET path = {0} WHERE path = {1}", keyPath, kvp.Value)
                         wasUpdate = True
                     End If
@@ -239,43 +239,53 @@ Partial Public Class frmMain
         ' Every host item below shares this one strip, and the strip's item clicks carry only the
         ' path. So the cmd set on each host is the only value here that tells the uses apart.
         Me.FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.FolderCategoryFromQuickAccess
+        RemoveHandler Me.FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler Me.FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         Me.SendCopyToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         Me.SendCopyToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.SendCopyToQuickAccess
+        RemoveHandler Me.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler Me.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         ' Reading a form through My.Forms creates its default instance if it does not exist yet.
         My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.MaxPicSendCopyToQuickAccess
+        RemoveHandler My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmMaxPic.SendCopyToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         Me.FromQuickAccessToolStripMenuItem1.DropDown = QA_CustomizableContextMenuStrip
         Me.FromQuickAccessToolStripMenuItem1.cmd = qaMenuCommands.SlideshowFromQuickAccess
+        RemoveHandler Me.FromQuickAccessToolStripMenuItem1.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler Me.FromQuickAccessToolStripMenuItem1.DropDownOpening, AddressOf QA_DropDownOpening
 
         My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.cmd = qaMenuCommands.WMPSaveToQuickAccess
+        RemoveHandler My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmEmbeddedWMP.SaveToQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.SettingsTagImageFromQuickAccess
+        RemoveHandler My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmSettings.TagImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         Me.TagImageFromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         Me.TagImageFromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.TagImageFromQuickAccess
+        RemoveHandler Me.TagImageFromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler Me.TagImageFromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.cmd = qaMenuCommands.ClipCreatorChangeThumbnailFromQuickAccess
+        RemoveHandler My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmClipCreator.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.cmd = qaMenuCommands.MessageBoxMediaArtImageFromQuickAccess
+        RemoveHandler My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmEZFPMessageBox.MediaArtImage_FromQuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
         My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDown = QA_CustomizableContextMenuStrip
         My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.cmd = qaMenuCommands.VideoToolsClipStartPointFromQuickAccess
+        RemoveHandler My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
         AddHandler My.Forms.frmVideoTools.QuickAccessToolStripMenuItem.DropDownOpening, AddressOf QA_DropDownOpening
 
     End Sub
