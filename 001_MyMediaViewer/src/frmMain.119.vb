@@ -354,7 +354,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        ' Any exception ends the command silently, with no message shown.
+        ' Any exception ends the command and shows a message.
         Try
             Select Case mediaType
                 Case ezfpMediaType.Video
@@ -407,6 +407,7 @@ Partial Public Class frmMain
             End Select
 
         Catch ex As Exception
+            doShowEZFPInfoMessage("Folder command failed", If(mediaType = ezfpMediaType.Video, WebBrowser1, WebBrowser2), False, "", False, False)
         End Try
     End Sub
 
