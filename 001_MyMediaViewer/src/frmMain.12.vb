@@ -64,6 +64,7 @@ Partial Public Class frmMain
                                         ' changed would alter the user's own layout.
                                         Dim origCol = Convert.ToInt32(frmSettings.txtVidThumbCols.Value)
                                         Dim origRow = Convert.ToInt32(frmSettings.txtVidThumbRows.Value)
+                                        Try
                                         Dim testFile As String = ""
                                         If Not File.Exists(LocalAppDataTempFolder & "\scene1.jpg") Then
                                             ' One column by one row makes the preview a single
@@ -97,11 +98,13 @@ Partial Public Class frmMain
                                                 File.Copy(LocalAppDataTempFolder & "\video_thumb_preview.jpg", LocalAppDataTempFolder & "\scene4.jpg")
                                             End If
                                         End If
-                                        ' Both previews are done at this point, so the saved
-                                        ' grid values go back before the page is built.
+                                        Finally
+                                        ' The saved grid values go back before the page is
+                                        ' built, even when preview generation fails.
                                         frmSettings.txtVidThumbCols.Value = origCol
                                         frmSettings.txtVidThumbRows.Value = origRow
                                         displayStatus("", False, -1, False)
+                                        End Try
                                     End If
                                 Catch ex As Exception
 
