@@ -120,6 +120,9 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             'handle exception
+            showCursor(0)
+            doCancelClipboardVideoCutOperation()
+            frmEZFPMessageBox.showEZFPMsgBox("Unable to place the selected video(s) on the clipboard." & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly, "RenreTec", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
         End Try
     End Sub
 
@@ -166,11 +169,15 @@ Partial Public Class frmMain
                                 ' A unique name keeps an existing file in the folder from being
                                 ' overwritten.
                                 targetfile = ensureUniqueDownloadFileName(targetfile)
-                                Call processMediaFile(filename, targetfile, ezfpFileOperations.copy, "Copying: " & Path.GetFileName(filename))
                                 ' One successful file is enough to trigger the refresh below,
-                                ' while clipboardFileCount still counts every listed file.
-                                didListFilesComplete = True
+                                ' while clipboardFileCount drops each file that fails to copy.
+                                If processMediaFile(filename, targetfile, ezfpFileOperations.copy, "Copying: " & Path.GetFileName(filename)) Then
+                                    didListFilesComplete = True
+                                Else
+                                    clipboardFileCount -= 1
+                                End If
                             Catch ex As Exception
+                                clipboardFileCount -= 1
                             End Try
                         Next
                     ElseIf Clipboard.ContainsText Then
