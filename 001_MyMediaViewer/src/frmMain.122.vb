@@ -175,6 +175,7 @@ Partial Public Class frmMain
     ''' they are. Any exception ends the work silently, so the lists may be partly filled.
     ''' </summary>
     Private Sub bgwMPlayerSettings_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwMPlayerSettings.DoWork
+        Dim mplayerproc As Process = Nothing
         Try
 
             If doGetMPlayerSettingsCache() = True Then
@@ -182,7 +183,6 @@ Partial Public Class frmMain
             End If
 
             Dim mPlayerProgramFullPathName As String = e.Argument
-            Dim mplayerproc As Process
 
             If IsNothing(g_MPlayerSettings.mplayer_demuxer) = True Then
                 g_MPlayerSettings.mplayer_demuxer = New Dictionary(Of String, String)
@@ -261,8 +261,10 @@ Partial Public Class frmMain
             Do While mplayerproc.HasExited = False
                 '--- let the thread finish...
             Loop
+            mplayerproc.Dispose()
             mplayerproc = Nothing
         Catch ex As Exception
+            If mplayerproc IsNot Nothing Then mplayerproc.Dispose()
 
         End Try
     End Sub
@@ -433,7 +435,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Makes repeated full passes over a snapshot of g_videoThumbPreviewDict. The loop continues
-    ''' until a pass finds every palette file already present, or cancellation is pending.
+    ''' until a pass creates no new palette file, or cancellation is pending.
     ''' </summary>
     Private Sub bgwVideoPreviewHoverThumnailsPalette_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwVideoPreviewHoverThumnailsPalette.DoWork
         If g_videoThumbPreviewDict.Count = 0 Then Exit Sub
@@ -448,8 +450,6 @@ Partial Public Class frmMain
 
                 paletteName = LocalAppDataTempFolder & "\palette_" & CStr(b.id) & ".png"
                 If File.Exists(paletteName) = False Then
-
-                    firstPass = True
 
                     b.ezfphoverpreviewvideoduration = e.Argument
                     Dim g_movieThumbPreviewObject As New movieThumbPreviewObject
@@ -471,6 +471,7 @@ Partial Public Class frmMain
                             ' just before renaming.
                             If File.Exists(tmpFullPathFilename) = True AndAlso File.Exists(paletteName) = False Then
                                 Rename(tmpFullPathFilename, paletteName)
+                                firstPass = True
                             End If
                         Catch ex As Exception
 
