@@ -42,9 +42,10 @@ Partial Public Class frmMain
             ' cmd 1 requires a folder confirmed in the dialog. cmd 2 writes beside each video. Any
             ' other value does nothing.
             If bgo = True Then
+                Dim exportError As Exception = Nothing
                 Try
                     ' The form is disabled so the selection cannot change mid-export. The
-                    ' swallowed Catch means the re-enable below always runs, even after a failure.
+                    ' Catch keeps the error, so the re-enable below always runs, even after a failure.
                     Me.Enabled = False
                     For i As Integer = 0 To g_videoSelectedParams.Count - 1
 
@@ -71,14 +72,18 @@ Partial Public Class frmMain
                         End If
                     Next
                 Catch ex As Exception
-
+                    exportError = ex
                 End Try
-                ' This point is reached both after a full run and after an exception, so "Done"
-                ' appears in either case.
+                ' This point is reached both after a full run and after an exception. "Done"
+                ' appears only after a full run.
                 Me.Enabled = True
                 displayStatus("", False, -1)
                 doUpdateMyTaskbarProgress(False, 0, 0)
-                frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information)
+                If exportError IsNot Nothing Then
+                    frmEZFPMessageBox.showEZFPMsgBox("Export stopped: " & exportError.Message, MsgBoxStyle.Exclamation)
+                Else
+                    frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information)
+                End If
             End If
         Else
             frmEZFPMessageBox.showEZFPMsgBox("No videos selected", MsgBoxStyle.Information)
