@@ -345,7 +345,7 @@ Partial Public Class frmMain
             Select Case frmEZFPMessageBox.showEZFPMsgBox("Set the title to the filename for " & selectedcount & " selected video(s)?", vbQuestion, vbYesNo, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
                 Case MsgBoxResult.Yes
                     ' An exception ends the loop for the rest of the selection. The status is
-                    ' still cleared and "Done" is still shown.
+                    ' still cleared and the error is shown instead of "Done".
                     Try
                         For l_rowIDX As Integer = 0 To g_videoSelectedParams.Count - 1
                             ' Progress is a percentage of the selection. For example, item 3 of 4
@@ -356,7 +356,9 @@ Partial Public Class frmMain
                             saveVideoTitle(CInt(g_videoSelectedParams(g_videoSelectedParams.Keys(l_rowIDX)).ID), IO.Path.Combine(g_videoSelectedParams(g_videoSelectedParams.Keys(l_rowIDX)).fullpath, g_videoSelectedParams(g_videoSelectedParams.Keys(l_rowIDX)).filename), IO.Path.GetFileNameWithoutExtension(g_videoSelectedParams(g_videoSelectedParams.Keys(l_rowIDX)).filename), False, False)
                         Next
                     Catch ex As Exception
-
+                        displayStatus("", False, -1, False)
+                        doShowMessage(ex.Message)
+                        Exit Sub
                     End Try
                     displayStatus("", False, -1, False)
                     doShowMessage("Done")
@@ -379,7 +381,9 @@ Partial Public Class frmMain
                             saveImageTitle(i.ID, IO.Path.Combine(i.fullpath, i.filename), IO.Path.GetFileNameWithoutExtension(i.filename), False, False)
                         Next
                     Catch ex As Exception
-
+                        displayStatus("", False, -1, False)
+                        doShowMessage(ex.Message)
+                        Exit Sub
                     End Try
                     displayStatus("", False, -1, False)
                     doShowMessage("Done")
