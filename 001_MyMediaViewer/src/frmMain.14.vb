@@ -264,7 +264,7 @@ Partial Public Class frmMain
                 doAddDropTargetComponents(sb, mediaTypes.movie)
                 hdrsb.Append("<div class='headerpagediv'>")
                 hdrsb.Append("<table class='ezfp-header-tablenavbar' border='0' cellspacing='0' cellpadding='0'><tr>")
-                hdrsb.Append("<td width='%'>")
+                hdrsb.Append("<td width='25%'>")
                 ' The two wrapper divs are opened only for IE 9 or later. The closing tags further
                 ' down use the same test and must stay in step with this one.
                 If IEVersion >= 9 Then
