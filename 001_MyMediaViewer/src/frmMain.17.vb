@@ -187,8 +187,8 @@ Partial Public Class frmMain
             sb.Append("  _height = $(this).height(); ")
             ' Each image is scaled back to 100% and then to the new percent. For example, going
             ' from 50 to 100 turns a 90px width into (90 / 0.5) * 1 = 180px.
-            sb.Append("  _width = (_width / " & currentThumbSize / 100 & ") * " & newThumbSize / 100 & "; ")
-            sb.Append("  _height = (_height / " & currentThumbSize / 100 & ") * " & newThumbSize / 100 & "; ")
+            sb.Append("  _width = (_width / " & (currentThumbSize / 100).ToString(Globalization.CultureInfo.InvariantCulture) & ") * " & (newThumbSize / 100).ToString(Globalization.CultureInfo.InvariantCulture) & "; ")
+            sb.Append("  _height = (_height / " & (currentThumbSize / 100).ToString(Globalization.CultureInfo.InvariantCulture) & ") * " & (newThumbSize / 100).ToString(Globalization.CultureInfo.InvariantCulture) & "; ")
             sb.Append("  $(this).width(_width).height(_height); ")
             sb.Append("  $('#ezfp-container-' + _id).width(_width).height(_height); ")
             sb.Append("});")
