@@ -85,10 +85,10 @@ Partial Public Class frmMain
                 End If
 
                 If v.value.Trim.Length > 0 Then
-                    v.value += "<span class='ezfp-dd-cnt'>(" & v.count & ")</span>"
                     ' The delimiter is removed from the text so a name cannot split into extra
                     ' options.
                     sb.Append(module2.EscapeHTML(v.value.Replace(UDELIM, "")))
+                    sb.Append("<span class='ezfp-dd-cnt'>(" & v.count & ")</span>")
                 End If
                 x += 1
             Next
