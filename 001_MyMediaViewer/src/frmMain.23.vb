@@ -197,7 +197,7 @@ Partial Public Class frmMain
         Select Case typ
             Case 1
                 vPageHTML.Append("<div class='ezfp-filter-container'>")
-                vPageHTML.Append("<input id='" + clsid + "' class='ezfp-filter-input' type='text' size='60' value=""" + currValue + """/>")
+                vPageHTML.Append("<input id='" + clsid + "' class='ezfp-filter-input' type='text' size='60' value=""" + System.Net.WebUtility.HtmlEncode(currValue) + """/>")
                 vPageHTML.Append("</div>")
                 vPageHTML.Append("<script type='text/javascript'>")
                 vPageHTML.Append("$(document).ready(function() { ")
