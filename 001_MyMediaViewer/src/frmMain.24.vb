@@ -571,6 +571,7 @@ Partial Public Class frmMain
             For Each item In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
                 x = x + 1
                 If x = catnum Or x = hr Then
+                    If catnum = hr Then Exit For
                     If Not bStart Then
                         bStart = True
                     Else
