@@ -609,8 +609,8 @@ Partial Public Class frmMain
             If IsNothing(tblPictures) = False Then
                 If tblPictures.Count > 0 Then
 
-                    ' True when any picture has this ID, whether it is selected or not.
-                    If tblPictures.Exists(Function(t) t.ID = id) Then retval = True
+                    ' True when a selected picture has this ID.
+                    If tblPictures.Exists(Function(t) t.ID = id And t.selected) Then retval = True
 
                 End If
             End If
