@@ -137,6 +137,7 @@ Partial Public Class frmMain
 
                 Else
                     execJSScript(WebBrowser1, "$("".panel-tags"").html("""");", False)
+                    If bgwLightboxCast.IsBusy Then g_CancelLightboxCastProcess = True
                     toggleLightBoxCast("")
                 End If
 
@@ -146,8 +147,10 @@ Partial Public Class frmMain
 
                 ' New Uri needs an absolute path or URI here; LocalPath turns a file URI into a
                 ' path, and any query part is cut off.
-                Dim u As New Uri(l_thumbLocal)
-                l_thumbLocal = u.LocalPath
+                If l_thumbLocal.Trim.Length > 0 Then
+                    Dim u As New Uri(l_thumbLocal)
+                    l_thumbLocal = u.LocalPath
+                End If
                 If l_thumbLocal.Contains("?") Then l_thumbLocal = l_thumbLocal.Substring(0, l_thumbLocal.IndexOf("?"))
 
                 If l_isPortrait Then
@@ -225,6 +228,7 @@ Partial Public Class frmMain
 
             If Not bypassStatus Then displayStatus("", False, -1, False)
         Catch ex As Exception
+            If Not bypassStatus Then displayStatus("", False, -1, False)
         End Try
     End Sub
 
