@@ -28,14 +28,16 @@ Partial Public Class frmMain
         If Not isPicMovie And Not bnoplay Then
             ' When the update with the stored path matches nothing (returns 0), it is retried with
             ' %20 decoded to spaces.
-            If ExecSQL("UPDATE movies SET lastviewdate = {0} WHERE fullpath = {1} AND filename = {2}", Now(), movieshortpath, moviefilename) = 0 Then
-                'Replace %20 with space AND try again
-                movieshortpath = Replace(movieshortpath, "%20", " ")
-                moviefilename = Replace(moviefilename, "%20", " ")
-                ExecSQL("UPDATE movies SET lastviewdate = {0} WHERE fullpath = {1} AND filename = {2}", Now(), movieshortpath, moviefilename)
-            End If
+            If File.Exists(videoname) Then
+                If ExecSQL("UPDATE movies SET lastviewdate = {0} WHERE fullpath = {1} AND filename = {2}", Now(), movieshortpath, moviefilename) = 0 Then
+                    'Replace %20 with space AND try again
+                    movieshortpath = Replace(movieshortpath, "%20", " ")
+                    moviefilename = Replace(moviefilename, "%20", " ")
+                    ExecSQL("UPDATE movies SET lastviewdate = {0} WHERE fullpath = {1} AND filename = {2}", Now(), movieshortpath, moviefilename)
+                End If
 
-            checkPlays(movieID)
+                checkPlays(movieID)
+            End If
             If Not bypasslistscroll And Not isPlaylistOrClips() Then
                 selectMovieInList(videoname)
             End If
@@ -56,8 +58,7 @@ Partial Public Class frmMain
                 frmEmbeddedWMP.doSaveVideoUserConfig(False)
             End If
 
-            ' The view date and play count have already been written above, so they change even
-            ' when the file is missing and nothing plays.
+            ' The view date and play count above are only written when the file exists.
             If Not doesMovieExist(videoname, True) Then Exit Sub
 
             EZFPGlobalMovieName = videoname
