@@ -96,15 +96,15 @@ Partial Public Class frmMain
 
         displayStatus("Adding clips to playlist " & playlist2 & "...")
 
-        ' New rows are numbered after the target's current count. If the target holds 5 clips, the
-        ' first copy gets 6.
-        clipcount = getTotalPlaylistClipCount(playlist2)
+        ' New rows are numbered after the target's current count, counting down. If the target
+        ' holds 5 clips and the source 3, the copies get 8, 7 and 6.
+        clipcount = getTotalPlaylistClipCount(playlist2) + getTotalPlaylistClipCount(playlist1) + 1
 
         Using cnCopy As New SqlCeConnection
             cnCopy.ConnectionString = CType(db.Connection, EntityConnection).StoreConnection.ConnectionString
 
-            ' The source is read from its highest position down, so each copied row gets a larger
-            ' clipcount than the one before it, and the source's last clip gets the smallest.
+            ' The source is read from its highest position down, so each copied row gets a smaller
+            ' clipcount than the one before it, and the source's first clip gets the smallest.
             Dim sqlCopy As String = "SELECT * FROM videoplaylists WHERE description = @description order by position DESC"
 
             Using cmdCopy As New SqlCeCommand(sqlCopy, cnCopy)
@@ -123,7 +123,7 @@ Partial Public Class frmMain
                             Dim x = getRecordCountBySQL("videoplaylists", "description = '" & Replace(playlist2, "'", "''") & "' AND videoid = " & rsCopy("videoid") & " AND bookmarkid = " & rsCopy("bookmarkid"))
                             If x = 0 Then
                                 pid = getNextPlaylistId()
-                                clipcount += 1
+                                clipcount -= 1
                                 insertVideoPlaylist(pid, CInt(rsCopy("bookmarkid")), CInt(rsCopy("videoid")), CStr(rsCopy("checksum")), CStr(rsCopy("fullpath")), CStr(rsCopy("filename")), playlist2, clipcount)
                             End If
                         End If
