@@ -230,8 +230,10 @@ Partial Public Class frmMain
                                 ' Further folders of the same category are appended after a double
                                 ' UDELIM, giving path1 UDELIM flag1 UDELIM UDELIM path2 UDELIM
                                 ' flag2. The split below relies on that double separator.
-                                nodeSearch.node &= UDELIM + UDELIM + addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
-                                folderSearch(sCurrentFolderTemp) = nodeSearch
+                                If nodeSearch.type = 2 Then
+                                    nodeSearch.node &= UDELIM + UDELIM + addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
+                                    folderSearch(sCurrentFolderTemp) = nodeSearch
+                                End If
                             Else
                                 nodeSearch.type = 2
                                 nodeSearch.node = addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
@@ -454,8 +456,10 @@ Partial Public Class frmMain
                                 nodeSearch = folderSearch(sCurrentFolderTemp)
                                 ' Same merge as for videos: the extra folders of a category are
                                 ' joined by a double UDELIM.
-                                nodeSearch.node &= UDELIM + UDELIM + addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
-                                folderSearch(sCurrentFolderTemp) = nodeSearch
+                                If nodeSearch.type = 2 Then
+                                    nodeSearch.node &= UDELIM + UDELIM + addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
+                                    folderSearch(sCurrentFolderTemp) = nodeSearch
+                                End If
                             Else
                                 nodeSearch.type = 2
                                 nodeSearch.node = addSlash(sFolderParts(0)) + UDELIM + sFolderParts(2)
