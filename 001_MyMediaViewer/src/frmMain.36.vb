@@ -362,33 +362,35 @@ Partial Public Class frmMain
                             If (frmEmbeddedWMP.getPlayState = ayPlaying Or frmEmbeddedWMP.getPlayState = ayPaused) Then
 
                                 '-- check to seek TO
-                                If Not vidSkipIntervalEventDelay = -1 And
-                                                 lastCursorPosVideoPlayer.X <= Screen.FromControl(Me).Bounds.Left + 5 And
+                                If lastCursorPosVideoPlayer.X <= Screen.FromControl(Me).Bounds.Left + 5 And
                                                  lastCursorPosVideoPlayer.Y >= Screen.FromControl(Me).Bounds.Top + 50 And
                                                  frmSettings.chkmmRwnd.Checked Then
                                     ' Rewind starts on the left edge at least 50 pixels below the
-                                    ' top. The current position seeds the running count that each
-                                    ' tick then lowers by 2.
-                                    vidSkipIntervalEventDelay = -2
+                                    ' top. The current position seeds the running count once; each
+                                    ' tick then lowers it by 2.
+                                    If Not vidSkipIntervalEventDelay = -2 Then
+                                        vidSkipIntervalEventDelay = -2
 
-                                    If EZFPMediaPlayerVersion = EZFPMediaPlayerVersions.version3 Then
-                                        vidSeekIntervalInProgressCount = CInt(v3MediaPlayerCommandParams.currentPosition)
-                                    Else
-                                        vidSeekIntervalInProgressCount = frmEmbeddedWMP.mvplayer.Ctlcontrols.currentPosition
+                                        If EZFPMediaPlayerVersion = EZFPMediaPlayerVersions.version3 Then
+                                            vidSeekIntervalInProgressCount = CInt(v3MediaPlayerCommandParams.currentPosition)
+                                        Else
+                                            vidSeekIntervalInProgressCount = frmEmbeddedWMP.mvplayer.Ctlcontrols.currentPosition
+                                        End If
                                     End If
 
-                                ElseIf Not vidSkipIntervalEventDelay = 1 And
-                                                 lastCursorPosVideoPlayer.X >= Screen.FromControl(Me).Bounds.Right - 5 And
+                                ElseIf lastCursorPosVideoPlayer.X >= Screen.FromControl(Me).Bounds.Right - 5 And
                                                  lastCursorPosVideoPlayer.Y >= Screen.FromControl(Me).Bounds.Top + 50 And
                                                  frmSettings.chkmmFFwd.Checked Then
                                     ' Fast forward uses the right edge under the same 50 pixel
                                     ' rule, raising the count by 2 each tick.
-                                    vidSkipIntervalEventDelay = 2
+                                    If Not vidSkipIntervalEventDelay = 2 Then
+                                        vidSkipIntervalEventDelay = 2
 
-                                    If EZFPMediaPlayerVersion = EZFPMediaPlayerVersions.version3 Then
-                                        vidSeekIntervalInProgressCount = CInt(v3MediaPlayerCommandParams.currentPosition)
-                                    Else
-                                        vidSeekIntervalInProgressCount = frmEmbeddedWMP.mvplayer.Ctlcontrols.currentPosition
+                                        If EZFPMediaPlayerVersion = EZFPMediaPlayerVersions.version3 Then
+                                            vidSeekIntervalInProgressCount = CInt(v3MediaPlayerCommandParams.currentPosition)
+                                        Else
+                                            vidSeekIntervalInProgressCount = frmEmbeddedWMP.mvplayer.Ctlcontrols.currentPosition
+                                        End If
                                     End If
 
                                 Else
