@@ -608,7 +608,7 @@ Partial Public Class frmMain
         End If
         If bWasPlaying Then
 
-            Call Playit(movieID, fpath & newMovieName & ext, False, False, False, False, False, -1)
+            Call Playit(movieID, fpath & If(System.IO.File.Exists(fpath & oldMovieName & ext), oldMovieName, newMovieName) & ext, False, False, False, False, False, -1)
 
         End If
         Return bSuccess
