@@ -40,6 +40,7 @@ Partial Public Class frmMain
                 title = Replace(title, "\", "\\")
                 title = Replace(Replace(title, "'", "\'"), """", "\""")
             End If
+            filepath = If(g_videoDisplayObject.chkAlwaysShowMediaExtension = True, System.IO.Path.GetFileName(filepath), System.IO.Path.GetFileNameWithoutExtension(filepath))
             filepath = Replace(filepath, "\", "\\")
             filepath = Replace(Replace(filepath, "'", "\'"), """", "\""")
             filename = Replace(filename, "\", "\\")
@@ -52,7 +53,7 @@ Partial Public Class frmMain
 
             ' Shows the title only when the setting is on and a title exists. Otherwise it shows
             ' the file name, with or without its extension as the display option says.
-            execJSScript(WebBrowser1, "if($(""#" & ID & "_mn"").length){$(""#" & ID & "_mn"").text(""" & IIf(frmSettings.chkDisplayVideoTitle.Checked And title.Length > 0, title, If(g_videoDisplayObject.chkAlwaysShowMediaExtension = True, System.IO.Path.GetFileName(filepath), System.IO.Path.GetFileNameWithoutExtension(filepath))) & """);}", False)
+            execJSScript(WebBrowser1, "if($(""#" & ID & "_mn"").length){$(""#" & ID & "_mn"").text(""" & IIf(frmSettings.chkDisplayVideoTitle.Checked And title.Length > 0, title, filepath) & """);}", False)
             ' Tooltip is the full escaped file name, then the title after a blank line. "\n\n" is
             ' a JavaScript escape, not a VB line break.
             execJSScript(WebBrowser1, "if($(""#" & ID & "_mn"").length){$(""#" & ID & "_mn"").attr(""title"",""" & filename & IIf(title.Length > 0, "\n\n" & title, "") & """);}", False)
@@ -241,7 +242,7 @@ Partial Public Class frmMain
                         End If
 
 
-                        Dim dbConnection As New SqlServerCe.SqlCeConnection
+                        Using dbConnection As New SqlServerCe.SqlCeConnection
                         Dim objConn As EntityConnection = db.Connection
                         dbConnection.ConnectionString = objConn.StoreConnection.ConnectionString
                         dbConnection.Open()
@@ -272,6 +273,7 @@ Partial Public Class frmMain
                         End Using
                         dbConnection.Close()
                         dbConnection.Dispose()
+                        End Using
 
 
                         ExecSQL("UPDATE keyword SET keyword = {0} where keyword = {1} AND type = {2}", EZFP_CONTENT_FOLDER & newpath, EZFP_CONTENT_FOLDER & curfilename, mediaTypes.imagefolder)
