@@ -51,7 +51,7 @@ Partial Public Class frmMain
         End If
 
         If bDoDeleteImage Then
-            Dim currFileInfo As System.IO.FileInfo, totalPics As Integer = 0, totalPicSize As Long = 0
+            Dim currFileInfo As System.IO.FileInfo, totalPics As Integer = 0, totalPicSize As Long = 0, failedCount As Integer = 0
 
             Dim duplicatePictures As List(Of pictures)
             ' Tags are merged into the kept picture before the loop removes the duplicate rows,
@@ -96,7 +96,7 @@ Partial Public Class frmMain
                     doRemoveImageElementFromDisplay(imageID)
 
                 Catch Err As System.Exception
-
+                    failedCount += 1
                 End Try
             Next
 
@@ -114,7 +114,7 @@ Partial Public Class frmMain
             g_picslideshowParams.totalcnt = totalPictureCount
             doUpdateImageTotals("")
             updateStatusStrip(1, IIf(iImagePage = pageType.imageSearch, True, False), "")
-            doShowEZFPInfoMessage(frmEZFPProcessFiles.lvwProcessFiles.Items.Count & " image" & IIf(frmEZFPProcessFiles.lvwProcessFiles.Items.Count > 1, "s", "") & " deleted", _
+            doShowEZFPInfoMessage((frmEZFPProcessFiles.lvwProcessFiles.Items.Count - failedCount) & " image" & IIf((frmEZFPProcessFiles.lvwProcessFiles.Items.Count - failedCount) <> 1, "s", "") & " deleted" & If(failedCount > 0, ", " & failedCount & " could not be deleted", ""), _
                                   WebBrowser2, False, "", False, False)
             showCursor(0)
             displayStatus("", False, -1, False)
@@ -308,7 +308,7 @@ Partial Public Class frmMain
 
         Try
             ' Moves back one row, then highlights and selects it. Any exception is ignored.
-            If (currentMovieRowNum > -1 And currentMovieRowNum <= g_videoGridTotalItems) Then
+            If (currentMovieRowNum > 0 And currentMovieRowNum <= g_videoGridTotalItems) Then
                 videogrid_doClearSelectedRows()
                 currentMovieRowNum -= 1
                 highlightCell(videogrid_getRowDataByIndex(currentMovieRowNum, "id"), True, False, False)
