@@ -264,7 +264,7 @@ Partial Public Class frmMain : Inherits EZFPExtendedForm : Implements FormSnapTo
             appendToStringBuilder(True, sb, "    .fancytree-loading span.fancytree-expander:hover,")
             appendToStringBuilder(True, sb, "    .fancytree-statusnode-wait span.fancytree-icon,")
             appendToStringBuilder(True, sb, "    .fancytree-statusnode-wait span.fancytree-icon:hover {")
-            appendToStringBuilder(True, sb, "      background-image: url('../plugins/fancytree/skin-eazyflixpix/loading.gif'); ")
+            appendToStringBuilder(True, sb, "      background-image: url('loading.gif'); ")
             appendToStringBuilder(True, sb, "    }")
 
             appendToStringBuilder(True, sb, "    .fancytree-node.fancytree-selected {")
