@@ -234,7 +234,7 @@ Partial Public Class frmMain
                 If brefreshPicsPage = True Then
                     If g_SlideshowPics.Count > 0 Then
                         For Each slideshowpic In g_SlideshowPics
-                            If slideshowSearchString.Length > 1 Then
+                            If slideshowSearchString.Length > 0 Then
                                 slideshowSearchString.Append(",")
                             End If
                             slideshowSearchString.Append(slideshowpic)
@@ -404,10 +404,10 @@ Partial Public Class frmMain
 
                             'multifolder select
                             If db.ExecuteStoreQuery(Of Integer)("SELECT 1 WHERE EXISTS (SELECT top (1) * FROM keyword WHERE type = " & 12 & " AND (" & stringArrayKeywords.ToString & "))").ElementAtOrDefault(0) > 0 Then
-                                ' vSQLPage counts the folders added so far, so AND goes
+                                ' vSQLPage counts the folders added so far, so OR goes
                                 ' between folder conditions but not before the first. For
                                 ' example, folders c:\a and c:\b give "( fullpath LIKE 'c:\a%'
-                                ' AND fullpath LIKE 'c:\b%')".
+                                ' OR fullpath LIKE 'c:\b%')".
                                 vSQLPage = 0
                                 If keywordwhereKeyword Then
                                     cSQL.Append(" OR ")
@@ -417,8 +417,8 @@ Partial Public Class frmMain
                                 fKeywords = db.ExecuteStoreQuery(Of String)("SELECT DISTINCT replace(keyword,'" & EZFP_CONTENT_MULTIPLEFOLDERS & "','') FROM keyword WHERE type = " & 12 & " AND (" & stringArrayKeywords.ToString & ")").ToList
                                 For Each folderpath As String In fKeywords
                                     If vSQLPage > 0 Then
-                                        cSQL.Append(" AND ")
-                                        sSQL(3) += " AND "
+                                        cSQL.Append(" OR ")
+                                        sSQL(3) += " OR "
                                     End If
                                     cSQL.Append(" fullpath " & JoinStrParen & " LIKE ")
                                     cSQL.Append("'" & folderpath.Replace("'", "''") & "%'")
@@ -452,7 +452,7 @@ Partial Public Class frmMain
                         Dim lnewdate As Date = VideoSearch.dtpPictureDate.Value
                         If VideoSearch.cmbPictureDate.Text = "=" Then
                             If strFilterKeyword.Length > 0 Then strFilterKeyword += " AND "
-                            strFilterKeyword += " (filedate > '" & lnewdate.Date.AddDays(-1) & "' AND filedate < '" & lnewdate.Date.AddDays(1) & "') "
+                            strFilterKeyword += " (filedate >= '" & lnewdate.Date & "' AND filedate < '" & lnewdate.Date.AddDays(1) & "') "
                         Else
                             If strFilterKeyword.Length > 0 Then strFilterKeyword += " AND "
                             strFilterKeyword += " filedate " & VideoSearch.cmbPictureDate.Text & " '" & lnewdate.Date & "' "
@@ -997,7 +997,7 @@ Partial Public Class frmMain
                     Else
                         ' The newest navigation entry supplies the title and path. A previous
                         ' page is reported once there are at least two entries.
-                        If imgnavigationObj.Count >= 2 Then
+                        If imgnavigationObj.Count >= 1 Then
                             If imgnavigationObj.Count - 2 >= 0 Then
                                 bHasPreviousPage = True
                             End If
