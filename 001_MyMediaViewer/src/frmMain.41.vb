@@ -8,6 +8,7 @@ Partial Public Class frmMain
     Public bEZFPAllowImageRefresh As Boolean
     Private _ezfpBackgroundContentCheck As ezfpBackgroundContentCheck
     Private jo As Boolean
+    Private ReadOnly _videoPathsLock As New Object
 
 #Region "Form Events"
 
@@ -189,7 +190,7 @@ Partial Public Class frmMain
                             ' getBackgroundWatchImages has just confirmed that navData.key is not
                             ' blank. This watcher does not include subfolders.
                             doAddNewFileSystemWatcher(navData.key, EZFPMediaType.Picture)
-                            _ezfpBackgroundContentCheck.foundFiles = False
+                            If Not _ezfpBackgroundContentCheck.enabled Then _ezfpBackgroundContentCheck.foundFiles = False
                             _ezfpBackgroundContentCheck.enabled = True
                         End If
                     End If
@@ -304,11 +305,13 @@ Partial Public Class frmMain
                         _ezfpBackgroundContentCheck.foundFiles = True
                         _ezfpBackgroundContentCheck.mediaType = EZFPMediaType.Video
                         _ezfpBackgroundContentCheck.changeType = e.ChangeType
-                        If Not _ezfpBackgroundContentCheck.videoPaths.Contains(videoPath) Then
-                            ' Contains checks the key first because adding an existing key to a
-                            ' Collection throws.
-                            _ezfpBackgroundContentCheck.videoPaths.Add(videoPath, videoPath)
-                        End If
+                        SyncLock _videoPathsLock
+                            If Not _ezfpBackgroundContentCheck.videoPaths.Contains(videoPath) Then
+                                ' Contains checks the key first because adding an existing key to a
+                                ' Collection throws.
+                                _ezfpBackgroundContentCheck.videoPaths.Add(videoPath, videoPath)
+                            End If
+                        End SyncLock
                         Exit For
                     End If
                 Next
@@ -328,9 +331,11 @@ Partial Public Class frmMain
                             _ezfpBackgroundContentCheck.foundFiles = True
                             _ezfpBackgroundContentCheck.mediaType = EZFPMediaType.Picture
                             _ezfpBackgroundContentCheck.changeType = e.ChangeType
-                            If Not _ezfpBackgroundContentCheck.imagePaths.Contains(videoPath) Then
-                                _ezfpBackgroundContentCheck.imagePaths.Add(videoPath, videoPath)
-                            End If
+                            SyncLock _videoPathsLock
+                                If Not _ezfpBackgroundContentCheck.imagePaths.Contains(videoPath) Then
+                                    _ezfpBackgroundContentCheck.imagePaths.Add(videoPath, videoPath)
+                                End If
+                            End SyncLock
                             Exit For
                         End If
                     Next
