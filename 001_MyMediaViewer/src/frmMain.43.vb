@@ -152,7 +152,7 @@ Partial Public Class frmMain
     End Sub
     Public Sub doRefreshMultiFolder(Optional ByVal newFoldersOnly As Boolean = False)
         ' Requires at least one navigation entry, since this line is outside the Try.
-        Dim fpath As String = imgnavigationObj(imgnavigationObj.Count - 1).fpath
+        Dim fpath As String = If(IsNothing(imgnavigationObj(imgnavigationObj.Count - 1)), "", imgnavigationObj(imgnavigationObj.Count - 1).fpath)
         fpath = addSlash(fpath)
         Dim bFullRefresh As Boolean = False
         Dim category As String = currentinavData.category
@@ -163,7 +163,7 @@ Partial Public Class frmMain
         Else
             ' Answering No cancels with the status cleared.
             If frmEZFPMessageBox.showEZFPMsgBox("Refresh: <b>" & fpath & "</b>?", MsgBoxStyle.Question, MsgBoxStyle.YesNo, "EazyFlixPix") = MsgBoxResult.Yes Then
-                bFullRefresh = False
+                bFullRefresh = True
             Else
                 displayStatus("")
                 Exit Sub
