@@ -512,17 +512,17 @@ Partial Public Class frmMain
 
                     Select Case g_ImageArchiveTools.ImageArchiveSetting
                         Case 1 ' Do NOT show the image
-                            Continue While
+                            GoTo nextLoop
                     End Select
 
                     g_ImageArchiveTools.extractImageFileFromArchive(x.fullpath & x.filename, False, True)
 
-                    If Not System.IO.File.Exists(x.fullpath & x.filename) Then Continue While
+                    If Not System.IO.File.Exists(x.fullpath & x.filename) Then GoTo nextLoop
 
                 End If
                 ' The dimensions are needed for the portrait test below, so a picture whose
                 ' dimensions cannot be updated is skipped.
-                If Not updatePictureDimensions(x) Then Continue While
+                If Not updatePictureDimensions(x) Then GoTo nextLoop
 
                 ' An unreadable speed setting falls back to a wait of 1.
                 Try
@@ -570,7 +570,7 @@ Partial Public Class frmMain
                     ' While one portrait sits in slot 1 waiting for a partner, any non-portrait
                     ' picture is skipped so the pair is completed by a portrait. Single-picture
                     ' mode and animated GIFs are exempt from this skip.
-                    If secs = 1 And frmMaxPic.SinglePictureToolStripMenuItem.Checked = False And frmMaxPic.isAnimatedGifImage = False Then Continue While
+                    If secs = 1 And frmMaxPic.SinglePictureToolStripMenuItem.Checked = False And frmMaxPic.isAnimatedGifImage = False Then GoTo nextLoop
                     addSlideshowPicToCollection(x.ID)
                     ' The lastPicShown flag is passed only while the slideshow is running. When
                     ' paused, false is passed.
