@@ -397,7 +397,7 @@ Partial Public Class frmMain
             Dim taglist() As String = Split(thisone, ";")
             For Each currenttag As String In taglist
                 currenttag = currenttag.Trim
-                If Not keywords.ContainsKey(currenttag) Then
+                If currenttag.Length > 0 AndAlso Not keywords.ContainsKey(currenttag) Then
                     keywords.Add(currenttag, currenttag)
                 End If
             Next
