@@ -234,7 +234,7 @@ Partial Public Class frmMain
                 ' Only the current movie is touched, and a blank name does nothing. Its message
                 ' goes to the embedded player instead of a confirmation.
                 If Not EZFPGlobalMovieName.Trim.Length = 0 Then
-                    doUpdateVideoWithTags(EZFPGlobalMovieName, keywords, bClearAllTags, bAddToRecent, bRemoveTags, _ezfpFileOperation, False)
+                    doUpdateVideoWithTags(EZFPGlobalMovieName, keywords, bClearAllTags, bAddToRecent, bRemoveTags, _ezfpFileOperation, bClearAllCast)
 
                     frmEmbeddedWMP.doShowWMPMessage(statusMsg, -1, False)
                 End If
@@ -261,6 +261,7 @@ Partial Public Class frmMain
                                 End If
                             Next
                             If ChvFltIBwmf4tPWU5mP5vl107 = True Then : Exit For : End If
+                            If _ezfpFileOperation = ezfpFileOperations.copy Then : Exit For : End If
                         Next
                     Case 1
                         totCount = g_selectedImageCategories.Count
@@ -279,6 +280,7 @@ Partial Public Class frmMain
                                 End If
                             Next
                             If ChvFltIBwmf4tPWU5mP5vl107 = True Then : Exit For : End If
+                            If _ezfpFileOperation = ezfpFileOperations.copy Then : Exit For : End If
                         Next
                 End Select
 
