@@ -127,6 +127,10 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             'could also just be we have no movie shown - so let's not confuse the end user with a msg here.
+            ErrorLogIt("Unable to play the video with the selected player:" & vbLf & vbLf _
+                        & ex.Message & vbLf & vbLf _
+                        & "Stack Trace:" & vbLf _
+                        & validateStackTrace(ex.StackTrace), True)
         End Try
     End Sub
     Public Sub doPlayVideoWithCustomPlayer(ByRef exefile As String, ByRef videofilename As String)
