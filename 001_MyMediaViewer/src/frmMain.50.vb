@@ -390,7 +390,7 @@ Partial Public Class frmMain
                 If count >= g_ezfpVideoObject.Count Then Exit Do
                 ' Moves the start point to the missing clip, so the next pass steps beyond it
                 ' instead of choosing it again.
-                If tempplaying > -1 Then
+                If Not navSelectOnly AndAlso tempplaying > -1 Then
                     tempplaying = g_ezfpVideoObject.Keys(nextidx)
                     Continue Do
                 Else
@@ -450,14 +450,14 @@ Partial Public Class frmMain
                     Case 0 'match search
                         ' The video keywords and checked tags are copied into assign before any
                         ' filters are cleared, then added to g_pictureSearchKeywords with the
-                        ' video criteria buttons copied to the picture ones. Dictionary.Add throws
-                        ' if a checked tag equals a keyword key already in assign.
+                        ' video criteria buttons copied to the picture ones. A checked tag that
+                        ' equals a key already in assign is not added again.
                         If g_movieSearchKeywords.Count > 0 Or vidcheckedtags.Count > 0 Then
                             For Each a In g_movieSearchKeywords
                                 assign.Add(a.Key, a.Value)
                             Next
                             For Each a In vidcheckedtags
-                                assign.Add(CStr(a), CStr(a))
+                                If Not assign.ContainsKey(CStr(a)) Then assign.Add(CStr(a), CStr(a))
                             Next
                             toggleMainPanel(False, False)
                             clearSearchFilters(True, True, False, False, False, False)
@@ -506,7 +506,7 @@ Partial Public Class frmMain
                                 assign.Add(a.Key, a.Value)
                             Next
                             For Each a In piccheckedtags
-                                assign.Add(CStr(a), CStr(a))
+                                If Not assign.ContainsKey(CStr(a)) Then assign.Add(CStr(a), CStr(a))
                             Next
                             toggleMainPanel(True, False)
                             clearSearchFilters(True, True, False, False, False, False)
