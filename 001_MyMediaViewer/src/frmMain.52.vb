@@ -57,7 +57,7 @@ Partial Public Class frmMain
     Public Function addHdrDiv(Optional additionalStyle As String = "",
                               Optional height As Integer = 0) As String
         ' Top padding depends only on IEVersion: 2px for 7 and below, 8px for later versions.
-        additionalStyle = IIf(IEVersion <= 7, "padding-top: 2px;", "padding-top: 8px;")
+        additionalStyle = IIf(IEVersion <= 7, "padding-top: 2px;", "padding-top: 8px;") & " " & additionalStyle
         ' min-width is three quarters of the working area of the screen showing this form, so 1920
         ' px gives 1440 px. The height falls back to pageHeaderHeight when it is 0 or negative.
         addHdrDiv = "<div style='" & additionalStyle &
