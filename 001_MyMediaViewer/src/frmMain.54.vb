@@ -130,9 +130,9 @@ Partial Public Class frmMain
 
         For Each thisSet In thisSetting
             setting = Split(thisSet, ":")
-            ' A separator is added before each entry, even unknown ones. The trailing comma that
-            ' can leave is stripped further down.
-            If _ezfp_nicescroll_params.Trim.Length > 0 Then
+            ' A separator is added before each entry, even unknown ones, unless one is already
+            ' pending. The trailing comma that can leave is stripped further down.
+            If _ezfp_nicescroll_params.Trim.Length > 0 AndAlso Not _ezfp_nicescroll_params.Trim.EndsWith(",") Then
                 _ezfp_nicescroll_params &= ", "
             End If
             Select Case setting(0).Trim
