@@ -288,13 +288,15 @@ Partial Public Class frmMain
             Next
             deepCopyArrayList(gEZFP_MediaFolderCache.videoFoldersOnly_subfolderDirList, gEZFP_MediaFolderCache.videoFoldersOnly_base_subfolderDirList)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Private Sub bwGetFolders_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwGetFolders.RunWorkerCompleted
         If bwGetFolders.CancellationPending = True Then
             Return ' Do nothing on cancel
         End If
+        ' The tree is still built, so its fixed nodes and the folders read so far stay usable.
+        If e.Error IsNot Nothing Then ErrorLogIt("Unable to read the video folders:" & vbLf & vbLf & e.Error.Message, True)
         doFolderVidExpanded(EZFP_ROOT_FOLDER, 100)
         doFolderVidExpanded(EZFP_ROOT_FOLDER, 2)
     End Sub
@@ -342,6 +344,7 @@ Partial Public Class frmMain
         If bwGetPicFolders.CancellationPending = True Then
             Return ' Do nothing on cancel
         End If
+        If e.Error IsNot Nothing Then ErrorLogIt("Unable to read the picture folders:" & vbLf & vbLf & e.Error.Message, True)
         Call doFolderPicExpanded(EZFP_ROOT_FOLDER, 101)
         Call doFolderPicExpanded(EZFP_ROOT_FOLDER, 3)
     End Sub
