@@ -219,7 +219,7 @@ Partial Public Class frmMain
                     .Filter = "Images|" & EZFP_IMAGE_FILE_TYPES
                 Case mediaTypes.movie
                     ' A settings value such as "mp4; avi" becomes the filter "Videos|*.mp4;*.avi".
-                    .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(" ", "").Replace(";", ";*.")
+                    .Filter = "Videos|*." & frmSettings.txtVideoFileTypes.Text.Replace(" ", "").Replace(".", "").Replace(";", ";*.")
             End Select
             .FilterIndex = 1
             .ShowDialog()
@@ -283,12 +283,11 @@ Partial Public Class frmMain
                     ' URLs are downloaded first, and curMediaPath then refers to the local copy.
                     If LCase(curMediaPath).StartsWith("http") Then
                         curMediaPath = downloadfile(curMediaPath, "", "", "", "", True, False, "", False, False, False, True, "", False)
+                        bDownloaded = True
                     End If
 
                     ' convert to jpg
                     If curMediaPath.Trim.Length > 0 Then
-
-                        bDownloaded = True
 
                         If Not isValidImage(curMediaPath) Then
 
@@ -442,6 +441,12 @@ Partial Public Class frmMain
             Catch ex As Exception
 
                 doCopyMoveMedia = False
+                ' The drop and bulk imports (forceMove) list colImportErrors once after their loop.
+                If forceMove Then
+                    doAddImportError(ex.Message, curMediaPath)
+                Else
+                    frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
+                End If
             End Try
 
         End If
