@@ -460,7 +460,7 @@ Partial Public Class frmMain
         frsl = True : appendToStringBuilder(frsl, pageHTML, "          }")
 
         frsl = True : appendToStringBuilder(frsl, pageHTML, "         if (init == 1){ ")
-        frsl = True : appendToStringBuilder(frsl, pageHTML, "             dataView.addItem(slickdata);")
+        frsl = True : appendToStringBuilder(frsl, pageHTML, "             for (var j=0;j<slickdata.length;j++){dataView.addItem(slickdata[j]);}")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "         }else{ ")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "             dataView.setItems(slickdata); ")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "         } ")
@@ -494,6 +494,7 @@ Partial Public Class frmMain
         frsl = True : appendToStringBuilder(frsl, pageHTML, "                 grid.invalidateRow(item['itemnum'] - 1);")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "                 grid.render();")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "                 }catch(e){ ")
+        frsl = True : appendToStringBuilder(frsl, pageHTML, "                 dataView.endUpdate();")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "                 } ")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "        } ")
 
@@ -612,7 +613,7 @@ Partial Public Class frmMain
         frsl = True : appendToStringBuilder(frsl, pageHTML, "                 columns[i].headerCssClass = '';")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "             }")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "         }")
-        frsl = True : appendToStringBuilder(frsl, pageHTML, "         grid.setColumns(columns);")
+        frsl = True : appendToStringBuilder(frsl, pageHTML, "         doSetVisibleColumns();")
         frsl = True : appendToStringBuilder(frsl, pageHTML, "        } ")
 
         ' updateNiceScrollCSS is emitted only when smooth scrolling is on, so calling it otherwise
