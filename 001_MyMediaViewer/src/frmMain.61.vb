@@ -44,7 +44,7 @@ Partial Public Class frmMain
                 ' thumbnails rather than just the target view.
                 Dim lastView As Integer = videoPageView
                 ' The number after "pageview" becomes the view, e.g. "pageview3" gives 3.
-                videoPageView = opt.Replace("pageview", "")
+                videoPageView = LCase(opt).Replace("pageview", "")
                 setConfigValueByParam("videopageview", CStr(videoPageView))
                 doCancelVideoHoverThumbPreview()
                 execJSScript(WebBrowser1, "ezfp_page_view = " & videoPageView & ";")
