@@ -95,7 +95,7 @@ Partial Public Class frmMain
         Dim DBcon As New SqlCeConnection
         Dim entCon As EntityConnection = DirectCast(db.Connection, EntityConnection)
         Dim sqlCmd As SqlCeCommand
-        Dim CmdReader As SqlCeDataReader
+        Dim CmdReader As SqlCeDataReader = Nothing
 
         Dim playlistcnt As Integer = 0, hdrcolcount As Integer = 0
         Dim currplaylist As String = ""
@@ -117,6 +117,7 @@ Partial Public Class frmMain
         ' Framework context.
         DBcon.ConnectionString = entCon.StoreConnection.ConnectionString
         sqlCmd = New SqlCeCommand("SELECT * FROM videoplaylists order by description asc", DBcon)
+        Try
         DBcon.Open()
 
         CmdReader = sqlCmd.ExecuteReader()
@@ -200,9 +201,11 @@ Partial Public Class frmMain
             itm2.BackColor = ColorTranslator.FromHtml("#" & g_programColors.cMenuBackcolor)
         End If
 
-        DBcon.Close()
-        CmdReader.Close()
-        DBcon.Dispose()
+        Finally
+            If CmdReader IsNot Nothing Then CmdReader.Close()
+            DBcon.Close()
+            DBcon.Dispose()
+        End Try
 
         Dim itm3 As ToolStripItem = cms.Items.Add("Settings", Nothing, AddressOf PlaylistMenuSettings)
         itm3.ForeColor = ColorTranslator.FromHtml("#" & g_programColors.cMenuForecolor)
@@ -566,8 +569,9 @@ Partial Public Class frmMain
     ''' failure returns an empty string.
     ''' </summary>
     Private Function getBookmarkDescById(id As Integer) As String
+        Dim DBcon As New SqlCeConnection
+        Dim CmdReader As SqlCeDataReader = Nothing
         Try
-            Dim DBcon As New SqlCeConnection
             Dim entCon As EntityConnection
 
             entCon = DirectCast(db.Connection, EntityConnection)
@@ -576,19 +580,19 @@ Partial Public Class frmMain
             Dim sqlCmd As New SqlCeCommand("SELECT description FROM videoclips WHERE id = " & id, DBcon)
             DBcon.Open()
 
-            Dim CmdReader As SqlCeDataReader = sqlCmd.ExecuteReader()
+            CmdReader = sqlCmd.ExecuteReader()
 
             While CmdReader.Read()
                 getBookmarkDescById = CmdReader("description")
 
             End While
 
-            DBcon.Close()
-            CmdReader.Close()
-            DBcon.Dispose()
-
         Catch ex As Exception
             getBookmarkDescById = ""
+        Finally
+            If CmdReader IsNot Nothing Then CmdReader.Close()
+            DBcon.Close()
+            DBcon.Dispose()
         End Try
     End Function
 
