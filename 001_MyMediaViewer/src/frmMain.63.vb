@@ -149,7 +149,7 @@ Partial Public Class frmMain
         ElseIf movieID = -1 And clipID = -1 Then 'add all clips shown that are not yet in this playlist
             For Each vidObject In g_ezfpVideoObject
                 clipID = vidObject.Value.clipid
-                Dim playlistItemCount As Integer = getRecordCountBySQL("videoplaylists", "description = '" & Replace(playlist, "'", "''") & "' AND videoid = " & g_VideoClipvideoProps.ID & " AND bookmarkid = " & clipID & "")
+                Dim playlistItemCount As Integer = getRecordCountBySQL("videoplaylists", "description = '" & Replace(playlist, "'", "''") & "' AND videoid = " & vidObject.Value.videoid & " AND bookmarkid = " & clipID & "")
                 If playlistItemCount = 0 Then
                     Dim videoplaylistid As Integer = getNextPlaylistId(False)
                     ' The EZFPSHOWCLIPS checksum marks a clip view. Path, file name and checksum
@@ -167,7 +167,7 @@ Partial Public Class frmMain
             InitPlaylists()
             Return
         Else
-            Dim playlistItemCount As Integer = getRecordCountBySQL("videoplaylists", "description = '" & Replace(playlist, "'", "''") & "' AND videoid = " & g_VideoClipvideoProps.ID & " AND bookmarkid = " & clipID & "")
+            Dim playlistItemCount As Integer = getRecordCountBySQL("videoplaylists", "description = '" & Replace(playlist, "'", "''") & "' AND videoid = " & movieID & " AND bookmarkid = " & clipID & "")
             If playlistItemCount > 0 Then
                 Return
             End If
