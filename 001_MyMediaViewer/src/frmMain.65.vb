@@ -514,7 +514,7 @@ Partial Public Class frmMain
                 ' that is already unique deletes nothing.
                 If frmEZFPProcessFiles.lvwProcessFiles.Items.Count > 0 Then deleteImage(True, id, checksum, Nothing)
             End If
-            WebBrowser2.Document.Window.DomWindow.execScript(addExecScriptErrorHandling("document.getElementById('" & CStr(id) & "_dupechk').src = '../graphics/ezfp_checkbox_off.png'"))
+            execJSScript(WebBrowser2, "document.getElementById('" & CStr(id) & "_dupechk').src = '../graphics/ezfp_checkbox_off.png'")
             ' Once no duplicates remain, leave duplicate mode and reload the normal picture view.
             If totalPictureCount = 0 Then
                 bFindImgDuplicates = False
@@ -523,6 +523,8 @@ Partial Public Class frmMain
                 doReloadImageObject(True, "", False)
             End If
         Catch e As Exception
+            Dim tmsg As String = ""
+            frmEZFPMessageBox.showEZFPMsgBox("Duplicate processing failed: " & e.Message, SEE_MASK_NOCLOSEPROCESS, 0, "EazyFlixPix", "", False, False, Nothing, 0, tmsg, False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
         End Try
     End Sub
 
