@@ -608,6 +608,8 @@ Partial Public Class frmMain
 
             Catch ex As Exception
 
+                frmEZFPMessageBox.showEZFPMsgBox("The CSV file could not be created: " & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+
             End Try
 
             displayStatus("", False, -1, False)
