@@ -152,6 +152,8 @@ Partial Public Class frmMain
                     End If
                 End With
             Catch ex As Exception
+                showCursor(0)
+                frmEZFPMessageBox.showEZFPMsgBox("Could not create the CSV file: " & ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly, "EazyFlixPix")
             End Try
             displayStatus("")
             showCursor(0)
