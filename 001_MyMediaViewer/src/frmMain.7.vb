@@ -843,7 +843,7 @@ Partial Public Class frmMain
         blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "         if (init == 1){ ")
         blnAddLineFeed = True
-        appendToStringBuilder(blnAddLineFeed, pageHTML, "             dataView.addItem(slickdata);")
+        appendToStringBuilder(blnAddLineFeed, pageHTML, "             for (var j=0;j<slickdata.length;j++){ dataView.addItem(slickdata[j]); }")
         blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "         }else{ ")
         blnAddLineFeed = True
@@ -886,11 +886,11 @@ Partial Public Class frmMain
         blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "        function updateRowDataById(id, columnname, columnvalue){ ")
         blnAddLineFeed = True
-        appendToStringBuilder(blnAddLineFeed, pageHTML, "             dataView.beginUpdate();")
-        blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "             var item = dataView.getItemById(id);")
         blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "             item[columnname] = columnvalue;")
+        blnAddLineFeed = True
+        appendToStringBuilder(blnAddLineFeed, pageHTML, "             dataView.beginUpdate();")
         blnAddLineFeed = True
         appendToStringBuilder(blnAddLineFeed, pageHTML, "             dataView.updateItem(id, item);")
         blnAddLineFeed = True
