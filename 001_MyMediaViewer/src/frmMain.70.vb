@@ -279,6 +279,8 @@ Partial Public Class frmMain
                 Case 0
                     If Not bShowingVideoClips And Not bShowingPlaylist Then
                         tooltip = CType(WebBrowser1.Document.InvokeScript("eval", New Object() {tooltip}), [String])
+                    Else
+                        tooltip = ""
                     End If
                 Case 1
                     tooltip = CType(WebBrowser2.Document.InvokeScript("eval", New Object() {tooltip}), [String])
