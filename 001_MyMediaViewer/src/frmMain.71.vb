@@ -466,7 +466,7 @@ Partial Public Class frmMain
         If g_VideoClipvideoProps.checksum = "EZFPSHOWCLIPS" And Not clipsonly Then
             sql = "SELECT v.*, m.fullpath as vfullpath, m.filename as vfilename FROM videoclips v INNER JOIN movies m ON v.videoid = m.id WHERE " & videoClipSearchWhereSQL & " order by v.description"
         Else
-            sql = "SELECT * FROM videoclips WHERE videoid = @videoid order by starttime asc"
+            sql = "SELECT * FROM videoclips WHERE " & If(bEZFPChecksum, "checksum = @checksum", "videoid = @videoid") & " order by starttime asc"
         End If
 
         Return sql
