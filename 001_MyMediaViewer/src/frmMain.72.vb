@@ -191,11 +191,11 @@ Partial Public Class frmMain
                     vPageHTML.Append("var ezfpalwaysplayvideo = [EMBED8];")
                     vPageHTML.Append(" var ezfpDragging = false;")
 
+                    vPageHTML.Append("function doLayoutComplete(){")
                     If frmSettings.chkSmoothScrolling.Checked Then
-                        vPageHTML.Append("function doLayoutComplete(){")
                         vPageHTML.Append("  $('#maincontainer').getNiceScroll().resize();")
-                        vPageHTML.Append("}")
                     End If
+                    vPageHTML.Append("}")
 
                     ' One second after it is called, this re-reads each item's sort data and lays
                     ' the grid out again.
