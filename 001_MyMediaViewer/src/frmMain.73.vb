@@ -63,7 +63,7 @@ Partial Public Class frmMain
         End If
 
         vPageHTML.Append("<span class='ezfp-media-img-container' style='height:" & CInt(tnHght * thumbSize) & "px; width:" & CInt(tnWdth * thumbSize) & "px;'>")
-        vPageHTML.Append("<IMG id='" & dID & "_img' class='cimg ezfp-vclip1 ezfp-hover-image ezfp-video-img' title=""" & description & """ ")
+        vPageHTML.Append("<IMG id='" & dID & "_img' class='cimg ezfp-vclip1 ezfp-hover-image ezfp-video-img' title=""" & System.Net.WebUtility.HtmlEncode(description) & """ ")
         vPageHTML.Append(" height=" & CInt(tnHght * thumbSize) & " width=" & CInt(tnWdth * thumbSize) & " src=""" & resThumbName & """>")
 
         createVideoHoverPlayIcon(vPageHTML, dID & "_img_overlay", dID & "_img", "play video", thumbSize, tnWdth, tnHght)
@@ -87,7 +87,7 @@ Partial Public Class frmMain
             doGenerateVideoClipDetails(vPageHTML, description, ID, vID, -1)
             vPageHTML.Append("</div>")
         Else
-            vPageHTML.Append("<div id='" & ID & "_desc' class='ezfp-videoclip-desc' style='width:" & CInt(tnWdth * thumbSize) & "px;'>" & description & "</div>")
+            vPageHTML.Append("<div id='" & ID & "_desc' class='ezfp-videoclip-desc' style='width:" & CInt(tnWdth * thumbSize) & "px;'>" & System.Net.WebUtility.HtmlEncode(description) & "</div>")
         End If
         vPageHTML.Append("</div>") 'end bookmark div
     End Sub
@@ -100,7 +100,7 @@ Partial Public Class frmMain
         Dim cast As String = ""
         doGetVideoClipTagInfo(clipDescription, ID, tags, cast, playlistid)
 
-        vPageHTML.Append("<div class='ezfpvideoname ezfp-dtl2'>" & clipDescription & "</div>")
+        vPageHTML.Append("<div class='ezfpvideoname ezfp-dtl2'>" & System.Net.WebUtility.HtmlEncode(clipDescription) & "</div>")
 
         vPageHTML.Append("<table class='tbmedia-details'>")
 
@@ -266,12 +266,12 @@ Partial Public Class frmMain
                 KillFiles(ezfpVideoClipFolder & "thumb_" & g_ezfpVideoObject(key).clipid & ".jpg", False)
 
                 ' With clips from many videos listed, the flag follows the chapters left on that
-                ' video. Otherwise the collection still holds the deleted entry, so Count - 1 is
-                ' what remains.
+                ' video. Otherwise the collection still holds the deleted entries, so Count less
+                ' the selected count is what remains.
                 If g_VideoClipvideoProps.checksum = "EZFPSHOWCLIPS" Then
                     toggleBookmarkFlag(If(getTotalChapterCount(clips(0).checksum) > 0, True, False), clips(0).ID)
                 Else
-                    toggleBookmarkFlag(If(g_ezfpVideoObject.Count() - 1 > 0, True, False), clips(0).ID)
+                    toggleBookmarkFlag(If(g_ezfpVideoObject.Count() - numClips > 0, True, False), clips(0).ID)
                 End If
 
                 ' The main browser is only updated when it lists playlists or clips; the embedded
