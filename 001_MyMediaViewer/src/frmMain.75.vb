@@ -99,6 +99,7 @@ Partial Public Class frmMain
         jsScript = jsScript + "$([IMAGEID]).width(" + CStr(CInt(movieThumbWidth * thumbScale)) + "); "
         jsScript = jsScript + "$([IMAGEID]).height(" + CStr(CInt(movieThumbHeight * thumbScale)) + ");"
         execJSScript(WebBrowser1, jsScript.Replace("[IMAGEID]", "'#" + CStr(movieID) + "_img'"), False)
+        Dim imageScript As String = jsScript
 
         ' The container width is recalculated so portrait thumbnails get a narrower column.
         If Not g_videoDisplayObject.chkBypassPortraitVideoThumbnails Then
@@ -126,7 +127,7 @@ Partial Public Class frmMain
         End If
 
         If bShowingVideoClips Then
-            execJSScript(WebBrowser3, jsScript.Replace("[IMAGEID]", "'#" + CStr(movieID) + "_vidimg'"), False)
+            execJSScript(WebBrowser3, imageScript.Replace("[IMAGEID]", "'#" + CStr(movieID) + "_vidimg'"), False)
         End If
 
         If Not bypassScrollIntoView Then
