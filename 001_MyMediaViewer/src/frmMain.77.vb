@@ -120,12 +120,13 @@ Partial Public Class frmMain
                 ' Rows with an empty path are deleted first. Otherwise the loop below would turn
                 ' them into "\".
                 ExecSQL("DELETE favoritefolders WHERE fullpath = {0}", {""})
-                Dim cn As New SqlServerCe.SqlCeConnection
+                Using cn As New SqlServerCe.SqlCeConnection
                 cn.ConnectionString = CType(db.Connection, EntityClient.EntityConnection).StoreConnection.ConnectionString
-                Dim cm As New SqlServerCe.SqlCeCommand("SELECT * FROM favoritefolders", cn)
+                Using cm As New SqlServerCe.SqlCeCommand("SELECT * FROM favoritefolders", cn)
                 Dim r As SqlServerCe.SqlCeDataReader
                 cn.Open()
                 r = cm.ExecuteReader
+                Using r
                 ' The reader is on its own connection while ExecSQL writes each row by ID.
                 While r.Read
                     Dim fullpath As String = r.Item("fullpath").ToString.Trim
@@ -137,6 +138,9 @@ Partial Public Class frmMain
                 cn.Close()
                 r.Close()
                 cn.Dispose()
+                End Using
+                End Using
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -161,7 +165,7 @@ Partial Public Class frmMain
         ' The list is emptied before the query, so a failed query leaves it empty.
         Obj.Clear()
         Try
-            Dim cn As New SqlServerCe.SqlCeConnection
+            Using cn As New SqlServerCe.SqlCeConnection
             cn.ConnectionString = CType(db.Connection, EntityClient.EntityConnection).StoreConnection.ConnectionString
             cn.Open()
             Using cm As New SqlServerCe.SqlCeCommand("SELECT fullpath FROM favoritefolders WHERE mtype = @mtype order by fullpath", cn)
@@ -198,6 +202,7 @@ Partial Public Class frmMain
             End Using
             cn.Close()
             cn.Dispose()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
