@@ -362,9 +362,9 @@ Partial Public Class frmMain
 
     Private Sub bgwThumbPreview_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwThumbPreview.DoWork
         Dim stopSearch As Boolean = True
+        Dim p As New Process()
         Try
             g_videoThumbPreviewData.isPlaying = True
-            Dim p As New Process()
             Dim cnt As Integer = 0
 
 
@@ -461,11 +461,16 @@ Partial Public Class frmMain
                                         End With
 
                                         ' The same Process object is reused for every frame.
-                                        ' Cancellation only ends this wait; the tool is left to
-                                        ' finish on its own.
+                                        ' Cancellation ends this wait and stops the tool.
                                         p.Start()
                                         While p.HasExited = False
                                             If bgwThumbPreview.CancellationPending Then
+                                                Try
+                                                    p.Kill()
+                                                    p.WaitForExit()
+                                                    KillFiles(g_movieThumbPreview.thumbnailname)
+                                                Catch ex As Exception
+                                                End Try
                                                 Exit While
                                             End If
                                         End While
@@ -553,6 +558,8 @@ Partial Public Class frmMain
             If gEZFP_StackOverflowEnabled = True Then
                 MsgBox("Error 802 - Please report this to the Developer")
             End If
+        Finally
+            p.Dispose()
         End Try
 
     End Sub
