@@ -69,7 +69,7 @@ Partial Public Class frmMain
                     ' made by an earlier paletteOnly call is picked up here.
                     paletteTxt = LocalAppDataTempFolder & "\palette_" & l_videoThumbPreviewData.id & ".png"
                 End If
-                Dim oProcess As New Process()
+                Using oProcess As New Process()
 
                 ' The name carries a _WxH placeholder that is replaced with the real size, such as
                 ' _320x240. Because the object is ByRef, the caller sees the final name.
@@ -89,10 +89,15 @@ Partial Public Class frmMain
                     End With
                     oProcess.Start()
 
-                    ' Blocks the worker until the encoder exits. A cancel request only ends the
-                    ' wait.
+                    ' Blocks the worker until the encoder exits. A cancel request stops the
+                    ' encoder, removes its partial palette and ends the wait.
                     While Not oProcess.HasExited
-                        If bgwThumbPreview.CancellationPending = True Then Exit While
+                        If bgwThumbPreview.CancellationPending = True Then
+                            oProcess.Kill()
+                            oProcess.WaitForExit()
+                            KillFiles(paletteTxt)
+                            Exit While
+                        End If
                     End While
 
                 End If
@@ -127,7 +132,12 @@ Partial Public Class frmMain
                     oProcess.Start()
 
                     While Not oProcess.HasExited
-                        If bgwThumbPreview.CancellationPending = True Then Exit While
+                        If bgwThumbPreview.CancellationPending = True Then
+                            oProcess.Kill()
+                            oProcess.WaitForExit()
+                            KillFiles(_movieThumbPreviewObject.thumbnailname)
+                            Exit Try
+                        End If
                     End While
 
                     ' True means the encoder was run; the output file is not checked.
@@ -136,11 +146,13 @@ Partial Public Class frmMain
                     isgifCreated = True
                 End If
 
+                End Using
+
             End If
 
 
         Catch ex As Exception
-
+            showDebugMsg("doGenerateVideoHoverPreview: " & ex.ToString())
         End Try
 
         ' An exception leaves the flag as it stood, so the result is False unless a step above had
