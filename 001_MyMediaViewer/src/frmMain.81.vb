@@ -288,7 +288,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Returns True only when the new name is found on disk and both tables were updated. Any
-    ''' exception leaves it False without a message.
+    ''' exception leaves it False, with a message when updateUI is True.
     ''' </summary>
     Public Function doEZFPRenameImage(ByRef pfullpath As String, ByRef oldPictureName As String, ByRef newPictureName As String, ByRef ext As String, ByRef pictureID As Integer, updateUI As Boolean, Optional ByVal skipExistingFileCheck As Boolean = False) As Boolean
         Dim status As Boolean = False
@@ -347,6 +347,7 @@ Partial Public Class frmMain
                     End If
 
                 Catch ex As Exception
+                    If updateUI = True Then frmEZFPMessageBox.showEZFPMsgBox("Unable to rename file: " & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "RenreTec", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
                 End Try
             Else
                 If updateUI = True Then frmEZFPMessageBox.showEZFPMsgBox("Filename already exists!", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "RenreTec", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
