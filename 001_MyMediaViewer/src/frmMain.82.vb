@@ -204,6 +204,9 @@ Partial Public Class frmMain
                 ' If the input is not a number, CInt throws. The exception is swallowed and
                 ' newposition keeps its earlier value.
                 g_clipPositionParams.newposition = CInt(frmEZFPMessageBox.showEZFPInputBox("Enter a new position between 1 and " & g_ezfpVideoObject.Count & ":", "Change position", "", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "", True, False, False, False, Nothing, 0, False, 0, False, 0, Nothing, False, False, "", "", False))
+
+                'Now attempt to reposition
+                doRepositionClipInPlaylistEvent()
             Catch ex As Exception
             End Try
         End If
