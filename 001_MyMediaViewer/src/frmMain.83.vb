@@ -118,6 +118,9 @@ Partial Public Class frmMain
                             Case "ezfpcustomfavoritefolders"
                                 clearSearchFilters(, , True)
                                 doShowFavorites(1, 0)
+                            Case "ezfpcustomquickaccess"
+                                clearSearchFilters(, , True)
+                                doShowFavorites(2, 0)
                             Case Else
                                 doUpdateFolderTagSelectedDisplay(vidcheckedfolders.Count, 1)
                                 ' The node text is only set when exactly one folder is checked.
