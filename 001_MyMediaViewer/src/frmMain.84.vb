@@ -279,13 +279,13 @@ Partial Public Class frmMain : Inherits EZFPExtendedForm : Implements FormSnapTo
             For Each container As String In gEZFP_MediaFolderCache.imageFoldersOnly_completefolderList
                 ' The prefix test ignores case, matching the case-insensitive duplicate check
                 ' below.
-                If LCase(container).StartsWith(LCase(activeNode)) Then
+                If LCase(container).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\") OrElse activeNode.EndsWith("/"), "", "\"))) Then
 
                     ' Remove only the first occurrence of the node path plus one backslash, so the
                     ' container becomes relative. For example, node "C:\Pics" and container
                     ' "C:\Pics\A\B" give "A\B". The node itself becomes empty and is skipped, and
                     ' duplicates are dropped without regard to case.
-                    Dim s As String = Replace(container, activeNode & If(activeNode.EndsWith("\"), "", "\"), "", , , 1)
+                    Dim s As String = Replace(container, activeNode & If(activeNode.EndsWith("\"), "", "\"), "", 1, 1, CompareMethod.Text)
                     If (s.Trim.Length > 0) AndAlso Not ArrayListContainsIgnoreCase(sc, s) Then sc.Add(s)
 
                 End If
@@ -347,7 +347,7 @@ Partial Public Class frmMain : Inherits EZFPExtendedForm : Implements FormSnapTo
                 ' At the "Image Folders" level the title is the full path. Deeper down it is the
                 ' path relative to the active node. The tooltip is always the full path.
                 sb2.Append("{ ""key"": """ & selectedID & """, ""title"": """ & _
-                           IIf(activeNode = "Image Folders", selvalue, Replace(selectednodename.Replace(activeNode & "\", ""), "\", "\\")) & """, ""tooltip"": """ & selvalue & """, ""folder"": true")
+                           IIf(activeNode = "Image Folders", selvalue, Replace(selectednodename.Replace(activeNode & If(activeNode.EndsWith("\"), "", "\"), ""), "\", "\\")) & """, ""tooltip"": """ & selvalue & """, ""folder"": true")
                 sb2.Append(",  ""extraClasses"": ""ezfpcustomfolder ezfpselect ezfpfolderonlyview""")
                 ' Every entry needs a flag after UDELIM. An entry without one makes ss(1) fail.
                 ' Flagged folders get "lazy" so they can be expanded later.
