@@ -85,7 +85,7 @@ Partial Public Class frmMain
                 gEZFP_MediaFolderCache.imageFoldersOnly_subfolderDirList.Clear()
                 Dim filteredFolders As New ArrayList
                 For Each folder As String In gEZFP_MediaFolderCache.imageFoldersOnly_completefolderList
-                    If LCase(folder).StartsWith(LCase(activeNode)) Then
+                    If LCase(folder).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\") OrElse activeNode.EndsWith("/"), "", "\"))) Then
                         ' CompareMethod.Text removes the activeNode prefix regardless of case,
                         ' matching the LCase test above. For example, "D:\Pics\2020\May" under
                         ' "d:\pics" becomes "2020\May".
@@ -178,7 +178,7 @@ Partial Public Class frmMain
                 gEZFP_MediaFolderCache.picsubfolderDirList.Clear()
                 Dim filteredFolders As New ArrayList
                 For Each folder In gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList(category)
-                    If LCase(folder.path).StartsWith(LCase(activeNode)) Then
+                    If LCase(folder.path).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\"), "", "\"))) Then
                         Dim folderMinusRoot As String = Replace(folder.path, activeNode & IIf(activeNode.EndsWith("\"), "", "\"), "", 1, -1, CompareMethod.Text)
                         If folderMinusRoot.Trim.Length > 0 Then
                             If Not ArrayListContainsIgnoreCase(filteredFolders, folderMinusRoot) Then
@@ -258,7 +258,7 @@ Partial Public Class frmMain
 
                 For i = 0 To ezfpUserMediaCollection(2).Count - 1
                     If jsonPictureExpandedMediaSource.Length > 0 Then jsonPictureExpandedMediaSource.Append(" }, ")
-                    jsonPictureExpandedMediaSource.Append("{ ""key"": ""s" & i & """, ""title"": """ & ezfpUserMediaCollection(2)(i) & """, ""tooltip"": """ & ezfpUserMediaCollection(2)(i) & """, ""folder"": true, " & " ""hideCheckbox"": true, " & " ""extraClasses"": ""ezfpcustomsearch""")
+                    jsonPictureExpandedMediaSource.Append("{ ""key"": ""s" & i & """, ""title"": " & Newtonsoft.Json.JsonConvert.ToString(ezfpUserMediaCollection(2)(i)) & ", ""tooltip"": " & Newtonsoft.Json.JsonConvert.ToString(ezfpUserMediaCollection(2)(i)) & ", ""folder"": true, " & " ""hideCheckbox"": true, " & " ""extraClasses"": ""ezfpcustomsearch""")
 
                 Next
             Case "Recent Searches"
