@@ -12,7 +12,7 @@ Partial Public Class frmMain
             gEZFP_MediaFolderCache.videoFoldersOnly_subfolderDirList.Clear()
             Dim subfolderDirs As ArrayList = New ArrayList()
             For Each s As String In gEZFP_MediaFolderCache.videoFoldersOnly_completefolderList
-                If (LCase(s).StartsWith(LCase(activeNode))) Then
+                If (LCase(s).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\") OrElse activeNode.EndsWith("/"), "", "\")))) Then
                     ' Removes the "activeNode\" prefix, ignoring case, so "D:\Movies\Action\2019"
                     ' under "D:\Movies" becomes "Action\2019".
                     Dim subf As String = Replace(s, activeNode & If(activeNode.EndsWith("\"), "", "\"), "", 1, -1, CompareMethod.Text)
@@ -75,7 +75,7 @@ Partial Public Class frmMain
                     nID = stripCharacters(sFolder)
                 End If
 
-                sb.Append("{ ""key"": """ & nID & """, ""title"": """ & If(activeNode = "Video Folders", nName, Replace(sFolder.Replace(activeNode & "\", ""), "\", "\\", 1, -1, CompareMethod.Binary)) & """, ""tooltip"": """ & nName & """, ""folder"": true")
+                sb.Append("{ ""key"": """ & nID & """, ""title"": """ & If(activeNode = "Video Folders", nName, Replace(sFolder.Replace(If(activeNode.EndsWith("\"), activeNode, activeNode & "\"), ""), "\", "\\", 1, -1, CompareMethod.Binary)) & """, ""tooltip"": """ & nName & """, ""folder"": true")
 
                 sb.Append(",  ""extraClasses"": ""ezfpcustomfolder ezfpselect ezfpfolderonlyview""")
                 If CInt(itms(1)) > 0 Then sb.Append(", ""lazy"": true")
@@ -147,7 +147,7 @@ Partial Public Class frmMain
             gEZFP_MediaFolderCache.videoFoldersOnly_subfolderDirList.Clear()
             Dim subfolderDirs As ArrayList = New ArrayList()
             For Each s As String In gEZFP_MediaFolderCache.videoFoldersOnly_completefolderList
-                If (LCase(s).StartsWith(LCase(activeNode))) Then
+                If (LCase(s).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\") OrElse activeNode.EndsWith("/"), "", "\")))) Then
                     ' Same prefix removal as the older routine: the match ignores case, and nested
                     ' paths keep their remaining part.
                     Dim subf As String = Replace(s, activeNode & If(activeNode.EndsWith("\"), "", "\"), "", 1, -1, CompareMethod.Text)
