@@ -52,7 +52,7 @@ Partial Public Class frmMain
                 For Each catNode As ezfpCategoryPathNode In gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList.Item(category)
                     ' The prefix test and the Replace are both case-insensitive, e.g.
                     ' "d:\movies\Action\2019" under "D:\Movies" gives "Action\2019".
-                    If LCase(catNode.path).StartsWith(LCase(activeNode)) Then
+                    If LCase(catNode.path).StartsWith(LCase(activeNode & If(activeNode.EndsWith("\"), "", "\"))) Then
                         t = Replace(catNode.path, activeNode & If(activeNode.EndsWith("\"), "", "\"), "", , , CompareMethod.Text)
                         If t.Trim.Length > 0 Then
                             If Not ArrayListContainsIgnoreCase(templist, t) Then templist.Add(t)
@@ -141,7 +141,7 @@ Partial Public Class frmMain
                     If sData.Length > 0 Then
                         sData.Append(" }, ")
                     End If
-                    sData.Append("{ ""key"": ""s" & i & """, ""title"": """ & ezfpUserMediaCollection(enuUMEListType.Search).Item(i) & """, ""tooltip"": """ & ezfpUserMediaCollection(enuUMEListType.Search).Item(i) & """, ""folder"": true,  ""hideCheckbox"": true,  ""extraClasses"": ""ezfpcustomsearch""")
+                    sData.Append("{ ""key"": ""s" & i & """, ""title"": " & JsonConvert.ToString(ezfpUserMediaCollection(enuUMEListType.Search).Item(i)) & ", ""tooltip"": " & JsonConvert.ToString(ezfpUserMediaCollection(enuUMEListType.Search).Item(i)) & ", ""folder"": true,  ""hideCheckbox"": true,  ""extraClasses"": ""ezfpcustomsearch""")
                 Next
             Case "Recent Searches"
                 Dim item As String
@@ -297,7 +297,7 @@ Partial Public Class frmMain
                             ' Below the root the title is the path relative to the expanded node,
                             ' e.g. "D:\Movies\Action" under "D:\Movies" shows "Action". The
                             ' tooltip keeps the full path.
-                            sData.Append("{ ""key"": """ & k & """, ""title"": """ & If(activeNode = EZFP_ROOT_FOLDER, sTemp, Replace(s.Replace(activeNode & "\", ""), "\", "\\")) & s1 & """, ""tooltip"": """ & sTemp & """, ""folder"": true")
+                            sData.Append("{ ""key"": """ & k & """, ""title"": """ & If(activeNode = EZFP_ROOT_FOLDER, sTemp, Replace(s.Replace(activeNode & If(activeNode.EndsWith("\"), "", "\"), ""), "\", "\\")) & s1 & """, ""tooltip"": """ & sTemp & """, ""folder"": true")
                             Select Case mtype
                                 Case 2
                                     sData.Append(",  ""extraClasses"": ""ezfpcustomfolder ezfpselect""")
