@@ -305,7 +305,7 @@ Partial Public Class frmMain
             doUpdateSelectedMediaDisplay(mediaTypes.picture, False)
             If getSelectedImages_Count() = 1 AndAlso frmMediaInfo.Visible Then
                 Try
-                    If tblPictures.Find(Function(t) t.selected).ID <> CDbl(frmMediaInfo.currentContentID) Then doShowImageInfoByIdx(idx, -1)
+                    If tblPictures.Find(Function(t) t.selected).ID <> CDbl(frmMediaInfo.currentContentID) Then doShowImageInfoByIdx(tblPictures.FindIndex(Function(t) t.selected), -1)
                 Catch ex As Exception
 
                 End Try
