@@ -290,7 +290,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
                         ' highlightingFolder is True only for the duration of this
                         ' re-selection.
                         highlightingFolder = True
-                        execJSScript(WebBrowser1, "var pElement = document.getElementById(""" & fid & "_td""); if (pElement != null){if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & fid & "_td', 100);}  }")
+                        execJSScript(WebBrowser1, "var pElement = document.getElementById(""" & fid & """); if (pElement != null){if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & fid & "', 100);}  }")
                         doToggleVideoFolderSelection(CInt(selectedVideoFolderIDs(idx)), fid)
                         selectedVideoFolderIDs.Remove(idx)
                         highlightingFolder = False
@@ -315,7 +315,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
                     exists = CInt(WebBrowser2.Document.InvokeScript("eval", New Object() {"doesFolderIDExist('" & fid & "');"}))
                     If exists > 0 Then
                         highlightingFolder = True
-                        execJSScript(WebBrowser2, "var pElement = document.getElementById(""" & fid & "_td""); if (pElement != null){if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & fid & "_td', 100);}  }")
+                        execJSScript(WebBrowser2, "var pElement = document.getElementById(""" & fid & """); if (pElement != null){if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & fid & "', 100);}  }")
                         doToggleImageFolderSelection(CInt(selectedImageFolderIDs(idx)), fid)
                         selectedImageFolderIDs.Remove(idx)
                         highlightingFolder = False
@@ -603,6 +603,15 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
             End Select
         End SyncLock
     End Sub
+    Private Function getImageTagCountEntry(ByVal tagid As String, ByRef entry As ezfpTagCntParams) As Boolean
+        SyncLock myDataLock
+            If g_imgTagCount.ContainsKey(tagid) Then
+                entry = g_imgTagCount.Item(tagid)
+                Return True
+            End If
+        End SyncLock
+        Return False
+    End Function
     ''' <summary>
     ''' Counts are only computed when isbackgroundprocess is True. Foreground calls read the
     ''' cache and return 0 with an empty tcnt until a background pass has filled the entry.
@@ -611,7 +620,8 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
         Dim mcnt As Integer = 0
         ' The first time a tag id is seen, an unprocessed placeholder with an empty count is
         ' stored, so a foreground read finds "" rather than a missing key.
-        If Not g_imgTagCount.ContainsKey(tagid) Then
+        Dim existingEntry As ezfpTagCntParams = Nothing
+        If Not getImageTagCountEntry(tagid, existingEntry) Then
             Dim ezfp_imgtagscnt As New ezfpTagCntParams With {
                 .tagid = tagid,
                 .tag = tag,
@@ -621,10 +631,10 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
             doImageTagCountCommand(1, Nothing, tagid, ezfp_imgtagscnt)
         End If
         If isbackgroundprocess Then
-            If g_imgTagCount.ContainsKey(tagid) Then
+            Dim ezfp_imgtagscnt1 As ezfpTagCntParams = Nothing
+            If getImageTagCountEntry(tagid, ezfp_imgtagscnt1) Then
 
                 'get media count for tag
-                Dim ezfp_imgtagscnt1 As ezfpTagCntParams = g_imgTagCount.Item(tagid)
 
                 ' Each tag is counted once. On an entry that is already processed, a
                 ' background call returns 0 and leaves tcnt as it was passed in.
@@ -655,8 +665,9 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
             End If
         Else
             'reads tag count from cache
-            If g_imgTagCount.ContainsKey(tagid) Then
-                tcnt = g_imgTagCount.Item(tagid).count
+            Dim cachedEntry As ezfpTagCntParams = Nothing
+            If getImageTagCountEntry(tagid, cachedEntry) Then
+                tcnt = cachedEntry.count
                 Try
                     If tcnt.Trim.Length > 0 Then
                         ' The number is read back from the text before the first space. An
