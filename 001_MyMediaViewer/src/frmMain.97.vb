@@ -188,15 +188,16 @@ Partial Public Class frmMain
                                 For Each videofolder As String In l_videoFolderInfo.totalFolders
 
                                     j = 0
+                                    Dim sortKey As String = videofolder
                                     'the path is the key. make sure the path is unique since we might have the same category path listed more than once
-                                    While ezfpSortingSorted.ContainsKey(videofolder)
+                                    While ezfpSortingSorted.ContainsKey(sortKey)
                                         ' The counter is appended to the string that was already
                                         ' extended. For example, a third copy of "Clips" becomes
                                         ' "Clips12" after "Clips" and "Clips1" are taken.
                                         j += 1
-                                        videofolder = videofolder & j
+                                        sortKey = sortKey & j
                                     End While
-                                    ezfpSortingSorted.Add(videofolder, videofolder)
+                                    ezfpSortingSorted.Add(sortKey, videofolder)
                                 Next
                             Case "name"
                                 For Each srcFolder As String In l_videoFolderInfo.totalFolders
@@ -515,7 +516,7 @@ Partial Public Class frmMain
                     photoData.Append("<div class='main-ezfpimagefolder " & "f" & key & "_container" & If(favorite, " ezfp-fav-container", "") & "' style='width:" & mediaresizeWidth & "px; height:" & mediaresizeheight & "px;'>")
                     photoData.Append(addSelectionCheckbox("", "toggle selection"))
                     If fullImageThumb.Trim.Length = 0 Then
-                        photoData.Append("<div id='" & key & "_imgdiv' style='position:absolute; top:" & CInt((mediaresizeWidth - _thumbwidth) / 2) & "px; left:" & CInt((mediaresizeheight - _thumbheight) / 2) & "px;'>")
+                        photoData.Append("<div id='" & key & "_imgdiv' style='position:absolute; top:" & CInt((mediaresizeheight - _thumbheight) / 2) & "px; left:" & CInt((mediaresizeWidth - _thumbwidth) / 2) & "px;'>")
                     Else
                         photoData.Append("<div id='" & key & "_imgdiv' style='position:absolute; clip:rect(" & cropLeft & "px " & cropRight & "px " & cropTop & "px " & cropBottom & "px); top:" & (0 - _thumbscaledWidth) & "px; left:" & (0 - _thumbscaledHeight) & "px;'>")
                     End If
