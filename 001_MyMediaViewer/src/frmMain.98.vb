@@ -577,7 +577,7 @@ Partial Public Class frmMain
                     ' Without a thumbnail no clip rectangle is applied. The box is offset by the
                     ' size difference instead.
                     If thumbnail.Trim.Length = 0 Then
-                        imageDataStringBuilder4Image.Append("<div id='" & themeFolder & "_imgdiv' style='position:absolute; top:" & CInt((w - thumbw) / 2) & "px; left:" & CInt((h - thumbh) / 2) & "px;'>")
+                        imageDataStringBuilder4Image.Append("<div id='" & themeFolder & "_imgdiv' style='position:absolute; top:" & CInt((h - thumbh) / 2) & "px; left:" & CInt((w - thumbw) / 2) & "px;'>")
                     Else
                         ' The box is shifted up and left by the offsets so the clipped region
                         ' starts at the tile corner. For example, offsetTop 20 gives top:-20px.
