@@ -64,7 +64,7 @@ Partial Public Class frmMain
             Dim fpath As String = ""
 
             ' With an rpos of -1, fpath stays empty. Commands that index totalFolders with
-            ' rpos then throw, and the Catch below ends the command without any message.
+            ' rpos then throw, and the Catch below ends the command and traces the error.
             If rpos > -1 Then
                 fpath = l_videoFolderInfo.totalFolders.Item(rpos)
                 If Not fpath.EndsWith("\") Then     'always be sure to end in folder delimiter
@@ -158,7 +158,7 @@ Partial Public Class frmMain
                     performMediaSearch(False)
             End Select
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("doVideoFolderOptions cmd " & cmd & " rpos " & rpos & ": " & ex.ToString)
         End Try
     End Sub
     '----------------------------------------------------------------------------
@@ -266,7 +266,7 @@ Partial Public Class frmMain
                     performMediaSearch(False)
             End Select
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("doImageFolderOptions cmd " & cmd & " rpos " & rpos & ": " & ex.ToString)
         End Try
     End Sub
     '----------------------------------------------------------------------------
