@@ -134,6 +134,7 @@ Partial Public Class frmMain
             If reservedThumbName.Trim.Length = 0 Then
                 Dim startIndex() As String = Split(EZFP_IMAGE_FILE_TYPES.Replace("*", ""), ";")
                 Dim filterIndex() As String = Split(EZFP_IMAGE_FILTER, ",")
+                Try
                 Dim imgFiles As ParallelQuery(Of FileInfo) = New DirectoryInfo(chkpath).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly).AsParallel().Where(
                                     Function(chkFile) chkFile IsNot Nothing AndAlso filterFiles(chkFile, startIndex, filterIndex)).Select(
                                     Function(chkFile) chkFile)
@@ -143,6 +144,9 @@ Partial Public Class frmMain
                     ' can be any match.
                     reservedThumbName = chkpath & imgFiles.ElementAtOrDefault(0).ToString
                 End If
+                Catch ex As Exception
+                    db_picCount = 0
+                End Try
             Else
                 db_picCount = 1
                 reservedThumbName = chkpath & reservedThumbName
