@@ -58,9 +58,8 @@ Partial Public Class frmMain
         For Each root As String In lst
             ' Each root is matched against the original path, not the previous result, so only the
             ' last matching root in the list decides the returned name.
-            tmp = path
-            If tmp.IndexOf(root, 0, StringComparison.InvariantCultureIgnoreCase) >= 0 Then
-                Dim newpath = ReplaceCaseInsensitive(tmp, root, "")
+            If path.IndexOf(root, 0, StringComparison.InvariantCultureIgnoreCase) >= 0 Then
+                Dim newpath = ReplaceCaseInsensitive(path, root, "")
                 ' A path equal to a root would become empty; it is then kept unchanged.
                 If newpath <> "" Then
                     tmp = newpath
