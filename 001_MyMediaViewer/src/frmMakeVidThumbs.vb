@@ -197,14 +197,14 @@ Public Class frmMakeVidThumbs
             lstThumbQueue.Items(idx) = "Done: " & Replace(lstThumbQueue.Items(idx), "Processing: ", "")
             execJSScript(WebBrowser1, "$(""#" & idx & "_img"").removeClass(""glyphicon-refresh"").removeClass(""spinning"").addClass(""glyphicon-ok-sign"");", False)
             If vthumbname.Length > 0 Then
-                execJSScript(WebBrowser1, "$(""#" & idx & "_imgp"").attr(""src"", """ & vthumbname & """);", False)
+                execJSScript(WebBrowser1, "$(""#" & idx & "_imgp"").attr(""src"", """ & Replace(vthumbname, "\", "\\") & """);", False)
             End If
             execJSScript(WebBrowser1, "var pElement = document.getElementById('" & idx & "_span'); if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & idx & "_span', 0);}", False)
         End If
         ' Estimate of seconds left: average seconds per finished item times the items still
-        ' counted as left, using MTQ.Length - 1. Example: 11 entries, 4 completed, 80 s elapsed
-        ' gives ((10 - 4) / 4) * 80 = 120 s.
-        timeRemaining = (((MTQ.Length - 1) - completedcnt) / completedcnt) * CInt(totalElaspedTime)
+        ' counted as left, using MTQ.Length. Example: 11 entries, 4 completed, 80 s elapsed
+        ' gives ((11 - 4) / 4) * 80 = 140 s.
+        timeRemaining = ((MTQ.Length - completedcnt) / completedcnt) * CInt(totalElaspedTime)
         updateStats()
     End Sub
     Private Sub updateVidThumbProgress(ByRef idx As Integer)
