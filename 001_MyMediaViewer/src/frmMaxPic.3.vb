@@ -490,9 +490,9 @@ Partial Public Class frmMaxPic
                         End Try
 
                     Finally
-                        ' bmp may be the caller's inImg, so the caller's image is disposed here
-                        ' whether drawing worked or not.
-                        If bmp IsNot Nothing Then bmp.Dispose()
+                        ' bmp may be the caller's inImg. It is kept only after a first drawing
+                        ' failure, so that the retry can draw it again.
+                        If bmp IsNot Nothing AndAlso (tries <> 1 OrElse bmp IsNot inImg) Then bmp.Dispose()
                     End Try
 
                     If tries <> 0 Then
@@ -666,7 +666,7 @@ Partial Public Class frmMaxPic
                                 Me.Top = topOfScreen
                                 DoEvents(False)
                                 Dim movespeed As Integer = If(fastdropin, 20, 5)
-                                For h1 = 1 To hh Step movespeed
+                                For h1 = 1 To bottomOfScreen - topOfScreen Step movespeed
                                     Me.Top = CInt(topOfScreen + h1)
 
                                     If elapsedTime() >= 2.0 Then
@@ -865,14 +865,15 @@ Partial Public Class frmMaxPic
         Dim rect As New Rectangle(x, y, width, height)
         Dim point As Point = frm.PointToScreen(rect.Location)
 
-        Dim myImage As New Bitmap(rect.Width, rect.Height)
-        Using g As Graphics = Graphics.FromImage(myImage)
-            g.CopyFromScreen(
-                         New Point(point.X - frm.Location.X,
-                                  point.Y - frm.Location.Y),
-                         Point.Empty, rect.Size)
+        Using myImage As New Bitmap(rect.Width, rect.Height)
+            Using g As Graphics = Graphics.FromImage(myImage)
+                g.CopyFromScreen(
+                             New Point(point.X,
+                                      point.Y),
+                             Point.Empty, rect.Size)
+            End Using
+            myImage.Save(fileName, Imaging.ImageFormat.Jpeg)
         End Using
-        myImage.Save(fileName, Imaging.ImageFormat.Jpeg)
 
     End Sub
 
