@@ -198,6 +198,7 @@ Partial Public Class frmMaxPic
                     If frmEZFPMessageBox.showEZFPMsgBox("Slideshow <b>" & newSlideshowName & "</b> already exists, would you like to overwrite it?", MsgBoxStyle.Information, MsgBoxStyle.YesNo, "Save Slideshow", "", False, False, Nothing, 0, "", True, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False) = vbYes Then
                         ExecSQL("DELETE Slideshow WHERE name1 = {0}", {newSlideshowName})
                     Else
+                        Me.TopMost = True
                         Exit Sub
                     End If
                 End If
@@ -330,6 +331,7 @@ Partial Public Class frmMaxPic
         ' the page is left as it is.
         If Me.ShowImageSelectorToolStripMenuItem.Checked AndAlso Not IsNothing(tblPictures) AndAlso tblPictures.Count > 0 Then
             Dim fImageSelector As IO.StreamWriter = New IO.StreamWriter(LocalAppDataTempFolder & "\imgselector.htm")
+            Try
 
             fImageSelector.WriteLine(doGenerateHeaderStyleAndScripts("", True, 0, False, False, False, "", False, True, "", True, "container", False, 0, False, -1, False, False, True, False, False, False, False, False, False, False, False, False, False, True, False, True))
 
@@ -407,7 +409,9 @@ Partial Public Class frmMaxPic
 
 
             fImageSelector.WriteLine("</div></body></html>")
-            fImageSelector.Close()
+            Finally
+                fImageSelector.Close()
+            End Try
             ' The tick-count query string makes every navigation unique, so the rewritten file is
             ' loaded again rather than reused.
             wbThumbChooser.Navigate(LocalAppDataTempFolder & "\imgselector.htm?" & DateTime.Now.Ticks.ToString)
