@@ -97,7 +97,7 @@ Partial Public Class frmMaxPic
         doCaptureImage()
         ' The wallpaper comes from the capture, so it shows the picture as currently zoomed,
         ' cropped or rotated.
-        doSetImageAsDesktopWallpaper(False, captureImageFile)
+        If File.Exists(captureImageFile) Then doSetImageAsDesktopWallpaper(False, captureImageFile)
     End Sub
 
     Public Sub doCaptureImage()
@@ -107,7 +107,8 @@ Partial Public Class frmMaxPic
         calcMaxImageCurrentRect()
         Try
             ' Remove any earlier capture first, because File.Copy below does not overwrite. Since
-            ' errors are swallowed, a failed capture leaves no file, which doCopyImage checks for.
+            ' errors are reported rather than raised, a failed capture leaves no file, which
+            ' callers check for.
             KillFiles(captureImageFile, False)
             ' Clamp the shown image rectangle to the form so only the visible part is captured.
             ' For example, with the image at X = -100 and width 1200 on a form 1000 wide, x = 0,
@@ -175,6 +176,7 @@ Partial Public Class frmMaxPic
                 End Using
             End If
         Catch ex As Exception
+            OverlayMessage(ex.Message)
         End Try
 
     End Sub
