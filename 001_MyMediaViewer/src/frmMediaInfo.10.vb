@@ -56,7 +56,7 @@ Partial Public Class frmMediaInfo
                             ' single name "Performer AKA", whatever its wording on the page.
                             If LCase(curText).Contains("performer") And LCase(curText).Contains("aka") Then
                                 curText = "Performer AKA"
-                                If Not IsNothing(tn.NextSibling) AndAlso tn.NextSibling.Attributes("class").Value.Contains("biodata") Then
+                                If Not IsNothing(tn.NextSibling) AndAlso Not IsNothing(tn.NextSibling.Attributes("class")) AndAlso tn.NextSibling.Attributes("class").Value.Contains("biodata") Then
                                     curActorBioData = tn.NextSibling.InnerText
                                 End If
                             End If
