@@ -479,7 +479,8 @@ Partial Public Class frmMediaInfo
                 End If
             End If
         Catch ex As Exception
-            'nothing to do
+            ' Imports (which pass True and may run in the background) stay silent.
+            If Not bypassMediaInfoMainDetailsUpdate Then frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly, "EazyFlixPix")
         End Try
     End Sub
     Public Sub doUpdateMediaImage()
