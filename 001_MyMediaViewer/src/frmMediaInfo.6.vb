@@ -522,10 +522,9 @@ Partial Public Class frmMediaInfo
                     For Each node In doc.DocumentNode.SelectNodes(XPath)
                         If node.Attributes.Contains("label") = True Then
                             If node.Attributes.Item("label").Value.Equals("Category") = True Then
-                                ' A category link with empty text falls back to its next sibling.
-                                ' That sibling must exist, otherwise the exception ends the import
-                                ' before the cast and tags are saved.
-                                If node.InnerText.Trim.Length = 0 Then node = node.NextSibling
+                                ' A category link with empty text falls back to its next sibling,
+                                ' when there is one; otherwise the empty link is skipped.
+                                If node.InnerText.Trim.Length = 0 AndAlso Not IsNothing(node.NextSibling) Then node = node.NextSibling
                                 If node.InnerText.Trim.Length > 0 Then
                                     Dim T As String = formatTag(node.InnerText.Replace(vbNewLine, "").Replace(vbTab, "").Trim(), False)
                                     ' MyTags is keyed by the formatted text, so a studio and a
