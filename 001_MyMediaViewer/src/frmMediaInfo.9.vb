@@ -343,7 +343,9 @@ Partial Public Class frmMediaInfo
                         Using _MemoryStream As New System.IO.MemoryStream(_mediaArt.Img)
                             ' GDI+ needs the source stream to stay open for the image's life. The
                             ' clone lets the stream be disposed here.
-                            mm.pbMediaArt.Image = Image.FromStream(_MemoryStream).Clone
+                            Using _decodedImage As Image = Image.FromStream(_MemoryStream)
+                                mm.pbMediaArt.Image = _decodedImage.Clone
+                            End Using
                             mm.hasImage = True
                         End Using
                     ElseIf _mediaArt.Category.Length > 0 And _mediaArt.Tag.Length > 0 Then
@@ -704,6 +706,9 @@ Partial Public Class frmMediaInfo
                     ' Identical images count as already present and skip the prompt.
                     _result = True
                 End If
+            Else
+                ' Nothing was downloaded, so the current image is kept.
+                _result = True
             End If
 
             If _result Then
