@@ -1,8 +1,9 @@
 Public Class frmNiceScrollSettings
 
     Private Sub frmNiceScrollSettings_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is always cancelled, so the dialog is never disposed here; doFadeOutForm takes
+        ' Closing by the user is cancelled, so the dialog is not disposed here; doFadeOutForm takes
         ' over instead.
+        If e.CloseReason <> CloseReason.UserClosing Then Return
         e.Cancel = True
         doFadeOutForm(Me, False)
     End Sub
