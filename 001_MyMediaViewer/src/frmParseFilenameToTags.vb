@@ -59,8 +59,8 @@ Public Class frmParseFilenameToTags
         ' 1440, left 240.
         Me.Width = Screen.FromHandle(Me.Handle).WorkingArea.Width * 0.75
         Me.Height = Screen.FromHandle(Me.Handle).WorkingArea.Height * 0.75
-        Me.Left = (Screen.FromHandle(Me.Handle).WorkingArea.Width - Me.Width) / 2
-        Me.Top = (Screen.FromHandle(Me.Handle).WorkingArea.Height - Me.Height) / 2
+        Me.Left = Screen.FromHandle(Me.Handle).WorkingArea.Left + (Screen.FromHandle(Me.Handle).WorkingArea.Width - Me.Width) / 2
+        Me.Top = Screen.FromHandle(Me.Handle).WorkingArea.Top + (Screen.FromHandle(Me.Handle).WorkingArea.Height - Me.Height) / 2
 
         ' Runs last, after the option controls are set, so any change handlers those settings fire
         ' find an empty list.
@@ -152,7 +152,7 @@ Public Class frmParseFilenameToTags
             If chkParseFilename.Checked Then 'parse filename
                 fileStr = filenameOnly
                 ' Drops only the last extension: "my.movie.avi" becomes "my.movie".
-                fileStr = Mid(fileStr, 1, InStrRev(fileStr, ".") - 1)
+                If InStrRev(fileStr, ".") > 0 Then fileStr = Mid(fileStr, 1, InStrRev(fileStr, ".") - 1)
                 fileStr = Regex.Replace(fileStr, "\s{2,}", " ")
 
                 If chkApplyExcFilename.Checked Then
@@ -311,6 +311,8 @@ Public Class frmParseFilenameToTags
                     If iImagePage = 2 Then doRefreshInfo = False
             End Select
 
+            Dim addFailed As Boolean = False
+
             showCursor(1)
             elapsedTimerInit()
 
@@ -360,12 +362,16 @@ Public Class frmParseFilenameToTags
 
                         End Try
 
-                        doAddTagsToMediaItem(importTags, vID, dv, clipID, item.SubItems(1).Text.Trim, False)
+                        Try
+                            doAddTagsToMediaItem(importTags, vID, dv, clipID, item.SubItems(1).Text.Trim, False)
+                        Catch ex As Exception
+                            addFailed = True
+                        End Try
 
                     End If
                 Next
             Catch ex As Exception
-
+                addFailed = True
             End Try
 
             frmMain.doUpdateMyTaskbarProgress(False, 0, 0, "")
@@ -407,7 +413,9 @@ Public Class frmParseFilenameToTags
             showCursor(0)
 
             ' Equivalent to doRefreshInfo being set or more than 10 rows.
-            If doRefreshInfo = True Or (doRefreshInfo = False And total > 10) Then
+            If addFailed Then
+                frmEZFPMessageBox.showEZFPMsgBox("Some tags could not be added", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle.DefaultButton1, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size, False, False, Nothing, False, "", False, False, "", False, False, False, False)
+            ElseIf doRefreshInfo = True Or (doRefreshInfo = False And total > 10) Then
                 frmEZFPMessageBox.showEZFPMsgBox("All tags added", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, MsgBoxStyle.DefaultButton1, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size, False, False, Nothing, False, "", False, False, "", False, False, False, False)
             End If
         End If
