@@ -101,7 +101,7 @@ Public Class frmPlayPauseOverlay
             ' set bounds
             CalcPlayPauseBounds(myBounds, myBoundsOffset, (overlaySize * 2) + i, overlaySize + i)
             ' migrate to UI does work (assume this is fine)
-            bgwShowOverlay.ReportProgress(1)
+            bgwShowOverlay.ReportProgress(1, myBoundsOffset)
 
             Using myResized As New Bitmap(i, i)
                 Using myGraphic As Graphics = Graphics.FromImage(myResized)
@@ -129,13 +129,15 @@ Public Class frmPlayPauseOverlay
     Private Sub bgwShowOverlay_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwShowOverlay.ProgressChanged
         Select e.ProgressPercentage
             Case 1
-                Me.Bounds = myBoundsOffset
+                Me.Bounds = CType(e.UserState, Rectangle)
                 ' Opacity drops 0.01 per step from 0.8, e.g. 48 steps leave 0.32.
                 If Me.Opacity > 0 Then
                     Me.Opacity -= 0.01
                 End If
             Case 2
+                Dim oldImage As Image = Me.BackgroundImage
                 Me.BackgroundImage = CType(e.UserState, Image)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 If Not Me.Visible Then
                     Me.Visible = True
                     Me.BringToFront()
@@ -155,7 +157,9 @@ Public Class frmPlayPauseOverlay
                     myGraphic.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                     myGraphic.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                     myGraphic.Clear(Color.Transparent)
+                    Dim oldImage As Image = Me.BackgroundImage
                     Me.BackgroundImage = CType(myResized.Clone(), Image)
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                     Me.Refresh()
                 End Using
             End Using
