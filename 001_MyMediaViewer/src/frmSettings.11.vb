@@ -89,7 +89,13 @@ Partial Public Class frmSettings
 
                 'Rename the category folder for tags
                 If Directory.Exists(LocalAppTagImageFolder & "\" & oldCategory) Then
-                    Directory.Move(LocalAppTagImageFolder & "\" & oldCategory, LocalAppTagImageFolder & "\" & newCategory)
+                    If String.Equals(oldCategory, newCategory, StringComparison.OrdinalIgnoreCase) Then
+                        Dim tempTagFolder As String = LocalAppTagImageFolder & "\" & Path.GetRandomFileName()
+                        Directory.Move(LocalAppTagImageFolder & "\" & oldCategory, tempTagFolder)
+                        Directory.Move(tempTagFolder, LocalAppTagImageFolder & "\" & newCategory)
+                    Else
+                        Directory.Move(LocalAppTagImageFolder & "\" & oldCategory, LocalAppTagImageFolder & "\" & newCategory)
+                    End If
                 End If
 
                 'Update all probable mediaart.category entries to be the new category
@@ -258,6 +264,7 @@ Partial Public Class frmSettings
         ' plugin folder exists.
         If Not Directory.Exists(LocalAppDataFolder & "\plugins\jquery-colorpicker") Then
             'Notify something didn't install correctly
+            Directory.CreateDirectory(LocalAppDataFolder & "\plugins")
             swColorPicker = New StreamWriter(LocalAppDataFolder & "\plugins\error.html")
             swColorPicker.WriteLine("plugins not installed!")
             swColorPicker.Close()
