@@ -177,6 +177,7 @@ Partial Public Class frmSettings
             ct.BackColor = backcolor
         Next
         For Each ct As ToolStripSeparator In mtslist
+            RemoveHandler ct.Paint, AddressOf CustomToolStripSeparator_Paint
             AddHandler ct.Paint, AddressOf CustomToolStripSeparator_Paint
         Next
 
