@@ -426,14 +426,14 @@ skipPictureRatingCheckSum:
     End Sub
 
     ''' <summary>
-    ''' The outcome comes from processingcancel, which only the Cancel button sets. e.Cancelled is
+    ''' The outcome comes from processingcancel, which only the Cancel button sets, and from e.Error. e.Cancelled is
     ''' not read. Both branches reset the flag so the next run starts uncancelled.
     ''' </summary>
     Private Sub bgwChecksum_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwChecksum.RunWorkerCompleted
 
         bProcessingUniqueID = False
 
-        If Not processingcancel Then
+        If Not processingcancel AndAlso e.Error Is Nothing Then
             Call setConfigValueByParam("ezfpchecksum", "True", Nothing, False, False)
             bEZFPChecksum = True
             processingcomplete = True
@@ -449,7 +449,7 @@ skipPictureRatingCheckSum:
             processingcancel = False
             cbCancelCheckSum.Text = "Ok"
             cbCancelCheckSum.Enabled = True
-            lblCheckSumStatus.Text = "Processing cancelled." & vbCrLf & "Unique identifier will not be used."
+            lblCheckSumStatus.Text = If(e.Error Is Nothing, "Processing cancelled.", "Processing failed.") & vbCrLf & "Unique identifier will not be used."
 
         End If
 
