@@ -24,6 +24,10 @@ Partial Public Class frmSettings
         End If
     End Function
 
+    Private Function escapeLikePattern(ByVal value As String) As String
+        Return value.Replace("!", "!!").Replace("%", "!%").Replace("_", "!_").Replace("[", "![")
+    End Function
+
     Public Function promptDeleteAllFilesInFolder(ByRef inDirectory As String) As MsgBoxResult
 
         ' Defaults to Yes, so only folders with 100 or more files get the second prompt. For
@@ -80,7 +84,7 @@ Partial Public Class frmSettings
                 Dim nCatID As Integer = getCategoryIdByName(sCategory, 0)
                 ' Path rows are matched on media type 0, folder prefix and the category id found
                 ' above.
-                ExecSQL("DELETE paths where mtype = {0} AND path like {1} AND categoryid = {2}", 0, sMoviePath & "%", nCatID)
+                ExecSQL("DELETE paths where mtype = {0} AND path like {1} ESCAPE '!' AND categoryid = {2}", 0, escapeLikePattern(sMoviePath) & "%", nCatID)
 
                 'first delete videos found in the folder
                 Using con As New SqlServerCe.SqlCeConnection
@@ -88,8 +92,8 @@ Partial Public Class frmSettings
                     ' Reads the movie rows before the DELETE at 125 removes them, so each video
                     ' and its thumbnail can be handled using its fullpath, filename and id. Moving
                     ' that DELETE above this block would leave nothing to read.
-                    Using cmd As New SqlServerCe.SqlCeCommand("SELECT * FROM movies WHERE categoryid = @categoryid AND fullpath LIKE @fullpath order by id ASC", con)
-                        cmd.Parameters.Add("@fullpath", SqlDbType.NVarChar, 255).Value = sMoviePath & "%"
+                    Using cmd As New SqlServerCe.SqlCeCommand("SELECT * FROM movies WHERE categoryid = @categoryid AND fullpath LIKE @fullpath ESCAPE '!' order by id ASC", con)
+                        cmd.Parameters.Add("@fullpath", SqlDbType.NVarChar, 255).Value = escapeLikePattern(sMoviePath) & "%"
                         cmd.Parameters.Add("@categoryid", SqlDbType.Int).Value = nCatID
                         con.Open()
                         Using rsList As SqlServerCe.SqlCeDataReader = cmd.ExecuteResultSet(SqlServerCe.ResultSetOptions.Scrollable)
@@ -108,7 +112,7 @@ Partial Public Class frmSettings
                     con.Close()
                 End Using
 
-                ExecSQL("DELETE movies WHERE categoryid = {0} and fullpath LIKE {1}", nCatID, sMoviePath & "%")
+                ExecSQL("DELETE movies WHERE categoryid = {0} and fullpath LIKE {1} ESCAPE '!'", nCatID, escapeLikePattern(sMoviePath) & "%")
 
                 frmMain.doRemoveVideoFolderFromCacheObjects(sMoviePath)
 
@@ -172,17 +176,17 @@ Partial Public Class frmSettings
 
                 'paths, descriptions, keywords, tags
                 Dim nCatID As Integer = getCategoryIdByName(sCategory, 1)
-                ExecSQL("DELETE paths where mtype = {0} AND path like {1} AND categoryid = {2}", 1, sPicturePath & "%", nCatID)
+                ExecSQL("DELETE paths where mtype = {0} AND path like {1} ESCAPE '!' AND categoryid = {2}", 1, escapeLikePattern(sPicturePath) & "%", nCatID)
 
                 '9/18/2016 must delete any keywords that are assigned to files in the directory
-                ExecSQL("DELETE keyword where type = {0} AND fullpath like {1}", mediaTypes.picture, sPicturePath & "%")
+                ExecSQL("DELETE keyword where type = {0} AND fullpath like {1} ESCAPE '!'", mediaTypes.picture, escapeLikePattern(sPicturePath) & "%")
 
                 '9/19/2016 - need to delete the imagefolder keyword ezfp:$picturefolder/ + foldername
                 ExecSQL("DELETE keyword where type = {0} AND keyword = {1}", mediaTypes.imagefolder, EZFP_CONTENT_FOLDER & sPicturePath)
 
                 'pictures, descriptions, keywords
-                ExecSQL("DELETE descriptions WHERE mtype = {0} AND remoteid IN (SELECT id FROM pictures WHERE categoryid = {1} and fullpath like {2})", mediaTypes.picturedescription, nCatID, sPicturePath & "%")
-                ExecSQL("DELETE pictures WHERE categoryid = {0} and fullpath like {1}", nCatID, sPicturePath & "%")
+                ExecSQL("DELETE descriptions WHERE mtype = {0} AND remoteid IN (SELECT id FROM pictures WHERE categoryid = {1} and fullpath like {2} ESCAPE '!')", mediaTypes.picturedescription, nCatID, escapeLikePattern(sPicturePath) & "%")
+                ExecSQL("DELETE pictures WHERE categoryid = {0} and fullpath like {1} ESCAPE '!'", nCatID, escapeLikePattern(sPicturePath) & "%")
 
                 ' The quick-access key is the slash-terminated path, so the lookup has to happen
                 ' after addSlash.
