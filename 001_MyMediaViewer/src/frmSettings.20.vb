@@ -199,18 +199,20 @@ Partial Public Class frmSettings
                     ' colour already equals the template's base colour, the template is saved as
                     ' is and recolouring is skipped.
                     If isLightColor(ColorTranslator.FromHtml(sBackcolor), True, 220) = True Then
+                        bBackgroundImg = My.Resources.ezfp_default_light
                         If sBackcolor.Equals("#ffffff") = True Then
-                            My.Resources.ezfp_default_light.Save(ezfpWebBackground, ImageFormat.Png)
+                            bBackgroundImg.Save(ezfpWebBackground, ImageFormat.Png)
                         Else
-                            Using bRecolored As Bitmap = doRecolorImage(My.Resources.ezfp_default_light, ColorTranslator.FromHtml("#ffffff"), ColorTranslator.FromHtml(sBackcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
+                            Using bRecolored As Bitmap = doRecolorImage(bBackgroundImg, ColorTranslator.FromHtml("#ffffff"), ColorTranslator.FromHtml(sBackcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
                                 bRecolored.Save(ezfpWebBackground, ImageFormat.Png)
                             End Using
                         End If
                     Else
+                        bBackgroundImg = My.Resources.ezfp_default_dark
                         If sBackcolor.Equals("#1a1a1a") = True Then
-                            My.Resources.ezfp_default_dark.Save(ezfpWebBackground, ImageFormat.Png)
+                            bBackgroundImg.Save(ezfpWebBackground, ImageFormat.Png)
                         Else
-                            Using bRecolored As Bitmap = doRecolorImage(My.Resources.ezfp_default_dark, ColorTranslator.FromHtml("#1a1a1a"), ColorTranslator.FromHtml(sBackcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
+                            Using bRecolored As Bitmap = doRecolorImage(bBackgroundImg, ColorTranslator.FromHtml("#1a1a1a"), ColorTranslator.FromHtml(sBackcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
                                 bRecolored.Save(ezfpWebBackground, ImageFormat.Png)
                             End Using
                         End If
@@ -257,8 +259,8 @@ Partial Public Class frmSettings
                 End Using
             End If
 
-            ' Releases the resource bitmap fetched above. "blend 5" and "custom" never set it, so
-            ' it is still Nothing here.
+            ' Releases the resource bitmap fetched above. "custom" never sets it, so it is still
+            ' Nothing here.
             If IsNothing(bBackgroundImg) = False Then
                 bBackgroundImg.Dispose()
                 bBackgroundImg = Nothing
