@@ -184,7 +184,13 @@ Partial Public Class frmSettings
                         Dim filePaths As String() = Directory.GetFiles(Split(fDictionary(i), UDELIM)(0), Split(fDictionary(i), UDELIM)(1))
                         For Each cFile In filePaths
                             Dim fInfo As New System.IO.FileInfo(cFile)
-                            cFileLength = fInfo.Length
+                            Try
+                                cFileLength = fInfo.Length
+                            Catch fileEx As IOException
+                                cFileLength = 0
+                            Catch fileEx As UnauthorizedAccessException
+                                cFileLength = 0
+                            End Try
                             cSize = cSize + cFileLength
                             If bgwImageCacheCount.CancellationPending Then Return
                         Next
