@@ -19,8 +19,8 @@ Partial Public Class frmSettings
     ''' </summary>
     Public Sub doMoveTagImage(ByVal oldcategory As String, ByVal oldvalue As String, ByVal newcategory As String, ByVal newvalue As String)
         Try
-            ' Errors are swallowed, so a failed move or copy leaves the tag without a new image
-            ' and no message.
+            ' A failed move or copy leaves the tag without a new image and is reported to the
+            ' user.
             If System.IO.Directory.Exists(LocalAppTagImageFolder & "\" & oldcategory) Then
                 Dim imgfname As String = getTagImageFilename(oldcategory, oldvalue)
                 If imgfname.Trim.Length > 0 Then
@@ -42,7 +42,7 @@ Partial Public Class frmSettings
                 End If
             End If
         Catch ex As Exception
-
+            frmEZFPMessageBox.showEZFPMsgBox(ex.Message)
         End Try
     End Sub
 #Region "Tag Tab"
@@ -200,10 +200,13 @@ Partial Public Class frmSettings
                         End Select
                     End If
                     ' A stored value with fewer than three parts or a non-numeric size throws
-                    ' here, and the fonts not yet loaded are skipped with no message.
-                    Dim arval() As String = Split(val, ";")
-                    efont.init(itm.ToString, arval(0), CInt(arval(1)), arval(2), cssDesc)
-                    ezfpFontsCollection.Add(cssDesc, efont)
+                    ' here, and only that font is skipped with no message.
+                    Try
+                        Dim arval() As String = Split(val, ";")
+                        efont.init(itm.ToString, arval(0), CInt(arval(1)), arval(2), cssDesc)
+                        ezfpFontsCollection.Add(cssDesc, efont)
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
 
@@ -285,7 +288,10 @@ Partial Public Class frmSettings
                     QuickWriteFile(filename, t.ToString, True)
                 Next
             Catch ex As Exception
-
+                showCursor(0)
+                Enabled = True
+                frmEZFPMessageBox.showEZFPMsgBox(ex.Message)
+                Exit Sub
             End Try
             ' Cursor and form state are restored even when writing fails, since errors are caught
             ' above.
@@ -483,16 +489,16 @@ Partial Public Class frmSettings
             If Directory.Exists(LocalAppTagImageFolder & "\" & category) Then
                 Dim imgfname As String = getTagImageFilename(category, tag)
                 If imagepath.Trim.Length > 0 Then
+                    Dim oldimgfname As String = imgfname
                     If imgfname.Trim.Length > 0 Then
-                        ' The displayed picture is released before its file is deleted.
+                        ' The displayed picture is released before its file is replaced.
                         picTagImage.Image = Nothing
-                        KillFiles(LocalAppTagImageFolder & "\" & category & "\" & imgfname)
                     Else
                         imgfname = tag & ".jpg"
                     End If
                     ' Tag images are always stored as .jpg under the existing base name, so
                     ' replacing "Rock.png" with a new picture yields "Rock.jpg" and the old file
-                    ' was deleted just above.
+                    ' is deleted once the copy succeeds.
                     imgfname = System.IO.Path.GetFileNameWithoutExtension(imgfname) & ".jpg"
                     ' Only a ".jpg" extension skips conversion; any other format, ".jpeg"
                     ' included, is re-encoded through the temp file tagimage.jpg, which is cleared
@@ -505,9 +511,12 @@ Partial Public Class frmSettings
                         End Using
                         imagepath = LocalAppDataTempFolder & "\tagimage.jpg"
                     End If
-                    ' File.Copy does not overwrite; any previous image for this tag was deleted
-                    ' above, so the target name is free.
-                    System.IO.File.Copy(imagepath, LocalAppTagImageFolder & "\" & category & "\" & imgfname)
+                    ' A previous image of the same name is overwritten; one with another name is
+                    ' deleted after the copy.
+                    System.IO.File.Copy(imagepath, LocalAppTagImageFolder & "\" & category & "\" & imgfname, True)
+                    If oldimgfname.Trim.Length > 0 AndAlso Not oldimgfname.Equals(imgfname, StringComparison.OrdinalIgnoreCase) Then
+                        KillFiles(LocalAppTagImageFolder & "\" & category & "\" & oldimgfname)
+                    End If
                     If bDoTagImageRefresh Then
                         Call updateTagInformation(True)
                     End If
@@ -521,6 +530,7 @@ Partial Public Class frmSettings
                 rimg = ""
             End If
         Catch ex As Exception
+            If imagepath.Trim.Length > 0 Then frmEZFPMessageBox.showEZFPMsgBox(ex.Message)
         End Try
         Return rimg
     End Function
