@@ -129,9 +129,9 @@ Partial Public Class frmSettings
             ' CAST CHECKBOX
             Dim checkboxSubItem3 As New EZFP_ListviewSubitem
             checkboxSubItem3.IsCheckbox = True
-            ' This is a case-insensitive substring test against the colon-joined cast list, so the
-            ' name only has to appear somewhere in it.
-            If LCase(getConfigValueByParam("tagcategorycast")).Contains(LCase(category)) Then
+            ' This is a case-insensitive test against the colon-joined cast list, so the name
+            ' has to match one whole entry in it.
+            If (":" & LCase(getConfigValueByParam("tagcategorycast")) & ":").Contains(":" & LCase(category) & ":") Then
                 checkboxSubItem3.Checked = True
             End If
             checkboxSubItem3.Name = "cast"
