@@ -80,6 +80,15 @@ Partial Public Class frmSettings
         Return globalGetUniqueJSONurl(path, mtype)
     End Function
 
+    Public Function getLastFolderIndex(files() As String) As Integer
+        For i As Integer = files.Length - 1 To 0 Step -1
+            If Directory.Exists(files(i)) Then
+                Return i
+            End If
+        Next
+        Return -1
+    End Function
+
     Private Sub pnlVideoFolderDragDropTarget_DragDrop(sender As Object, e As DragEventArgs) Handles pnlVideoFolderDragDropTarget.DragDrop
 
         ' The overlay is hidden before the folders are added, so it is gone even if an add throws.
@@ -93,7 +102,7 @@ Partial Public Class frmSettings
                 If Directory.Exists(files(x)) Then
                     ' The third argument is False only for the last dropped folder. For example,
                     ' dropping 3 folders passes True, True, False.
-                    doAddMoviePath(files(x), "", CBool(IIf(x = files.Length - 1, False, True)), False, False)
+                    doAddMoviePath(files(x), "", CBool(IIf(x = getLastFolderIndex(files), False, True)), False, False)
                 End If
 
             End If
@@ -221,7 +230,7 @@ Partial Public Class frmSettings
                     If Directory.Exists(files(x)) Then
                         ' As with videos, the "more to come" argument is False only for the last
                         ' entry.
-                        doCreateNewImageCategoryByFolder(files(x), CBool(IIf(x = files.Length - 1, False, True)), "", False)
+                        doCreateNewImageCategoryByFolder(files(x), CBool(IIf(x = getLastFolderIndex(files), False, True)), "", False)
                     End If
 
                 End If
@@ -232,7 +241,7 @@ Partial Public Class frmSettings
                 If (File.GetAttributes(files(x)) And FileAttributes.Directory) = FileAttributes.Directory Then
 
                     If Directory.Exists(files(x)) Then
-                        doAddPicturePath(files(x), _EZFPFolderParams.categoryName, CBool(IIf(x = files.Length - 1, False, True)), False)
+                        doAddPicturePath(files(x), _EZFPFolderParams.categoryName, CBool(IIf(x = getLastFolderIndex(files), False, True)), False)
                     End If
 
                 End If
@@ -325,7 +334,8 @@ Partial Public Class frmSettings
                 refreshPaths(2, False)
 
             Catch ex As Exception
-
+                frmEZFPMessageBox.showEZFPMsgBox("Unable to update the video folders." & Environment.NewLine & Environment.NewLine & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, _
+                                                 "EazyFlixPix", "", False, False, Nothing, 0, "", True, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
             End Try
         End If
     End Sub
