@@ -49,8 +49,9 @@ Partial Public Class frmSettings
                 Me.Enabled = False
                 DoEvents(False)
 
-                ' An exception from the video update skips the image update and is swallowed.
+                ' An exception from the video update skips the image update and is reported at the end.
                 ' Either way, the refresh, the cursor reset and the re-enabling below still run.
+                Dim sUpdateError As String = ""
                 Try
 
                     If folderMaintenanceUpdateVideos.Checked Then
@@ -63,6 +64,7 @@ Partial Public Class frmSettings
 
                 Catch ex As Exception
                     ' catch error
+                    sUpdateError = ex.Message
                 End Try
 
                 refreshPaths(-1, False)
@@ -86,7 +88,11 @@ Partial Public Class frmSettings
 
                 frmMain.displayStatus("", False, -1, False)
 
-                frmEZFPMessageBox.showEZFPMsgBox("Done", vbInformation, vbOKOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+                If sUpdateError <> "" Then
+                    frmEZFPMessageBox.showEZFPMsgBox("Update failed: " & sUpdateError, vbCritical, vbOKOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+                Else
+                    frmEZFPMessageBox.showEZFPMsgBox("Done", vbInformation, vbOKOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+                End If
             End If
         End If
     End Sub
