@@ -322,7 +322,7 @@ Partial Public Class frmSettings
             Try
                 ' Removing the asterisks turns wildcard patterns such as "*.jpg" into bare
                 ' extensions that can be compared with Path.GetExtension.
-                Dim imageTypes As String() = Split(EZFP_IMAGE_FILE_TYPES.Replace("*", ""), ";")
+                Dim imageTypes As String() = Split(EZFP_IMAGE_FILE_TYPES.Replace("*", "").ToLower(CultureInfo.InvariantCulture), ";")
                 ' Example: "mp4; avi;.mkv" loses its spaces and dots to give "mp4;avi;mkv". Then
                 ' ";" becomes ";." and a leading "." is added, giving ".mp4;.avi;.mkv". That
                 ' splits into extensions in the same form Path.GetExtension returns.
@@ -337,7 +337,7 @@ Partial Public Class frmSettings
                         Dim newString As String = Split(line, "|")(1).Trim
                         Dim imageFolder As String = Path.GetDirectoryName(oldString)
                         Dim imageFolder2 As String = Path.GetDirectoryName(oldString)
-                        Dim imageExt As String = Path.GetExtension(oldString)
+                        Dim imageExt As String = Path.GetExtension(oldString).ToLower(CultureInfo.InvariantCulture)
                         Dim imageExt2 As String = Path.GetExtension(newString)
                         oldString = Path.GetFileName(oldString)
                         ' Only the bare new name is kept. Any folder or extension in the new
