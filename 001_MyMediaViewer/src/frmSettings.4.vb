@@ -137,7 +137,7 @@ Partial Public Class frmSettings
                     _moveVideoThumbnailParams.config = oldThumbnailConfig
 
                     'now rename the thumbs to meet the new naming criteria
-                    If thumbnailConfig <> oldThumbnailConfig Then
+                    If thumbnailConfig <> oldThumbnailConfig AndAlso Not bgwMoveVideoThumbnails.IsBusy Then
                         _moveVideoThumbnailParams.cmd = 4 'if this runs it's to move thumbs to a new location, or rename them to fit new naming criteria
                         ' RunWorkerAsync throws if the worker is already busy, and both apply
                         ' buttons share this one worker.
@@ -181,7 +181,7 @@ Partial Public Class frmSettings
 
             End If
 
-            If promptStr.Length > 0 Then
+            If promptStr.Length > 0 AndAlso Not bgwMoveVideoThumbnails.IsBusy Then
                 If frmEZFPMessageBox.showEZFPMsgBox(promptStr, MsgBoxStyle.Question, MsgBoxStyle.YesNo, "EazyFlixPix", "", False, False, Nothing, 0, "", input, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False) = MsgBoxResult.Yes Then
                     ' The caption switches to "Cancel" before the worker starts, so the next click
                     ' on this button goes to the cancel branch.
