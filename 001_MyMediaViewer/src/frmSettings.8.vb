@@ -405,6 +405,7 @@ Partial Public Class frmSettings
     ''' </summary>
     Private Sub deleteThumbnailcache(opt As Integer)
         Dim msg As String = ""
+        Dim clearError As String = ""
         Select Case opt
             Case 1
                 msg = "category thumbnail"
@@ -435,16 +436,17 @@ Partial Public Class frmSettings
         If frmEZFPMessageBox.showEZFPMsgBox("Clear " & msg & " cache?",
                           MsgBoxStyle.Question, MsgBoxStyle.YesNo, , , , , , , , True) = MsgBoxResult.Yes Then
 
-            ' The first failure silently skips the remaining steps. The code after the Try still
-            ' runs, so the form is re-enabled and the status is reset.
+            ' A failing step is recorded and the remaining steps still run. The code after the Try
+            ' still runs, so the form is re-enabled and the status is reset.
             Try
                 frmMain.displayStatus("Clearing " & msg & " cache...")
                 Me.Enabled = False
                 showCursor(1)
                 DoEvents()
 
-                For index = 1 To 10
+                For index = 1 To 11
                     If opt <> 100 Then index = opt
+                    Try
                     Select Case index
                         Case 1
                             ' Only category thumbnails of the current database (ezfpDBID in the
@@ -478,10 +480,14 @@ Partial Public Class frmSettings
                             KillFiles(LocalAppDataTempFolder & "\vidthumbanimate*.jpg", False)
                             doVideoScenes_DeleteCache()
                     End Select
+                    Catch stepEx As Exception
+                        clearError = stepEx.Message
+                    End Try
                     If opt <> 100 Then Exit For
                 Next
 
             Catch ex As Exception
+                clearError = ex.Message
             End Try
 
             calculateImageThumbCacheSize(0)
@@ -504,7 +510,11 @@ Partial Public Class frmSettings
 
             ' Capitalises the first letter, e.g. "video preview" gives "Video preview cache has
             ' been cleared!".
-            frmEZFPMessageBox.showEZFPMsgBox(msg.Substring(0, 1).ToUpper() & msg.Substring(1) & " cache has been cleared!")
+            If clearError.Length > 0 Then
+                frmEZFPMessageBox.showEZFPMsgBox("The " & msg & " cache could not be fully cleared: " & clearError)
+            Else
+                frmEZFPMessageBox.showEZFPMsgBox(msg.Substring(0, 1).ToUpper() & msg.Substring(1) & " cache has been cleared!")
+            End If
 
         End If
 
