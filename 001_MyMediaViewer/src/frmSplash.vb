@@ -177,9 +177,11 @@ Public NotInheritable Class frmSplash
                         doInitStartup()
 
                     Case "-open" 'open with EZFP - launch EZFP and play the requested video
-                        ' With any other argument count, no startup is started from here.
+                        ' With any other argument count, no startup is started and the application exits.
                         If My.Application.CommandLineArgs.Count = 2 Then
                             doOpenEZFPWith(My.Application.CommandLineArgs(1))
+                        Else
+                            Application.Exit()
                         End If
 
                     Case "-restart" 'startup diagnostics
@@ -310,6 +312,7 @@ Public NotInheritable Class frmSplash
             End If
 
             Application.Exit()
+            Return
 
         Catch ex As Exception
 
@@ -319,7 +322,7 @@ Public NotInheritable Class frmSplash
         End Try
 
         ' Application.Exit does not leave this method, so this reset also runs after the exit and
-        ' error paths above.
+        ' error paths above, except the corrupt settings path, which returns.
         If My.Settings.bypassDBCommand Then
             My.Settings.bypassDBCommand = False
             My.Settings.Save()
