@@ -18,10 +18,12 @@ Public Class frmTestCircularForm
         gp.AddEllipse(r)
 
         g.SetClip(gp, CombineMode.Replace)
+        gp.Dispose()
 
         Dim sb As Brush = New SolidBrush(Color.Black)
 
         g.FillEllipse(sb, r)
+        sb.Dispose()
 
     End Sub
 End Class
