@@ -183,7 +183,7 @@ Partial Public Class frmSettings
                     ' Pixels of #FF7701 in the resource are replaced by the page highlight color.
                     Using folder_img As Bitmap = doRecolorImage(orig_folder_img, ColorTranslator.FromHtml("#FF7701"), ColorTranslator.FromHtml("#" & g_programColors.cPageHighlight), 0, 0, New Color(), False, RotateFlipType.RotateNoneFlipNone, -1)
                         ' The recolored image is scaled to fill the whole bitmap.
-                        g.DrawImage(folder_img.Clone(), 0, 0, fav_category_folder.Width, fav_category_folder.Height)
+                        g.DrawImage(folder_img, 0, 0, fav_category_folder.Width, fav_category_folder.Height)
                     End Using
                 End Using
                 ' The icon is mirrored horizontally before it is saved.
