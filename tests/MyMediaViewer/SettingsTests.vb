@@ -302,6 +302,15 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    'Issue 46: a theme border's highlight (calcOpposite, as doPaintBorderPanel paints it) darkens a mid colour
+    '(R+G+B 300) and lightens only a dark one, in both the windows' and the border panels' copy
+    <Fact>
+    Public Sub BorderHighlightDarkensAMidColourAndLightensADarkOne()
+        Assert.Equal(Color.FromArgb(60, 60, 60).ToArgb, p.Run(Function() calcHighlightBorder("646464", Nothing, 40, True).ToArgb))
+        Assert.Equal(Color.FromArgb(72, 72, 72).ToArgb, p.Run(Function() calcHighlightBorder("202020", Nothing, 40, True).ToArgb))
+        Assert.Equal(Color.FromArgb(60, 60, 60).ToArgb, p.Run(Function() New EZFP_BorderPanel().calcHighlightBorder("646464", Nothing, 40, True).ToArgb))
+    End Sub
+
     'Job 47 / issue 34: a colour picked on the colour page (its "cp:" command) runs the colour change's
     'page updates to their end, past the tag pages' backgrounds (doToggleTagPageBackground, a page script,
     'which shows nothing where no script runs): the settings' folder trees are reloaded, its last step
