@@ -311,6 +311,30 @@ Public Class SearchTests
         Next
     End Sub
 
+    'In the search dialog a tag marked "exclude" keeps its mark after a "NONE of these tags" search,
+    'so the next search still leaves it out (issue 46)
+    <Fact>
+    Public Sub NoneOfTheseTagsSearchKeepsTheExcludeMark()
+        Dim w As String = Word("newt")
+        ImportVideos(p, "nonetags", w & "_a.mp4")
+        Dim marked As String = p.Run(Function()
+                                         mediaType = 0
+                                         M.openSearch()
+                                         Search.cmboKeyword.Text = ""
+                                         Search.txtAddNewTag.Text = w & "x"
+                                         Search.cbAddNewTag.PerformClick()
+                                         Dim keys As List(Of String) = g_movieSearchKeywords.Keys.ToList
+                                         keys.Sort()
+                                         'as a click on the tag in the dialog's page marks it
+                                         doGlobalflagKeyword(globalFlagType.movieAddKeywrd, keys.FindIndex(Function(k) k.Contains(w)))
+                                         Search.rbSearchCriteria3.Checked = True
+                                         Search.cbSearch.PerformClick()
+                                         Return g_movieSearchKeywords.Values.Single(Function(v) v.Contains(w))
+                                     End Function)
+        p.Run(Sub() clearSearchFilters(True))
+        Assert.Equal(w & "x" & EZFP_EXCLUDE_TAG, marked)
+    End Sub
+
     'A saved search keeps the values its query takes as parameters (here the file type of the dialog)
     <Fact>
     Public Sub SavedSearchKeepsItsQueryParameters()
