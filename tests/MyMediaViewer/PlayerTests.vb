@@ -134,6 +134,18 @@ Public Class PlayerTests
         Assert.False(IsDBNull(scalar("SELECT lastviewdate FROM movies WHERE ID = " & id)))
     End Sub
 
+    'A click on a video whose file has gone: the program says so and counts no play
+    <Fact>
+    Public Sub AMissingVideoIsNotCountedAsPlayed()
+        Dim d As String = importVideos("gone", 2, "gone away.mp4")
+        Dim id As Integer = videoID(d, "gone away.mp4")
+        IO.File.Delete(Path.Combine(d, "gone away.mp4"))
+        LibraryTests.Answering(p, Sub() clickThumbnail(id), LibraryTests.Answer(Of frmEZFPMessageBox)(Sub(b) b.DialogResult = DialogResult.OK))
+        Dim plays As Object = scalar("SELECT plays FROM movies WHERE ID = " & id)
+        Assert.True(IsDBNull(plays) OrElse CInt(plays) = 0)
+        Assert.True(IsDBNull(scalar("SELECT lastviewdate FROM movies WHERE ID = " & id)))
+    End Sub
+
     'Issue 16: the player's buttons act on the stand-in: play/pause, seek, volume, mute, full screen
     'and repeat at the end of the video
     <Fact>
