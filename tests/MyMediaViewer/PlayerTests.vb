@@ -353,6 +353,21 @@ Public Class PlayerTests
         Assert.Equal(ids.Length, CInt(scalar("SELECT COUNT(*) FROM videoplaylists WHERE description = '" & name & "' AND bookmarkid = 0")))
     End Sub
 
+    'Job 33: a playlist's clips added to another playlist (doAddPlaylistClipsToPlaylist, as the menu calls
+    'it) keep their order there
+    <Fact>
+    Public Sub PlaylistClipsAddedToAnotherPlaylistKeepTheirOrder()
+        Dim d As String = importVideos("copylist", 2, "first.mp4", "second.mp4")
+        Dim one As Integer = videoID(d, "first.mp4")
+        Dim two As Integer = videoID(d, "second.mp4")
+        Dim name As String = "From " & Path.GetFileName(d)
+        newPlaylist(name, one, two)
+        Dim target As String = "To " & Path.GetFileName(d)
+        p.Run(Sub() GetType(frmMain).GetMethod("doAddPlaylistClipsToPlaylist", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(M, {name, target}))
+        Assert.Equal(one, CInt(scalar("SELECT videoid FROM videoplaylists WHERE description = '" & target & "' AND position = 1")))
+        Assert.Equal(two, CInt(scalar("SELECT videoid FROM videoplaylists WHERE description = '" & target & "' AND position = 2")))
+    End Sub
+
     'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
     '"Add to playlist > New..."; the playlist page lists them, a click on its first video plays it and
     'the player's playlist rotation goes on to the next one
