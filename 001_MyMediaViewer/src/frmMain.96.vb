@@ -59,6 +59,15 @@ Partial Public Class frmMain
         End SyncLock
     End Sub
 
+    Private Function getVideoTagCountEntry(ByVal tagid As String, ByRef entry As ezfpTagCntParams) As Boolean
+        SyncLock myDataLock
+            If g_vidTagCount.ContainsKey(tagid) Then
+                entry = g_vidTagCount.Item(tagid)
+                Return True
+            End If
+        End SyncLock
+        Return False
+    End Function
     ''' <summary>
     ''' Works in two modes. In the foreground it only reads the cached count text and returns its
     ''' leading number, which is 0 until the background pass has run. In the background it queries
@@ -68,7 +77,8 @@ Partial Public Class frmMain
         Dim retVal As Integer = 0
         ' Registers an unprocessed entry with an empty count. Add does nothing if the tag is
         ' already present.
-        If Not g_vidTagCount.ContainsKey(tagid) Then
+        Dim cachedEntry As ezfpTagCntParams = Nothing
+        If Not getVideoTagCountEntry(tagid, cachedEntry) Then
             Dim _ezfpTagCntParams As ezfpTagCntParams = Nothing
             _ezfpTagCntParams.tagid = tagid
             _ezfpTagCntParams.tag = tag
@@ -78,8 +88,8 @@ Partial Public Class frmMain
             doVideoTagCountCommand(1, Nothing, tagid, _ezfpTagCntParams)
         End If
         If Not isbackgroundprocess Then 'get count
-            If g_vidTagCount.ContainsKey(tagid) Then
-                tcnt = g_vidTagCount(tagid).count
+            If getVideoTagCountEntry(tagid, cachedEntry) Then
+                tcnt = cachedEntry.count
                 Try
                     If tcnt.Trim().Length > 0 Then
                         ' Takes the text before the first space, so "12 videos" gives 12. If the
@@ -91,11 +101,11 @@ Partial Public Class frmMain
                 End Try
             End If
         Else 'load count
-            If g_vidTagCount.ContainsKey(tagid) Then
+            If getVideoTagCountEntry(tagid, cachedEntry) Then
                 ' The entry is filled field by field right after being set to Nothing, so it is a
                 ' value type. This local is a copy, and its changes reach the cache only through
                 ' the update command below.
-                Dim _ezfpTagCntParams = g_vidTagCount(tagid)
+                Dim _ezfpTagCntParams = cachedEntry
                 If Not _ezfpTagCntParams.processed Then
                     Dim sql As New StringBuilder
                     sql.Clear()
