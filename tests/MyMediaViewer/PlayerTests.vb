@@ -320,6 +320,16 @@ Public Class PlayerTests
 
         navigate(Sub() M.showVideoClipsPage(addSlash(d) & "lecture.mp4", False, False, -1, False))
         Assert.Contains("data-id='" & clipid & "'", File.ReadAllText(Path.Combine(p.Folder, "temp", "vidclips.htm")).Replace("""", "'"))
+        'With the checksum setting on, the page finds the clips by the video's checksum
+        scalar("UPDATE videoclips SET checksum = '" & p.Run(Function() "" & g_VideoClipvideoProps.checksum) & "' WHERE ID = " & clipid)
+        File.Delete(Path.Combine(p.Folder, "temp", "vidclips.htm"))
+        Try
+            p.Run(Sub() bEZFPChecksum = True)
+            p.Run(Sub() M.showVideoClipsPage(addSlash(d) & "lecture.mp4", True, False, -1, False))
+            Assert.Contains("data-id='" & clipid & "'", File.ReadAllText(Path.Combine(p.Folder, "temp", "vidclips.htm")).Replace("""", "'"))
+        Finally
+            p.Run(Sub() bEZFPChecksum = False)
+        End Try
         navigate(Sub()
                      Player.doSetNewPlayerPosition(20, False)
                      M.setcurrentClip(clipid, 0)
