@@ -412,7 +412,7 @@ Partial Public Class frmMain
         Dim vid As String = convertVPropstoDisplayString(vProps, "id", idx)
         Dim filename As String = convertVPropstoDisplayString(vProps, "fullpath", idx) & convertVPropstoDisplayString(vProps, "filename", idx)
 
-        vPageHTML.Append("<div class='ezfpvideoname ezfp-dtl2'>" & clipDescription & "</div>")
+        vPageHTML.Append("<div class='ezfpvideoname ezfp-dtl2'>" & System.Net.WebUtility.HtmlEncode(clipDescription) & "</div>")
         vPageHTML.Append("<table class='tbmedia-details'>")
         vPageHTML.Append("<tr><td class='ezfp-mdl' width='10%'>Filename" & EZFP_SEP & "</td><td class='ezfp-md' width='90%'>" & System.Net.WebUtility.HtmlEncode(convertVPropstoDisplayString(vProps, "filename", idx)) & "</td></tr>")
         vPageHTML.Append("<tr><td class='ezfp-mdl' width='10%'>Path" & EZFP_SEP & "</td><td class='ezfp-md' width='90%'>" & System.Net.WebUtility.HtmlEncode(convertVPropstoDisplayString(vProps, "fullpath", idx)) & "</td></tr>")
