@@ -125,7 +125,7 @@ SetAsDesktopWallpaperToolStripMenuItem.Click
         doCaptureImage()
         ' The wallpaper is set from captureImageFile, written by doCaptureImage, not from
         ' currentIMG.
-        doSetImageAsDesktopWallpaper(False, captureImageFile)
+        If File.Exists(captureImageFile) Then doSetImageAsDesktopWallpaper(False, captureImageFile)
     End Sub
 
     Private Sub SinglePictureToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
