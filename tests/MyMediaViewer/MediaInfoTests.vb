@@ -188,6 +188,33 @@ Public Class MediaInfoTests
         Assert.Equal(0, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND value1 = 'Bo Kepper'"))
     End Sub
 
+    'Job 27: a cast member who has a picture, whose new picture cannot be fetched, still gets the biography
+    <Fact>
+    Public Sub CastInfoIsKeptWhenTheNewPictureCannotBeFetched()
+        web.WriteFile("tmdb/person/7200.json", "{""id"":7200,""name"":""Cy Harbour"",""gender"":2,""profile_path"":""/cy-missing.jpg"",""biography"":""Cy Harbour mends nets.""}")
+        Dim tagFolder As String = Path.Combine(p.Run(Function() LocalAppTagImageFolder).Replace("\", Path.DirectorySeparatorChar), "Actors")
+        Directory.CreateDirectory(tagFolder)
+        LibraryTests.MakePicture(tagFolder, "Cy Harbour.jpg")
+        p.Run(Sub()
+                  addNewTagValueToCategory("Cy Harbour", "Actors", True, True)
+                  updateTagInformation(True)
+                  setConfigValueByParam("tmdbnotice", "", Nothing, False, True)
+              End Sub)
+        Answer(Of frmEditCast)(p, Sub(d)
+                                      Answer(Of frmEZFPMessageBox)(p, Sub(b) b.DialogResult = DialogResult.Yes)
+                                      d.doDownloadCastInfoWrapper()
+                                      d.btnOk.PerformClick()
+                                  End Sub)
+        p.Run(Sub()
+                  Dim catIdx As Integer = getTagCategoryIdxByName("Actors")
+                  M.doGenerateVideoTagCategoryPage(catIdx, 1)
+                  Dim pos As Integer = Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = "Cy Harbour")
+                  M.doVideoTagCategoryOptions(7, catIdx, pos)
+              End Sub)
+
+        Assert.Equal("Cy Harbour mends nets.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Cy Harbour", "", False)))
+    End Sub
+
     'Job 28: the art page of the info dialog: a picture pasted from the clipboard and one chosen as a file
     'are added, the second is moved up, made the video's thumbnail and removed
     <Fact>
