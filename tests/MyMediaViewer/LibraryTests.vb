@@ -417,6 +417,27 @@ Public Class LibraryTests
         End Try
     End Sub
 
+    'Job 11: a folder removed from the library takes only its own rows: a folder of the same category whose
+    'name has another character where the removed one has "_" keeps its videos and its library path
+    <Fact>
+    Public Sub RemovingAFolderKeepsASiblingOfLikeName()
+        Dim d As String = p.NewFolder("Reel_")
+        Dim sib As String = Path.Combine(Path.GetDirectoryName(d), Path.GetFileName(d).Replace("Reel_", "ReelX"))
+        Directory.CreateDirectory(sib)
+        MakeVideo(d, "one.mp4")
+        MakeVideo(sib, "two.mp4")
+        Dim cat As String = Path.GetFileName(d)
+        Assert.True(Answered(p, Function() Settings.doAddMoviePath(d, "", False, False, True)))
+        Assert.True(Answered(p, Function() Settings.doAddMoviePath(sib, cat, False, False, True)))
+        Answering(p, Sub() M.doRefreshMediaContent(0))
+        Assert.True(WaitFor(Function() count("movies", "fullpath = '" & sqlPath(d) & "'") = 1 AndAlso count("movies", "fullpath = '" & sqlPath(sib) & "'") = 1))
+        Dim yes As Reply = Answer(Of frmEZFPMessageBox)(Sub(f) f.DialogResult = DialogResult.Yes)
+        Assert.True(Answered(p, Function() Settings.deleteMoviePath(d, cat, False), yes))
+        Assert.Equal(0, count("movies", "fullpath = '" & sqlPath(d) & "'"))
+        Assert.Equal(1, count("movies", "fullpath = '" & sqlPath(sib) & "'"))
+        Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(sib) & "'"))
+    End Sub
+
     'Job 11: a library folder renamed on its tile of the folder page (window.external.doEZFPEditableUpdate) is
     'renamed on disk, its videos (its sub-folder's too) and its library path follow and the page shows the new
     'name; a name already taken is refused; a picture folder renamed on its tile likewise
