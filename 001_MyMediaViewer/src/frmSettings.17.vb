@@ -87,8 +87,8 @@ Partial Public Class frmSettings
 
             ' The LIKE pattern path & "%" matches the folder itself and every path stored beneath
             ' it. The row must still be in the old category, and mtype 0 limits it to video paths.
-            rowsUpdated = ExecSQL("UPDATE paths SET categoryid = {0} WHERE categoryid = {1} AND mtype = {2} AND path like {3}",
-                                  {catid, oldcatid, 0, path & "%"})
+            rowsUpdated = ExecSQL("UPDATE paths SET categoryid = {0} WHERE categoryid = {1} AND mtype = {2} AND path like {3} ESCAPE '!'",
+                                  {catid, oldcatid, 0, escapeLikePattern(path) & "%"})
             ' No rows means the folder was not registered under the old category, so it is added
             ' as a new path under the new category instead.
             If rowsUpdated = 0 Then
@@ -96,8 +96,8 @@ Partial Public Class frmSettings
                 doAddMoviePath(path, newCategory, False, True, False)
             End If
 
-            rowsUpdated = ExecSQL("UPDATE movies SET categoryid = {0} WHERE categoryid = {1} AND fullpath like {2}",
-                                  {catid, oldcatid, path & "%"})
+            rowsUpdated = ExecSQL("UPDATE movies SET categoryid = {0} WHERE categoryid = {1} AND fullpath like {2} ESCAPE '!'",
+                                  {catid, oldcatid, escapeLikePattern(path) & "%"})
 
             moveFolderThumbnailToCategory(path, catid)
 
@@ -216,15 +216,15 @@ Partial Public Class frmSettings
             Dim rowsUpdated As Integer
 
             ' Same as the video move, with mtype 1 for image paths.
-            rowsUpdated = ExecSQL("UPDATE paths SET categoryid = {0} WHERE categoryid = {1} AND mtype = {2} AND path like {3}",
-                                  {catid, oldcatid, 1, path & "%"})
+            rowsUpdated = ExecSQL("UPDATE paths SET categoryid = {0} WHERE categoryid = {1} AND mtype = {2} AND path like {3} ESCAPE '!'",
+                                  {catid, oldcatid, 1, escapeLikePattern(path) & "%"})
             If rowsUpdated = 0 Then
                 'add path
                 doAddPicturePath(path, newCategory, False, True)
             End If
 
-            rowsUpdated = ExecSQL("UPDATE pictures SET categoryid = {0} WHERE categoryid = {1} AND fullpath like {2}",
-                                  {catid, oldcatid, path & "%"})
+            rowsUpdated = ExecSQL("UPDATE pictures SET categoryid = {0} WHERE categoryid = {1} AND fullpath like {2} ESCAPE '!'",
+                                  {catid, oldcatid, escapeLikePattern(path) & "%"})
 
             moveFolderThumbnailToCategory(path, catid)
 
