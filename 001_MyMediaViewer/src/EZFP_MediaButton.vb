@@ -135,16 +135,24 @@ Public Class EZFP_MediaButton
         If bHighlightMe = False Then
             bHighlightMe = True
             highlightColorArg = hcolor
-            If hcolor.Length = 0 Then
-                hcolor = "#" & g_programColors.cPageHdrSelected
-            End If
-            If hcolor.StartsWith("#") = False Then
-                hcolor = "#" & hcolor
-            End If
-            calcMyBaseColor()
-            highlightImage = doRecolorImage(DirectCast(Me.Image.Clone(), Bitmap), ColorTranslator.FromHtml(myBaseColorCode), ColorTranslator.FromHtml(hcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
+            doBuildHighlightImage()
             doAnimateMe()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Recolors a clone of Image into highlightImage with the colour highlightMe was given.
+    ''' </summary>
+    Private Sub doBuildHighlightImage()
+        Dim hcolor As String = highlightColorArg
+        If hcolor.Length = 0 Then
+            hcolor = "#" & g_programColors.cPageHdrSelected
+        End If
+        If hcolor.StartsWith("#") = False Then
+            hcolor = "#" & hcolor
+        End If
+        calcMyBaseColor()
+        highlightImage = doRecolorImage(DirectCast(Me.Image.Clone(), Bitmap), ColorTranslator.FromHtml(myBaseColorCode), ColorTranslator.FromHtml(hcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
     End Sub
 
     ''' <summary>
@@ -166,17 +174,7 @@ Public Class EZFP_MediaButton
         mouseoverImage = Nothing
         disabledImage = Nothing
         initMouseImages()
-        If bHighlightMe = True AndAlso IsNothing(Me.Image) = False Then
-            Dim hcolor As String = highlightColorArg
-            If hcolor.Length = 0 Then
-                hcolor = "#" & g_programColors.cPageHdrSelected
-            End If
-            If hcolor.StartsWith("#") = False Then
-                hcolor = "#" & hcolor
-            End If
-            calcMyBaseColor()
-            highlightImage = doRecolorImage(DirectCast(Me.Image.Clone(), Bitmap), ColorTranslator.FromHtml(myBaseColorCode), ColorTranslator.FromHtml(hcolor), 0, 0, Nothing, False, RotateFlipType.RotateNoneFlipNone, -1)
-        End If
+        If bHighlightMe = True AndAlso IsNothing(Me.Image) = False Then doBuildHighlightImage()
     End Sub
 
     ''' <summary>
