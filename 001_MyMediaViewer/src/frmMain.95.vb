@@ -603,14 +603,13 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
             End Select
         End SyncLock
     End Sub
-    Private Function getImageTagCountEntry(ByVal tagid As String, ByRef entry As ezfpTagCntParams) As Boolean
+    ''' <summary>
+    ''' Reads a tag's entry from a tag count cache (g_imgTagCount or g_vidTagCount) under myDataLock.
+    ''' </summary>
+    Private Function getTagCountEntry(ByVal counts As Dictionary(Of String, ezfpTagCntParams), ByVal tagid As String, ByRef entry As ezfpTagCntParams) As Boolean
         SyncLock myDataLock
-            If g_imgTagCount.ContainsKey(tagid) Then
-                entry = g_imgTagCount.Item(tagid)
-                Return True
-            End If
+            Return counts.TryGetValue(tagid, entry)
         End SyncLock
-        Return False
     End Function
     ''' <summary>
     ''' Counts are only computed when isbackgroundprocess is True. Foreground calls read the
@@ -621,7 +620,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
         ' The first time a tag id is seen, an unprocessed placeholder with an empty count is
         ' stored, so a foreground read finds "" rather than a missing key.
         Dim existingEntry As ezfpTagCntParams = Nothing
-        If Not getImageTagCountEntry(tagid, existingEntry) Then
+        If Not getTagCountEntry(g_imgTagCount, tagid, existingEntry) Then
             Dim ezfp_imgtagscnt As New ezfpTagCntParams With {
                 .tagid = tagid,
                 .tag = tag,
@@ -632,7 +631,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
         End If
         If isbackgroundprocess Then
             Dim ezfp_imgtagscnt1 As ezfpTagCntParams = Nothing
-            If getImageTagCountEntry(tagid, ezfp_imgtagscnt1) Then
+            If getTagCountEntry(g_imgTagCount, tagid, ezfp_imgtagscnt1) Then
 
                 'get media count for tag
 
@@ -666,7 +665,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
         Else
             'reads tag count from cache
             Dim cachedEntry As ezfpTagCntParams = Nothing
-            If getImageTagCountEntry(tagid, cachedEntry) Then
+            If getTagCountEntry(g_imgTagCount, tagid, cachedEntry) Then
                 tcnt = cachedEntry.count
                 Try
                     If tcnt.Trim.Length > 0 Then

@@ -59,15 +59,6 @@ Partial Public Class frmMain
         End SyncLock
     End Sub
 
-    Private Function getVideoTagCountEntry(ByVal tagid As String, ByRef entry As ezfpTagCntParams) As Boolean
-        SyncLock myDataLock
-            If g_vidTagCount.ContainsKey(tagid) Then
-                entry = g_vidTagCount.Item(tagid)
-                Return True
-            End If
-        End SyncLock
-        Return False
-    End Function
     ''' <summary>
     ''' Works in two modes. In the foreground it only reads the cached count text and returns its
     ''' leading number, which is 0 until the background pass has run. In the background it queries
@@ -78,7 +69,7 @@ Partial Public Class frmMain
         ' Registers an unprocessed entry with an empty count. Add does nothing if the tag is
         ' already present.
         Dim cachedEntry As ezfpTagCntParams = Nothing
-        If Not getVideoTagCountEntry(tagid, cachedEntry) Then
+        If Not getTagCountEntry(g_vidTagCount, tagid, cachedEntry) Then
             Dim _ezfpTagCntParams As ezfpTagCntParams = Nothing
             _ezfpTagCntParams.tagid = tagid
             _ezfpTagCntParams.tag = tag
@@ -88,7 +79,7 @@ Partial Public Class frmMain
             doVideoTagCountCommand(1, Nothing, tagid, _ezfpTagCntParams)
         End If
         If Not isbackgroundprocess Then 'get count
-            If getVideoTagCountEntry(tagid, cachedEntry) Then
+            If getTagCountEntry(g_vidTagCount, tagid, cachedEntry) Then
                 tcnt = cachedEntry.count
                 Try
                     If tcnt.Trim().Length > 0 Then
@@ -101,7 +92,7 @@ Partial Public Class frmMain
                 End Try
             End If
         Else 'load count
-            If getVideoTagCountEntry(tagid, cachedEntry) Then
+            If getTagCountEntry(g_vidTagCount, tagid, cachedEntry) Then
                 ' The entry is filled field by field right after being set to Nothing, so it is a
                 ' value type. This local is a copy, and its changes reach the cache only through
                 ' the update command below.
