@@ -393,10 +393,6 @@ Partial Public Class frmMain
             Else
                 thumb = result & thumb
                 getPictureDimensions(thumb, iWidth, iHeight, Nothing)
-                If iWidth <= 0 Or iHeight <= 0 Then
-                    iWidth = 100
-                    iHeight = 100
-                End If
             End If
         Else
             If thumb = "" Then
@@ -433,12 +429,13 @@ Partial Public Class frmMain
                     If iWidth <= 0 Or iHeight <= 0 Then
                         getPictureDimensions(ezfpImageThumbFolder & thumb, iWidth, iHeight, Nothing)
                     End If
-                    If iWidth <= 0 Or iHeight <= 0 Then
-                        iWidth = 100
-                        iHeight = 100
-                    End If
                 End If
             End If
+        End If
+        ' A thumb whose size cannot be read gets the 100x100 placeholder size too.
+        If iWidth <= 0 Or iHeight <= 0 Then
+            iWidth = 100
+            iHeight = 100
         End If
 
         imgWidth = iWidth
