@@ -24,10 +24,6 @@ Partial Public Class frmSettings
         End If
     End Function
 
-    Private Function escapeLikePattern(ByVal value As String) As String
-        Return value.Replace("!", "!!").Replace("%", "!%").Replace("_", "!_").Replace("[", "![")
-    End Function
-
     Public Function promptDeleteAllFilesInFolder(ByRef inDirectory As String) As MsgBoxResult
 
         ' Defaults to Yes, so only folders with 100 or more files get the second prompt. For

@@ -856,7 +856,7 @@ Public Class frmUpdateInfo
                             ' Keeping the tag's quotes in the pattern matches the whole tag only:
                             ' '%"cat"%' does not match a record tagged "cats". Single quotes are
                             ' doubled so the tag stays inside the SQL string literal.
-                            s.Append(" ( keytags LIKE '%""" & Replace(tagid, "'", "''") & """%' ) ")
+                            s.Append(" ( keytags LIKE '%""" & Replace(escapeLikePattern(tagid), "'", "''") & """%' ESCAPE '!' ) ")
 
                             cWhere = ""
                             ' The count comes from this query over all matching media, not from
@@ -903,7 +903,7 @@ Public Class frmUpdateInfo
                                 tag.Add(tagid, tagid)
 
                                 s.Clear()
-                                s.Append(" ( keytags LIKE '%""" & Replace(tagid, "'", "''") & """%' ) ")
+                                s.Append(" ( keytags LIKE '%""" & Replace(escapeLikePattern(tagid), "'", "''") & """%' ESCAPE '!' ) ")
 
                                 cWhere = ""
                                 rTotal = getMediaCountByTag(1, s, cWhere)
@@ -925,13 +925,14 @@ Public Class frmUpdateInfo
             str.Append("</tr></table>")
             e.Result = str
         End If
+        e.Cancel = bgwReports.CancellationPending
     End Sub
 
     Private Sub bgwReports_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwReports.RunWorkerCompleted
-        ' DoWork leaves e.Result unset when it was cancelled, so nothing is written for such a
-        ' run. Reading e.Result rethrows any exception that escaped DoWork; the Try keeps that off
-        ' the UI thread, and the Loading placeholder then stays in place.
-        If Not bgwReports.CancellationPending Then
+        ' DoWork marks a run as cancelled when cancellation was requested, so nothing is written
+        ' for such a run. Reading e.Result rethrows any exception that escaped DoWork; the Try keeps
+        ' that off the UI thread, and the Loading placeholder then stays in place.
+        If Not e.Cancelled Then
             Try
                 Dim str As New StringBuilder()
                 str.Append("<div style='margin-left:10px;'>")
@@ -952,7 +953,7 @@ Public Class frmUpdateInfo
         ' Only the bottom edge is drawn, 1px wide, in the strip left by pnlWebBack's 1px bottom
         ' padding.
         Dim borderColor As Color = Drawing.ColorTranslator.FromHtml("#DDDDDD")
-        ControlPaint.DrawBorder(e.Graphics, e.ClipRectangle, borderColor, 0, ButtonBorderStyle.None,
+        ControlPaint.DrawBorder(e.Graphics, Me.pnlWebBack.ClientRectangle, borderColor, 0, ButtonBorderStyle.None,
                                 borderColor, 0, ButtonBorderStyle.None,
                                 borderColor, 0, ButtonBorderStyle.None,
                                 borderColor, 1, ButtonBorderStyle.Solid)

@@ -2005,6 +2005,11 @@ Partial Module module2
 
 #Region "Media counts"
 
+    ''' <summary>A value for a LIKE pattern with ESCAPE '!': ! % _ and [ are matched as themselves.</summary>
+    Public Function escapeLikePattern(ByVal value As String) As String
+        Return value.Replace("!", "!!").Replace("%", "!%").Replace("_", "!_").Replace("[", "![")
+    End Function
+
     ''' <summary>
     ''' Number of videos (mtype 0) or pictures (1) tagged as tagSQL says (a condition on keytags),
     ''' themselves, through their folder or through their category; mediaSQL narrows the media.
