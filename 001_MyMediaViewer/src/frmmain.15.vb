@@ -363,13 +363,13 @@ Partial Public Class frmMain
                 getLightBoxRowColumnDetail(vReturn, SEE_MASK_INVOKEIDLIST, , "panel-castcharacter", , "panel-castcharacter lightbox-header-small", , "color:#" & g_programColors.cLightboxHighlightForeColor & " !important;")
 
             Case "castassigned"
-                vReturn.Append("<div class=""row panel-cast-row"">")
+                vReturn.Append("<div class=""row panel-castassigned-row"">")
                 vReturn.Append("<div class=""col-xs-12"">")
                 vReturn.Append("<div class=""lightbox-header-small"" style=""margin-top:10px; margin-bottom:5px !important; color:#" & g_programColors.cLightboxHighlightForeColor & ";"">Details" & EZFP_SEP & "</div>")
                 vReturn.Append("</div>")
                 vReturn.Append("</div>")
 
-                vReturn.Append("<div class=""row panel-cast-row"">")
+                vReturn.Append("<div class=""row panel-castassigned-row"">")
                 vReturn.Append("<div class=""col-xs-12"">")
                 vReturn.Append("<div style=""border-bottom:1px solid #" & g_programColors.cLightboxHighlightForeColor & "; margin-bottom:10px;""></div>")
                 vReturn.Append("</div>")
