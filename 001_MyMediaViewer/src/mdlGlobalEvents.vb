@@ -843,16 +843,16 @@ Module mdlGlobalEvents
             Case 0
 
                 ' The tip goes 10 px right of the cursor, or to its left when it would pass the
-                ' working area width.
-                If Cursor.Position.X + 10 + frmEZFPTooltip.Width > Screen.FromControl(myform).WorkingArea.Width Then
+                ' working area's right edge.
+                If Cursor.Position.X + 10 + frmEZFPTooltip.Width > Screen.FromControl(myform).WorkingArea.Right Then
                     instance.Left = Cursor.Position.X - frmEZFPTooltip.Width
                 Else
                     instance.Left = Cursor.Position.X + 10
                 End If
 
                 ' The tip goes 20 px below the cursor, or 20 px above it near the bottom.
-                If Cursor.Position.Y + 20 + frmEZFPTooltip.Height > Screen.FromControl(myform).WorkingArea.Height Then
-                    instance.Top = Cursor.Position.Y - 20
+                If Cursor.Position.Y + 20 + frmEZFPTooltip.Height > Screen.FromControl(myform).WorkingArea.Bottom Then
+                    instance.Top = Cursor.Position.Y - 20 - frmEZFPTooltip.Height
                 Else
                     instance.Top = Cursor.Position.Y + 20
                 End If
