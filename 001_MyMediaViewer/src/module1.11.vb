@@ -48,7 +48,7 @@ Partial Module module1
                 ' it. For example, "photo" with ".jpg" gives "photo.jpg". If the request fails,
                 ' name and ext stay empty.
                 If _wfp.ext.Trim.Length > 0 AndAlso _
-                   Not _wfp.name.EndsWith(_wfp.ext) Then _wfp.name &= _wfp.ext
+                   Not _wfp.name.EndsWith(_wfp.ext, StringComparison.OrdinalIgnoreCase) Then _wfp.name &= _wfp.ext
                 httpResponse.Close()
             End Using
         Catch ex As Exception
@@ -270,21 +270,22 @@ Partial Module module1
 
             httpRequest.ContentLength = postData.Length
             httpRequest.ContentType = "application/x-www-form-urlencoded"
-            Dim _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
-            _streamWriter.Write(postData)
-            _streamWriter.Close()
-            Dim _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
-            _ajaxResult = _streamReader.ReadToEnd()
-            Dim _obj As JObject = JObject.Parse(_ajaxResult)
-            _obj = JsonConvert.DeserializeObject(Of JObject)(_ajaxResult)
-            ' Returns only the "result" field. A reply that is not JSON, or that lacks "result",
-            ' throws and returns "". An empty JSON object returns the raw text.
-            If _obj.HasValues Then
-                _ajaxResult = _obj.GetValue("result").ToString()
+            Using _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
+                _streamWriter.Write(postData)
+            End Using
+            Using _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
+                _ajaxResult = _streamReader.ReadToEnd()
+                Dim _obj As JObject = JObject.Parse(_ajaxResult)
+                _obj = JsonConvert.DeserializeObject(Of JObject)(_ajaxResult)
+                ' Returns only the "result" field. A reply that is not JSON, or that lacks "result",
+                ' throws and returns "". An empty JSON object returns the raw text.
+                If _obj.HasValues Then
+                    _ajaxResult = _obj.GetValue("result").ToString()
 
-            End If
-            _streamReader.Close()
-            httpRequest.GetResponse().Close()
+                End If
+                _streamReader.Close()
+                httpRequest.GetResponse().Close()
+            End Using
         Catch ex As Exception
             _ajaxResult = ""
         End Try
