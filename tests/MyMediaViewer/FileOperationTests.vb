@@ -152,4 +152,13 @@ Public Class FileOperationTests
         ClickMenu("SetTitleToFilenameToolStripMenuItem", yes, yes)
         Assert.Equal("first take", Scalar("SELECT title FROM movies WHERE ID = " & id))
     End Sub
+
+    'A web file's name for a download (the browser's downloads, Job 9): a name whose upper-case extension
+    'matches the content type (CLIP.MP4 sent as video/mp4) keeps it and gets no second extension
+    <Fact>
+    Public Sub DownloadNameKeepsAnUpperCaseExtension()
+        Using site As New LocalSite(New Dictionary(Of String, Byte()) From {{"CLIP.MP4", New Byte() {0}}})
+            Assert.Equal("CLIP.MP4", p.Run(Function() getFileDownloadProperties(site.Url & "CLIP.MP4").name))
+        End Using
+    End Sub
 End Class
