@@ -113,15 +113,15 @@ Partial Module module1
                 ' count that StreamWriter writes as UTF-8.
                 wrequest.ContentLength = qs.Length
                 wrequest.ContentType = "application/x-www-form-urlencoded"
-                Dim requestWriter As StreamWriter = New StreamWriter(wrequest.GetRequestStream)
-                requestWriter.Write(qs)
-                requestWriter.Close()
-                requestWriter.Dispose()
-                Dim responseReader As StreamReader = New StreamReader(wrequest.GetResponse().GetResponseStream)
-                Dim tstr As String = responseReader.ReadToEnd
-                responseReader.Close()
-                responseReader.Dispose()
-                wrequest.GetResponse.Close()
+                Using requestWriter As StreamWriter = New StreamWriter(wrequest.GetRequestStream)
+                    requestWriter.Write(qs)
+                End Using
+                Dim tstr As String
+                Using wresponse As WebResponse = wrequest.GetResponse()
+                    Using responseReader As StreamReader = New StreamReader(wresponse.GetResponseStream)
+                        tstr = responseReader.ReadToEnd
+                    End Using
+                End Using
                 ' Any reply containing "ERROR" is read as a JSON EZCommToken. Every other reply
                 ' must be "<version> <month>/<day>/<year>" separated by a space.
                 If InStr(tstr, "ERROR") > 0 Then
@@ -174,8 +174,8 @@ Partial Module module1
                                     ' The major version is the text before the first dot. Above 4,
                                     ' the user must confirm a second prompt before the update
                                     ' starts.
-                                    If CInt(myVersion.Substring(0, myVersion.IndexOf("."))) > 4 Then
-                                        If frmEZFPMessageBox.showEZFPMsgBox("Registration keys from previous versions of EazyFlixPix may not work with <b>v" & myVersion & "</b>. If you have a registration key, please check with the LanbeTia website before updating." & vbCrLf & vbCrLf & "Would you like to continue with this update?", 32, 4, "EazyFlixPix", "", False, False, Nothing, 0, "", True, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, isTrayEvent, False, False) = vbYes Then
+                                    If CInt(Tokens(0).Substring(0, Tokens(0).IndexOf("."))) > 4 Then
+                                        If frmEZFPMessageBox.showEZFPMsgBox("Registration keys from previous versions of EazyFlixPix may not work with <b>v" & Tokens(0) & "</b>. If you have a registration key, please check with the LanbeTia website before updating." & vbCrLf & vbCrLf & "Would you like to continue with this update?", 32, 4, "EazyFlixPix", "", False, False, Nothing, 0, "", True, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, isTrayEvent, False, False) = vbYes Then
                                             ' newversion is recorded before cleanupAndUnload("3")
                                             ' is called.
                                             setConfigValueByParam("newversion", "1", Nothing, False, False)
