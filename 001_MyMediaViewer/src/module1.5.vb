@@ -310,7 +310,9 @@ Partial Module Module1
 
                                 bytesDownloaded += i
                                 ' Worked example: 32768 bytes of a 131072-byte response gives 25.
-                                pctComplete = CInt(((bytesDownloaded / mystream.ContentLength) * 100))
+                                If mystream.ContentLength > 0 Then
+                                    pctComplete = CInt(((bytesDownloaded / mystream.ContentLength) * 100))
+                                End If
 
                                 'write to file stream
                                 fstr.Write(buf1, 0, i)
