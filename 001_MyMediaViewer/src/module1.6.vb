@@ -105,47 +105,50 @@ Partial Module module1
                 Next
             End If
         Catch ex As Exception
-
+            frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+            Return
         End Try
         frmEZFPMessageBox.showEZFPMsgBox("Done!", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
     End Sub
 
     Public Sub doExportDBSettings()
         Try
-            Dim connection As New SqlCeConnection
-            Dim sqlce As System.Data.EntityClient.EntityConnection = db.Connection
-            Dim existingDict As New Dictionary(Of String, String)
-            connection.ConnectionString = sqlce.StoreConnection.ConnectionString
-            connection.Open()
-            Using cmd As New SqlCeCommand("SELECT * FROM configsettings order by parameter", connection)
-                Using cmdRead As SqlCeDataReader = cmd.ExecuteResultSet(ResultSetOptions.None)
-                    Do While cmdRead.Read
-                        If Not existingDict.ContainsKey(CStr(cmdRead("parameter"))) Then
-                            existingDict.Add(CStr(cmdRead("parameter")), CStr(cmdRead("value1")))
-                        End If
-                    Loop
-                    cmdRead.Close()
-                End Using
-            End Using
-            connection.Close()
-            connection.Dispose()
-            KillFiles(LocalAppDataFolder + "\config.bin", False)
-
-            Using symProv As New System.Security.Cryptography.DESCryptoServiceProvider
-                symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                Using Strm As New System.IO.FileStream(LocalAppDataFolder + "\config.bin", IO.FileMode.OpenOrCreate)
-                    Using encryptor As System.Security.Cryptography.ICryptoTransform = symProv.CreateEncryptor
-                        Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
-                            Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                            binFormatter.Serialize(cryptStrm, existingDict)
-                        End Using
+            Using connection As New SqlCeConnection
+                Dim sqlce As System.Data.EntityClient.EntityConnection = db.Connection
+                Dim existingDict As New Dictionary(Of String, String)
+                connection.ConnectionString = sqlce.StoreConnection.ConnectionString
+                connection.Open()
+                Using cmd As New SqlCeCommand("SELECT * FROM configsettings order by parameter", connection)
+                    Using cmdRead As SqlCeDataReader = cmd.ExecuteResultSet(ResultSetOptions.None)
+                        Do While cmdRead.Read
+                            If Not existingDict.ContainsKey(CStr(cmdRead("parameter"))) Then
+                                existingDict.Add(CStr(cmdRead("parameter")), CStr(cmdRead("value1")))
+                            End If
+                        Loop
+                        cmdRead.Close()
                     End Using
-                    Strm.Close()
+                End Using
+                connection.Close()
+                connection.Dispose()
+                KillFiles(LocalAppDataFolder + "\config.bin", False)
+
+                Using symProv As New System.Security.Cryptography.DESCryptoServiceProvider
+                    symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
+                    symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
+                    Using Strm As New System.IO.FileStream(LocalAppDataFolder + "\config.bin", IO.FileMode.OpenOrCreate)
+                        Using encryptor As System.Security.Cryptography.ICryptoTransform = symProv.CreateEncryptor
+                            Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
+                                Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                                binFormatter.Serialize(cryptStrm, existingDict)
+                            End Using
+                        End Using
+                        Strm.Close()
+                    End Using
                 End Using
             End Using
         Catch ex As Exception
-
+            frmEZFPMessageBox.showEZFPMsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
+            Return
         End Try
         frmEZFPMessageBox.showEZFPMsgBox("Configuration settings have been saved to ''" + LocalAppDataFolder + "\config.bin'", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
     End Sub
@@ -260,7 +263,7 @@ Partial Module module1
                 Using symProv As New DESCryptoServiceProvider
                     symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
                     symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                    Using Strm As New FileStream(ezfpCacheFolder + "\vlastviewf.bin", IO.FileMode.OpenOrCreate)
+                    Using Strm As New FileStream(ezfpCacheFolder + "\vlastviewf.bin", IO.FileMode.Create)
                         Using encryptor As ICryptoTransform = symProv.CreateEncryptor
                             Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
                                 Dim binFormatter As New BinaryFormatter()
@@ -294,7 +297,7 @@ Partial Module module1
             Using symProv As New DESCryptoServiceProvider
                 symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
                 symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                Using Strm As New FileStream(ezfpCacheFolder + "\vlastview.bin", IO.FileMode.OpenOrCreate)
+                Using Strm As New FileStream(ezfpCacheFolder + "\vlastview.bin", IO.FileMode.Create)
                     Using encryptor As ICryptoTransform = symProv.CreateEncryptor
                         Using cryptStrm As Stream = New CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
                             Dim binFormatter As New BinaryFormatter()
@@ -324,7 +327,7 @@ Partial Module module1
                 Using symProv As New DESCryptoServiceProvider
                     symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
                     symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                    Using Strm As New FileStream(ezfpCacheFolder + "\video_rs.bin", IO.FileMode.OpenOrCreate)
+                    Using Strm As New FileStream(ezfpCacheFolder + "\video_rs.bin", IO.FileMode.Create)
                         Using encryptor As ICryptoTransform = symProv.CreateEncryptor
                             Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
                                 Dim binFormatter As New BinaryFormatter()
@@ -409,7 +412,7 @@ Partial Module module1
                 Using symProv As New DESCryptoServiceProvider
                     symProv.Key = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
                     symProv.IV = System.Text.Encoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
-                    Using Strm As New FileStream(ezfpCacheFolder + "\image_rs.bin", IO.FileMode.OpenOrCreate)
+                    Using Strm As New FileStream(ezfpCacheFolder + "\image_rs.bin", IO.FileMode.Create)
                         Using encryptor As ICryptoTransform = symProv.CreateEncryptor
                             Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
                                 Dim binFormatter As New BinaryFormatter()
