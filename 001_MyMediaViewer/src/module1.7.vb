@@ -16,7 +16,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(ezfpCacheFolder & "\icb.bin", FileMode.OpenOrCreate)
+                Using fStream As New FileStream(ezfpCacheFolder & "\icb.bin", FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -108,7 +108,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(ezfpCacheFolder & "\vfcache.bin", FileMode.OpenOrCreate)
+                Using fStream As New FileStream(ezfpCacheFolder & "\vfcache.bin", FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -177,7 +177,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(ezfpCacheFolder & "\tag.bin", FileMode.OpenOrCreate)
+                Using fStream As New FileStream(ezfpCacheFolder & "\tag.bin", FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -279,7 +279,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(ezfpCacheFolder & "\mplayer.bin", FileMode.OpenOrCreate)
+                Using fStream As New FileStream(ezfpCacheFolder & "\mplayer.bin", FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -357,7 +357,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(ezfpCacheFolder & "\fcache.bin", FileMode.OpenOrCreate)
+                Using fStream As New FileStream(ezfpCacheFolder & "\fcache.bin", FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -464,7 +464,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(mcsCacheFileName, FileMode.OpenOrCreate)
+                Using fStream As New FileStream(mcsCacheFileName, FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
@@ -546,7 +546,7 @@ Partial Module module1
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(Qe98ferMv908eweRXc0sSDwe9)
 
                 'Create a file stream to write the encrypted file.
-                Using fStream As New FileStream(mfCacheFileName, FileMode.OpenOrCreate)
+                Using fStream As New FileStream(mfCacheFileName, FileMode.Create)
                     'Create a DES encryptor from the DES instance.
                     Using encryptor As ICryptoTransform = DES.CreateEncryptor()
                         'Create crypto stream set to write and do a
