@@ -70,7 +70,7 @@ Partial Module module1
             Using DES As New DESCryptoServiceProvider
                 DES.Key = ASCIIEncoding.ASCII.GetBytes(cacheCryptoKey)
                 DES.IV = ASCIIEncoding.ASCII.GetBytes(cacheCryptoKey)
-                Using sFile As New FileStream(ezfpCacheFolder & "\utcache.bin", FileMode.OpenOrCreate)
+                Using sFile As New FileStream(ezfpCacheFolder & "\utcache.bin", FileMode.Create)
                     Using cryptoStream As ICryptoTransform = DES.CreateEncryptor()
                         Using encryptedStream As Stream = New CryptoStream(sFile, cryptoStream, CryptoStreamMode.Write)
                             Using writer As New BinaryWriter(encryptedStream)
