@@ -240,15 +240,17 @@ Partial Module module1
             request.ContentType = "application/x-www-form-urlencoded"
 
             ' post data is sent as a stream
-            Dim writer As StreamWriter = New StreamWriter(request.GetRequestStream())
-            writer.Write(data)
-            writer.Close()
+            Using writer As StreamWriter = New StreamWriter(request.GetRequestStream())
+                writer.Write(data)
+            End Using
 
             ' returned values are returned as a stream, then read into a string
-            Dim reader As StreamReader = New StreamReader(request.GetResponse().GetResponseStream())
-            Dim responseString = reader.ReadToEnd()
-            reader.Close()
-            request.GetResponse().Close()
+            Dim responseString As String
+            Using response As WebResponse = request.GetResponse()
+                Using reader As StreamReader = New StreamReader(response.GetResponseStream())
+                    responseString = reader.ReadToEnd()
+                End Using
+            End Using
 
             responseString = doUnecryptJSONServerResponse(responseString)
 
