@@ -20,11 +20,14 @@ Public Class RSA
     ''' </summary>
     Public Shared Function Encrypt(ByVal Data() As Byte, ByVal Publickey As String) As RSAresult
         Try
-            Dim RSA As RSACryptoServiceProvider = New RSACryptoServiceProvider
-            RSA.FromXmlString(Publickey)
-            ' ExportParameters(False) keeps only the public part, so the XML may also hold a
-            ' private key.
-            Return New RSAresult(RSAEncrypt(Data, RSA.ExportParameters(False), False))
+            Using RSA As RSACryptoServiceProvider = New RSACryptoServiceProvider
+                RSA.FromXmlString(Publickey)
+                ' ExportParameters(False) keeps only the public part, so the XML may also hold a
+                ' private key.
+                Dim Result() As Byte = RSAEncrypt(Data, RSA.ExportParameters(False), False)
+                If Result Is Nothing Then Return Nothing
+                Return New RSAresult(Result)
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -35,11 +38,14 @@ Public Class RSA
     ''' </summary>
     Public Shared Function Decrypt(ByVal Data() As Byte, ByVal Privatekey As String) As RSAresult
         Try
-            Dim RSA As RSACryptoServiceProvider = New RSACryptoServiceProvider
-            RSA.FromXmlString(Privatekey)
-            ' If RSADecrypt fails, it returns Nothing after its own message box. The RSAresult
-            ' then wraps Nothing, so AsString and AsBase64String throw.
-            Return New RSAresult(RSADecrypt(Data, RSA.ExportParameters(True), False))
+            Using RSA As RSACryptoServiceProvider = New RSACryptoServiceProvider
+                RSA.FromXmlString(Privatekey)
+                ' If RSADecrypt fails, it returns Nothing after its own message box. Nothing is
+                ' then returned here instead of an RSAresult.
+                Dim Result() As Byte = RSADecrypt(Data, RSA.ExportParameters(True), False)
+                If Result Is Nothing Then Return Nothing
+                Return New RSAresult(Result)
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
