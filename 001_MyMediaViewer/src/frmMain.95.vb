@@ -643,7 +643,7 @@ Partial Public Class frmMain : Inherits MyMediaViewer.EZFPExtendedForm : Impleme
                     ' Single quotes are doubled for the SQL literal. The tag is wrapped in
                     ' double quotes so it only matches a whole quoted entry in keytags: the
                     ' tag cat matches "cat" but not "cats".
-                    ezfp_imgtagSQL.Append(" ( keytags LIKE '%""" & Replace(tag, "'", "''") & """%' ) ")
+                    ezfp_imgtagSQL.Append(" ( keytags LIKE '%""" & Replace(escapeLikePattern(tag), "'", "''") & """%' ESCAPE '!' ) ")
                     'this call gets here because we are using the link from "Images by Tag" - this is the case for ALL TAGGED IMAGES.
                     'the count that is retrieved below is NOT DEPENDENT on whether user has 
                     'already visited a folder and navigated the file tag categories of a specific folder
