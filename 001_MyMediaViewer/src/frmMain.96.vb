@@ -103,7 +103,7 @@ Partial Public Class frmMain
                     ' Matches the tag wrapped in double quotes anywhere in keytags. Single quotes
                     ' are doubled so that a quote in the tag does not end the SQL literal. For
                     ' example, O'Neil becomes '%"O''Neil"%'.
-                    sql.Append(" ( keytags LIKE '%""" & Replace(tag, "'", "''") & """%' ) ")
+                    sql.Append(" ( keytags LIKE '%""" & Replace(escapeLikePattern(tag), "'", "''") & """%' ESCAPE '!' ) ")
                     Dim tcount As Integer = getMediaCountByTag(0, sql, mediaSQL)
                     retVal = tcount
                     ' Plural for 0 and for counts above 1: 0 gives "0 videos", 1 gives "1 video",
