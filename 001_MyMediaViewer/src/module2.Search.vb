@@ -503,19 +503,19 @@ Partial Module module2
                 Dim tag As String = kvp.Key
                 If tag.Contains(EZFP_EXCLUDE_TAG) Then
                     tag = tag.Replace(EZFP_EXCLUDE_TAG, "").Replace(EZFP_EXACT_TAG, "")
-                    excludes.Add(" keytags NOT LIKE '%""" & tag.Replace("'", "''") & """%' ")
+                    excludes.Add(" keytags NOT LIKE '%""" & escapeLikePattern(tag).Replace("'", "''") & """%' ESCAPE '!' ")
                 ElseIf tag.Contains(EZFP_EXACT_TAG) Then
                     tag = tag.Replace(EZFP_EXACT_TAG, "")
-                    includes.Add(" keytags LIKE '%""" & tag.Replace("'", "''") & """%' ")
+                    includes.Add(" keytags LIKE '%""" & escapeLikePattern(tag).Replace("'", "''") & """%' ESCAPE '!' ")
                 Else
-                    includes.Add(" keytags LIKE '%" & tag.Replace("'", "''") & "%' ")
+                    includes.Add(" keytags LIKE '%" & escapeLikePattern(tag).Replace("'", "''") & "%' ESCAPE '!' ")
                 End If
                 names.Add(kvp.Value.Replace(EZFP_EXCLUDE_TAG, "").Replace(EZFP_EXACT_TAG, ""))
             Next
         End If
         If Not IsNothing(checkedtags) Then
             For Each t As Object In checkedtags
-                includes.Add(" keytags LIKE '%""" & CStr(t).Replace("'", "''") & """%' ")
+                includes.Add(" keytags LIKE '%""" & escapeLikePattern(CStr(t)).Replace("'", "''") & """%' ESCAPE '!' ")
                 names.Add(CStr(t))
             Next
         End If
