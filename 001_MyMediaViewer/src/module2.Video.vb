@@ -332,11 +332,11 @@ Partial Module module2
         If Not IsNothing(g_movieSearchKeywords) Then
             For Each kv As KeyValuePair(Of String, String) In g_movieSearchKeywords
                 If kv.Key.Contains(EZFP_EXCLUDE_TAG) Then
-                    excluded.Add(" keytags NOT LIKE '%""" & Replace(Replace(kv.Key, "'", "''"), EZFP_EXCLUDE_TAG, "") & """%' ")
+                    excluded.Add(" keytags NOT LIKE '%""" & Replace(Replace(escapeLikePattern(kv.Key), "'", "''"), EZFP_EXCLUDE_TAG, "") & """%' ESCAPE '!' ")
                 ElseIf kv.Key.Contains(EZFP_EXACT_TAG) Then
-                    included.Add(" keytags LIKE '%""" & Replace(Replace(kv.Key, "'", "''"), EZFP_EXACT_TAG, "") & """%' ")
+                    included.Add(" keytags LIKE '%""" & Replace(Replace(escapeLikePattern(kv.Key), "'", "''"), EZFP_EXACT_TAG, "") & """%' ESCAPE '!' ")
                 Else
-                    included.Add(" keytags LIKE '%" & Replace(kv.Key, "'", "''") & "%' ")
+                    included.Add(" keytags LIKE '%" & Replace(escapeLikePattern(kv.Key), "'", "''") & "%' ESCAPE '!' ")
                 End If
             Next
         End If
@@ -346,7 +346,7 @@ Partial Module module2
         If Not IsNothing(vidcheckedtags) Then
             Dim checkedTags As New List(Of String)
             For Each t As Object In vidcheckedtags
-                checkedTags.Add(" keytags LIKE '%" & Replace(CStr(t), "'", "''") & "%' ")
+                checkedTags.Add(" keytags LIKE '%" & Replace(escapeLikePattern(CStr(t)), "'", "''") & "%' ESCAPE '!' ")
             Next
             If checkedTags.Count > 0 Then
                 Dim checkedJoin As String = If(frmMain.ANYOfTheseTagsToolStripMenuItem.Checked, " OR ", " AND ")
@@ -454,9 +454,9 @@ Partial Module module2
         Try
             Using conn As New SqlCeConnection(getDBConnectionString())
                 conn.Open()
-                Using cmd As New SqlCeCommand("SELECT remoteid FROM keyword WHERE type = @0 AND keytags LIKE @1", conn)
+                Using cmd As New SqlCeCommand("SELECT remoteid FROM keyword WHERE type = @0 AND keytags LIKE @1 ESCAPE '!'", conn)
                     cmd.Parameters.AddWithValue("@0", CInt(mediaTypes.movie))
-                    cmd.Parameters.AddWithValue("@1", "%" & tagText & "%")
+                    cmd.Parameters.AddWithValue("@1", "%" & escapeLikePattern(tagText) & "%")
                     Using r As SqlCeDataReader = cmd.ExecuteReader()
                         While r.Read
                             If Not IsDBNull(r(0)) Then ids.Add(CInt(r(0)))
