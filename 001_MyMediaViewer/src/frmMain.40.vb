@@ -291,7 +291,7 @@ Partial Public Class frmMain
                                         If keywordStringArray.Length > 0 Then
                                             keywordStringArray.Append(" AND ")
                                         End If
-                                        keywordStringArray.Append(" keytags NOT LIKE '%""" & Replace(Replace(KeyValue.Key, "'", "''"), EZFP_EXCLUDE_TAG, "") & """%' ")
+                                        keywordStringArray.Append(" keytags NOT LIKE '%""" & Replace(Replace(escapeLikePattern(KeyValue.Key), "'", "''"), EZFP_EXCLUDE_TAG, "") & """%' ESCAPE '!' ")
                                     Else
                                         If stringArrayKeywords.Length > 0 Then
                                             ' Criteria 1 or 3 join the included keywords with
@@ -306,9 +306,9 @@ Partial Public Class frmMain
                                         End If
                                         'test for exact match tag
                                         If KeyValue.Key.Contains(EZFP_EXACT_TAG) Then
-                                            stringArrayKeywords.Append(" keytags LIKE '%""" & Replace(Replace(KeyValue.Key, "'", "''"), EZFP_EXACT_TAG, "") & """%' ")
+                                            stringArrayKeywords.Append(" keytags LIKE '%""" & Replace(Replace(escapeLikePattern(KeyValue.Key), "'", "''"), EZFP_EXACT_TAG, "") & """%' ESCAPE '!' ")
                                         Else
-                                            stringArrayKeywords.Append(" keytags LIKE '%" & Replace(KeyValue.Key, "'", "''") & "%' ")
+                                            stringArrayKeywords.Append(" keytags LIKE '%" & Replace(escapeLikePattern(KeyValue.Key), "'", "''") & "%' ESCAPE '!' ")
                                         End If
                                     End If
                                 Next
@@ -326,7 +326,7 @@ Partial Public Class frmMain
                                             stringArrayKeywords.Append(" AND ")
                                         End If
                                     End If
-                                    stringArrayKeywords.Append(" keytags LIKE '%" & Replace(istatus2, "'", "''") & "%' ")
+                                    stringArrayKeywords.Append(" keytags LIKE '%" & Replace(escapeLikePattern(istatus2), "'", "''") & "%' ESCAPE '!' ")
                                 Next
                             End If
 
