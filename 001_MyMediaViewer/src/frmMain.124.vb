@@ -76,12 +76,12 @@ Partial Public Class frmMain
                         tmpEntityServerConnection.ConnectionString = DirectCast(db.Connection, System.Data.EntityClient.EntityConnection).StoreConnection.ConnectionString
                         Using gkw_cmd As SqlCeCommand = New SqlCeCommand
                             gkw_cmd.Connection = tmpEntityServerConnection
-                            gkw_cmd.CommandText = "SELECT * FROM keyword WHERE " & sqlWhere & " AND keytags LIKE @tag ORDER BY keyword"
+                            gkw_cmd.CommandText = "SELECT * FROM keyword WHERE " & sqlWhere & " AND keytags LIKE @tag ESCAPE '!' ORDER BY keyword"
                             ' The tag is wrapped in double quotes inside the LIKE pattern, so only
                             ' a whole quoted tag in keytags matches. For example, tag abc matches
                             ' "abc" but not "abcd". The tag goes in as a parameter, while sqlWhere
                             ' is built only from enum values.
-                            gkw_cmd.Parameters.AddWithValue("@tag", "%" & """" & l_TagAssignedObject.Tag & """" & "%")
+                            gkw_cmd.Parameters.AddWithValue("@tag", "%" & """" & escapeLikePattern(l_TagAssignedObject.Tag) & """" & "%")
                             tmpEntityServerConnection.Open()
 
                             Using gkw_rsultset As SqlCeDataReader = gkw_cmd.ExecuteResultSet(ResultSetOptions.Scrollable)
