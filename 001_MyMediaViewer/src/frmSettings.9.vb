@@ -277,7 +277,7 @@ Partial Public Class frmSettings
         ' the quotes so that only whole quoted values match.
         Dim sTemp As String = """" & oldTag & """"
 
-        For Each kitem In getKeywordBySQL("SELECT id, keyword as keyword1, type, remoteID, GUID, fullpath, filename, keytags FROM keyword WHERE keytags like {0}", "%" & sTemp & "%")
+        For Each kitem In getKeywordBySQL("SELECT id, keyword as keyword1, type, remoteID, GUID, fullpath, filename, keytags FROM keyword WHERE keytags like {0} ESCAPE '!'", "%" & escapeLikePattern(sTemp) & "%")
 
             Dim id As Integer = kitem.ID
 
