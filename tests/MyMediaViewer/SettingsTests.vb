@@ -513,10 +513,14 @@ Public Class SettingsTests
         Assert.Contains("context_menu.png", File.ReadAllText(Path.Combine(p.Folder, "temp", "tips.htm")))
         Assert.True(File.Exists(Path.Combine(p.Folder, "temp", "context_menu.png")))
 
-        Dim tag As String = "k54" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        'a tag with "_", and a second video tagged the same with "x" in its place
+        Dim tag As String = "k54_" & Guid.NewGuid.ToString("N").Substring(0, 6)
         Dim id As Integer = p.Run(Function() getNextKeywordId())
         p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id, "/k54/", tag & ".mp4"))
         p.Run(Function() ExecSQL("INSERT INTO keyword (ID, keyword, type, remoteID, keytags) VALUES ({0}, {1}, {2}, {3}, {4})", id, tag, CInt(keywordTypeEnum.MOVIE), 900000 + id, """" & tag & """"))
+        Dim id2 As Integer = p.Run(Function() getNextKeywordId())
+        p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id2, "/k54/", tag.Replace("_", "x") & ".mp4"))
+        p.Run(Function() ExecSQL("INSERT INTO keyword (ID, keyword, type, remoteID, keytags) VALUES ({0}, {1}, {2}, {3}, {4})", id2, tag.Replace("_", "x"), CInt(keywordTypeEnum.MOVIE), 900000 + id2, """" & tag.Replace("_", "x") & """"))
         Dim report As String = Nothing
         Dim done As New ManualResetEvent(False)
         Try
@@ -535,8 +539,8 @@ Public Class SettingsTests
         Finally
             p.Run(Sub()
                       Fm.frmUpdateInfo.Close()
-                      ExecSQL("DELETE FROM keyword WHERE ID = {0}", id)
-                      ExecSQL("DELETE FROM movies WHERE ID = {0}", 900000 + id)
+                      ExecSQL("DELETE FROM keyword WHERE ID = {0} OR ID = {1}", id, id2)
+                      ExecSQL("DELETE FROM movies WHERE ID = {0} OR ID = {1}", 900000 + id, 900000 + id2)
                   End Sub)
         End Try
     End Sub
