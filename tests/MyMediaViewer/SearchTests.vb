@@ -311,6 +311,27 @@ Public Class SearchTests
         Next
     End Sub
 
+    'In the search dialog a tag with "_" finds the videos tagged with it, not those whose tag has
+    'another character in its place
+    <Fact>
+    Public Sub TagSearchTakesAnUnderscoreAsItStands()
+        Dim w As String = Word("vole")
+        Dim d As String = ImportVideos(p, "liketag", w & "_under.mp4", w & "_other.mp4")
+        ShowAndSelect(p, d, w & "_under.mp4")
+        TagSelected(p, w & "_t")
+        ShowAndSelect(p, d, w & "_other.mp4")
+        TagSelected(p, w & "xt")
+        p.Run(Sub()
+                  M.openSearch()
+                  Search.cmboKeyword.Text = ""
+                  Search.txtAddNewTag.Text = w & "_t"
+                  Search.cbAddNewTag.PerformClick()
+                  Search.rbSearchCriteria1.Checked = True
+                  Search.cbSearch.PerformClick()
+              End Sub)
+        Assert.Equal({w & "_under.mp4"}, ShownVideos(p))
+    End Sub
+
     'In the search dialog a tag marked "exclude" keeps its mark after a "NONE of these tags" search,
     'so the next search still leaves it out (issue 46)
     <Fact>
