@@ -113,7 +113,9 @@ Public Class Form1
                                     Exit Do
                                 End If
                                 totalBytesRead = totalBytesRead + count
-                                percentageDownloaded = (totalBytesRead / response.ContentLength) * 100
+                                If response.ContentLength > 0 Then
+                                    percentageDownloaded = (totalBytesRead / response.ContentLength) * 100
+                                End If
                                 displayStatus("Downloading EazyFlixPix update: " & percentageDownloaded & "%")
                                 pnlStatus.Refresh()
 
