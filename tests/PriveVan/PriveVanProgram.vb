@@ -88,10 +88,10 @@ Public Class PriveVanProgram
     End Function
 
     'An update as the server would hold it: a new EazyFlixPix.exe as .tmp, a file in a subfolder and
-    'enough stored data to pass PriveVan's 1,000,000-byte check on downloads
-    Public Shared Sub MakeUpdateZip(zipFile As String, version As String)
+    'enough stored data to pass PriveVan's 1,000,000-byte check on downloads (or fillerSize bytes)
+    Public Shared Sub MakeUpdateZip(zipFile As String, version As String, Optional fillerSize As Integer = 1000000)
         Directory.CreateDirectory(Path.GetDirectoryName(zipFile))
-        Dim filler(1000000) As Byte
+        Dim filler(fillerSize) As Byte
         Dim r As New Random(7)
         r.NextBytes(filler)
         Using z As New ZipFile

@@ -26,6 +26,29 @@ Public Class PriveVanTests
         End Using
     End Sub
 
+    'An update zip over 21.5 MB sent chunked (no Content-Length) by a server of the test's own
+    <Fact>
+    Public Sub UpdateDownloadsALargeZipSentWithoutContentLength()
+        Using pv As New PriveVanProgram, site As New Net.HttpListener
+            Dim zip As String = Path.Combine(pv.ServerFolder, "ezfpclient_updates.zip")
+            PriveVanProgram.MakeUpdateZip(zip, "chunked", 22000000)
+            site.Prefixes.Add("http://127.0.0.1:" & pv.Port & "/")
+            site.Start()
+            site.BeginGetContext(Sub(ar)
+                                     Try
+                                         Dim c As Net.HttpListenerContext = site.EndGetContext(ar)
+                                         c.Response.SendChunked = True
+                                         Dim data() As Byte = File.ReadAllBytes(zip)
+                                         c.Response.OutputStream.Write(data, 0, data.Length)
+                                         c.Response.Close()
+                                     Catch ex As Exception
+                                     End Try
+                                 End Sub, Nothing)
+            Assert.Equal(0, pv.Run("-update"))
+            Assert.Equal("plugins chunked", pv.ReadFile("plugins/readme.txt"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdateLocalExtractsTheZipInTheFolder()
         Using pv As New PriveVanProgram
