@@ -268,13 +268,15 @@ Public Class Form1
             httpRequest.Method = "POST"
             httpRequest.ContentLength = formParameters.Length
             httpRequest.ContentType = "application/x-www-form-urlencoded"
-            Dim request_writer As New System.IO.StreamWriter(httpRequest.GetRequestStream)
-            request_writer.Write(formParameters)
-            request_writer.Close()
-            Dim response_reader As New System.IO.StreamReader(httpRequest.GetResponse.GetResponseStream)
-            Dim responseData As String = response_reader.ReadToEnd
-            response_reader.Close()
-            httpRequest.GetResponse.Close()
+            Using request_writer As New System.IO.StreamWriter(httpRequest.GetRequestStream)
+                request_writer.Write(formParameters)
+            End Using
+            Dim responseData As String
+            Using response As WebResponse = httpRequest.GetResponse
+                Using response_reader As New System.IO.StreamReader(response.GetResponseStream)
+                    responseData = response_reader.ReadToEnd
+                End Using
+            End Using
             If responseData.Trim.Length > 0 Then
                 doGetBackupUpdateURL = responseData.Trim
             End If
