@@ -181,9 +181,17 @@ Public Class LaunchTests
             Dim p As Process = prog.Start()
             Assert.True(prog.WaitForMainWindow(p), prog.Printed)
             Assert.True(ProgramProcess.WaitFor(Function() ProgramProcess.Windows("^Update$").Any, 60), "no update offered" & vbLf & prog.Printed)
-            'Update, clicked again until the program ends (the offer comes while the start is still busy)
+            'Update, clicked again until the warning that keys of earlier versions may not work with v99.9 comes
+            '(the offer comes while the start is still busy), then Yes to it until the program ends
             Assert.True(ProgramProcess.WaitFor(Function()
                                                    For Each w As String In ProgramProcess.Windows("^Update$")
+                                                       ProgramProcess.Click(w, 20, 10)
+                                                   Next
+                                                   Return p.HasExited OrElse ProgramProcess.Windows("^Yes$").Any
+                                               End Function, 60), "no warning" & vbLf & prog.Printed)
+            Assert.False(p.HasExited, "updated without the warning")
+            Assert.True(ProgramProcess.WaitFor(Function()
+                                                   For Each w As String In ProgramProcess.Windows("^Yes$")
                                                        ProgramProcess.Click(w, 20, 10)
                                                    Next
                                                    Return p.WaitForExit(2000)
