@@ -325,14 +325,15 @@ Partial Module module1
 
                 httpRequest.ContentLength = _postData.Length
                 httpRequest.ContentType = "application/x-www-form-urlencoded"
-                Dim _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
-                _streamWriter.Write(_postData)
-                _streamWriter.Close()
+                Using _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
+                    _streamWriter.Write(_postData)
+                End Using
                 Dim _result As String = ""
-                Dim _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
-                _result = _streamReader.ReadToEnd()
-                _streamReader.Close()
-                httpRequest.GetResponse().Close()
+                Using _response As WebResponse = httpRequest.GetResponse()
+                    Using _streamReader As New StreamReader(_response.GetResponseStream())
+                        _result = _streamReader.ReadToEnd()
+                    End Using
+                End Using
                 ' A literal FAILURE reply, or one containing a "Parse error" message, is treated
                 ' as no configuration.
                 If _result.Equals("FAILURE") Or _
@@ -423,14 +424,15 @@ Partial Module module1
 
                 httpRequest.ContentLength = _postData.Length
                 httpRequest.ContentType = "application/x-www-form-urlencoded"
-                Dim _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
-                _streamWriter.Write(_postData)
-                _streamWriter.Close()
+                Using _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
+                    _streamWriter.Write(_postData)
+                End Using
                 Dim _result As String = ""
-                Dim _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
-                _result = _streamReader.ReadToEnd()
-                _streamReader.Close()
-                httpRequest.GetResponse().Close()
+                Using _response As WebResponse = httpRequest.GetResponse()
+                    Using _streamReader As New StreamReader(_response.GetResponseStream())
+                        _result = _streamReader.ReadToEnd()
+                    End Using
+                End Using
                 If _result.Equals("FAILURE") Then
                     _setOffline = True
                 Else
@@ -491,13 +493,14 @@ Partial Module module1
             httpRequest.ContentLength = postString.Length
             httpRequest.ContentType = "application/x-www-form-urlencoded"
 
-            Dim _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
-            _streamWriter.Write(postString)
-            _streamWriter.Close()
-            Dim _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
-            _ajaxResult = _streamReader.ReadToEnd()
-            _streamReader.Close()
-            httpRequest.GetResponse().Close()
+            Using _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
+                _streamWriter.Write(postString)
+            End Using
+            Using _response As WebResponse = httpRequest.GetResponse()
+                Using _streamReader As New StreamReader(_response.GetResponseStream())
+                    _ajaxResult = _streamReader.ReadToEnd()
+                End Using
+            End Using
         Catch ex As Exception
             ' Any failure returns the literal "ERROR", which callers cannot tell apart from a page
             ' whose body is exactly "ERROR".
