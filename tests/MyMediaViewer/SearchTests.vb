@@ -207,17 +207,20 @@ Public Class SearchTests
     End Sub
 
     'Job 18: the search dialog (openSearch) with a tag to find, then the search saved under a name and
-    'run again from the saved searches after the search was cleared
+    'run again from the saved searches after the search was cleared; the tag's "_" is taken as it stands,
+    'so the other video, whose tag has "x" in its place, is not found
     <Fact>
     Public Sub AdvancedSearchByTagIsSavedAndRunAgain()
         Dim w As String = Word("otter")
         Dim d As String = ImportVideos(p, "advanced", w & "_tagged.mp4", w & "_plain.mp4")
         ShowAndSelect(p, d, w & "_tagged.mp4")
-        TagSelected(p, w & "tag")
+        TagSelected(p, w & "_tag")
+        ShowAndSelect(p, d, w & "_plain.mp4")
+        TagSelected(p, w & "xtag")
         p.Run(Sub()
                   M.openSearch()
                   Search.cmboKeyword.Text = ""
-                  Search.txtAddNewTag.Text = w & "tag"
+                  Search.txtAddNewTag.Text = w & "_tag"
                   Search.cbAddNewTag.PerformClick()
                   Search.rbSearchCriteria1.Checked = True
                   Search.cbSearch.PerformClick()
@@ -309,27 +312,6 @@ Public Class SearchTests
             Assert.Equal(If(all, {w & "_both.mp4"}, {w & "_both.mp4", w & "_one.mp4"}), ShownVideos(p))
             p.Run(Sub() clearSearchFilters(True))
         Next
-    End Sub
-
-    'In the search dialog a tag with "_" finds the videos tagged with it, not those whose tag has
-    'another character in its place
-    <Fact>
-    Public Sub TagSearchTakesAnUnderscoreAsItStands()
-        Dim w As String = Word("vole")
-        Dim d As String = ImportVideos(p, "liketag", w & "_under.mp4", w & "_other.mp4")
-        ShowAndSelect(p, d, w & "_under.mp4")
-        TagSelected(p, w & "_t")
-        ShowAndSelect(p, d, w & "_other.mp4")
-        TagSelected(p, w & "xt")
-        p.Run(Sub()
-                  M.openSearch()
-                  Search.cmboKeyword.Text = ""
-                  Search.txtAddNewTag.Text = w & "_t"
-                  Search.cbAddNewTag.PerformClick()
-                  Search.rbSearchCriteria1.Checked = True
-                  Search.cbSearch.PerformClick()
-              End Sub)
-        Assert.Equal({w & "_under.mp4"}, ShownVideos(p))
     End Sub
 
     'In the search dialog a tag marked "exclude" keeps its mark after a "NONE of these tags" search,
