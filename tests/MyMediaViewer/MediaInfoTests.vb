@@ -104,6 +104,16 @@ Public Class MediaInfoTests
               End Sub)
     End Sub
 
+    'The Actors tag page, then "Tag information" on the tag as the page sends it
+    Private Sub showTagInformation(tag As String)
+        p.Run(Sub()
+                  Dim catIdx As Integer = getTagCategoryIdxByName("Actors")
+                  M.doGenerateVideoTagCategoryPage(catIdx, 1)
+                  Dim pos As Integer = Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = tag)
+                  M.doVideoTagCategoryOptions(7, catIdx, pos)
+              End Sub)
+    End Sub
+
     Private Function videoID(f As String) As Integer
         Return p.Run(Function() getMovieIDByName(splitFileAndPath(f, True), splitFileAndPath(f, False)))
     End Function
@@ -176,12 +186,7 @@ Public Class MediaInfoTests
                                                          d.btnOk.PerformClick()
                                                      End Sub)
         'The tag page of the category, then "Tag information" on the tag as the page sends it
-        p.Run(Sub()
-                  Dim catIdx As Integer = getTagCategoryIdxByName("Actors")
-                  M.doGenerateVideoTagCategoryPage(catIdx, 1)
-                  Dim pos As Integer = Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = "Bo Kepper")
-                  M.doVideoTagCategoryOptions(7, catIdx, pos)
-              End Sub)
+        showTagInformation("Bo Kepper")
 
         Assert.Equal("Bo Keeper grew up by the sea.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Bo Keeper", "", False)))
         Assert.Equal(1, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND category = 'Actors' AND value1 = 'Bo Keeper'"))
@@ -205,12 +210,7 @@ Public Class MediaInfoTests
                                       d.doDownloadCastInfoWrapper()
                                       d.btnOk.PerformClick()
                                   End Sub)
-        p.Run(Sub()
-                  Dim catIdx As Integer = getTagCategoryIdxByName("Actors")
-                  M.doGenerateVideoTagCategoryPage(catIdx, 1)
-                  Dim pos As Integer = Enumerable.Range(1, g_VideoTagCategory.Count).First(Function(i) CStr(g_VideoTagCategory(i)) = "Cy Harbour")
-                  M.doVideoTagCategoryOptions(7, catIdx, pos)
-              End Sub)
+        showTagInformation("Cy Harbour")
 
         Assert.Equal("Cy Harbour mends nets.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Cy Harbour", "", False)))
     End Sub
