@@ -273,19 +273,19 @@ Partial Module module1
             Using _streamWriter As New StreamWriter(httpRequest.GetRequestStream())
                 _streamWriter.Write(postData)
             End Using
-            Using _streamReader As New StreamReader(httpRequest.GetResponse().GetResponseStream())
-                _ajaxResult = _streamReader.ReadToEnd()
-                Dim _obj As JObject = JObject.Parse(_ajaxResult)
-                _obj = JsonConvert.DeserializeObject(Of JObject)(_ajaxResult)
-                ' Returns only the "result" field. A reply that is not JSON, or that lacks "result",
-                ' throws and returns "". An empty JSON object returns the raw text.
-                If _obj.HasValues Then
-                    _ajaxResult = _obj.GetValue("result").ToString()
-
-                End If
-                _streamReader.Close()
-                httpRequest.GetResponse().Close()
+            Using _response As WebResponse = httpRequest.GetResponse()
+                Using _streamReader As New StreamReader(_response.GetResponseStream())
+                    _ajaxResult = _streamReader.ReadToEnd()
+                End Using
             End Using
+            Dim _obj As JObject = JObject.Parse(_ajaxResult)
+            _obj = JsonConvert.DeserializeObject(Of JObject)(_ajaxResult)
+            ' Returns only the "result" field. A reply that is not JSON, or that lacks "result",
+            ' throws and returns "". An empty JSON object returns the raw text.
+            If _obj.HasValues Then
+                _ajaxResult = _obj.GetValue("result").ToString()
+
+            End If
         Catch ex As Exception
             _ajaxResult = ""
         End Try
