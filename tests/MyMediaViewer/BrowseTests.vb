@@ -2,14 +2,14 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 12-16 and 20: browsing videos (views, pages, selection, folders, categories, history, special lists,
+'Browsing videos (views, pages, selection, folders, categories, history, special lists,
 'shuffle), hover previews and scenes, the lightbox, duplicates and inaccessible files
 <Collection("Program")>
 Public Class BrowseTests
     Private ReadOnly p As ProgramFixture
     Public Sub New(p As ProgramFixture)
         Me.p = p
-        'These jobs run in the video library (another test may have left the pictures shown)
+        'These tests run in the video library (another test may have left the pictures shown)
         p.Run(Sub() mediaType = mediaTypes.movies)
     End Sub
 

@@ -28,7 +28,7 @@ Public Class DatabaseTests
         Return p.Run(Function() getRecordCountBySQL(table, where))
     End Function
 
-    'Job 50 / issue 4: a database made in the database window (New) is chosen there and opened as at start-up;
+    'A database made in the database window (New) is chosen there and opened as at start-up;
     'what the program writes into it is read back through ExecSQL's connection and through db, and the other
     'database does not have it
     <Fact>
@@ -65,7 +65,7 @@ Public Class DatabaseTests
         Assert.Equal("", p.Run(Function() getConfigValueByParam("k50")))
     End Sub
 
-    'Job 50: in the database window a database is backed up, compacted, renamed and deleted as files
+    'In the database window a database is backed up, compacted, renamed and deleted as files
     <Fact>
     Public Sub DatabaseIsBackedUpCompactedRenamedAndDeleted()
         Dim name As String = "k50m" & Guid.NewGuid.ToString("N").Substring(0, 6)
@@ -110,7 +110,7 @@ Public Class DatabaseTests
         Assert.DoesNotContain(renamed, list)
     End Sub
 
-    'Issue 27: the database window's list (shown as at start-up) paints its rows and then rests: under Mono
+    'The database window's list (shown as at start-up) paints its rows and then rests: under Mono
     'a colour set while a row paints made the row paint again, for ever, and the window stayed black
     <Fact>
     Public Sub DatabaseListPaintsAndRests()
@@ -133,7 +133,7 @@ Public Class DatabaseTests
         Assert.Equal(counts(0), counts(1))
     End Sub
 
-    'Issue 3: the program's own SQL runs on the SQL CE stand-in: a SaveChanges insert (new tag category), an
+    'The program's own SQL runs on the SQL CE stand-in: a SaveChanges insert (new tag category), an
     'EF Distinct (saved searches menu), an EF ToLower compare (deleting a saved search), the TOP (1) probe of
     'the picture search and a DELETE without FROM (tag images backup)
     <Fact>

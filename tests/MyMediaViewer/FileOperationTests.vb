@@ -3,7 +3,7 @@ Imports MyMediaViewer
 Imports MyMediaViewer.module2
 Imports EazyFlixPix.Tests.LibraryTests
 
-'Jobs 42-45: file operations on library videos (clipboard copy/cut/paste, move, rename, delete, shell
+'File operations on library videos (clipboard copy/cut/paste, move, rename, delete, shell
 'actions, export and titles), started from the video page's selection as the page starts them
 <Collection("Program")>
 Public Class FileOperationTests
@@ -11,7 +11,7 @@ Public Class FileOperationTests
     Private ReadOnly p As ProgramFixture
     Public Sub New(p As ProgramFixture)
         Me.p = p
-        'These jobs run in the video library (another test may have left the pictures shown)
+        'These tests run in the video library (another test may have left the pictures shown)
         p.Run(Sub() mediaType = mediaTypes.movies)
     End Sub
 
@@ -68,7 +68,7 @@ Public Class FileOperationTests
                      End Function)
     End Function
 
-    'Job 42: Edit ▸ Copy on a selected video, then Edit ▸ Paste into another library folder chosen in
+    'Edit ▸ Copy on a selected video, then Edit ▸ Paste into another library folder chosen in
     'the folder browser (the list shows videos of several folders, so the program asks): the file is copied there and imported, the original stays
     <Fact>
     Public Sub CopyAndPasteAVideo()
@@ -83,7 +83,7 @@ Public Class FileOperationTests
         Assert.Equal(1, count("movies", "fullpath = '" & sqlPath(src) & "' AND filename = 'copy me.mp4'"))
     End Sub
 
-    'Job 43: rename in the page (window.external.doEZFPEditableUpdate on a video's name) and delete
+    'Rename in the page (window.external.doEZFPEditableUpdate on a video's name) and delete
     '(Edit ▸ Delete, confirmed in frmEZFPProcessFiles)
     <Fact>
     Public Sub RenameAndDeleteAVideo()
@@ -109,7 +109,7 @@ Public Class FileOperationTests
         Assert.True(File.Exists(Path.Combine(d, "new name.mp4")))
     End Sub
 
-    'Job 44: shell actions on a selected video: the Properties dialog has no shell here, so the program
+    'Shell actions on a selected video: the Properties dialog has no shell here, so the program
     'says it cannot open it; the full path goes to the clipboard; the file dates are changed
     <Fact>
     Public Sub ShellActionsOnAVideo()
@@ -136,7 +136,7 @@ Public Class FileOperationTests
         Assert.Equal(newDate, CDate(Scalar("SELECT filedate FROM movies WHERE ID = " & id)))
     End Sub
 
-    'Job 45: the selected videos exported to a .csv (save dialog) and their titles set from the file names
+    'The selected videos exported to a .csv (save dialog) and their titles set from the file names
     <Fact>
     Public Sub ExportListAndSetTitlesFromFilenames()
         Dim d As String = LibraryFolder("Export", "first take.mp4")
@@ -153,7 +153,7 @@ Public Class FileOperationTests
         Assert.Equal("first take", Scalar("SELECT title FROM movies WHERE ID = " & id))
     End Sub
 
-    'A web file's name for a download (the browser's downloads, Job 9): a name whose upper-case extension
+    'A web file's name for a download (the browser's downloads): a name whose upper-case extension
     'matches the content type (CLIP.MP4 sent as video/mp4) keeps it and gets no second extension
     <Fact>
     Public Sub DownloadNameKeepsAnUpperCaseExtension()

@@ -3,8 +3,8 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 1-4 (start, opening a video with EazyFlixPix, -database NAME, the other switches) and the end
-'of the program through the main menu and for an update (52): each test starts the program as a process (ProgramProcess),
+'Start, opening a video with EazyFlixPix, -database NAME, the other switches, and the end
+'of the program through the main menu and for an update: each test starts the program as a process (ProgramProcess),
 'because frmSplash reads its switches from the command line and End ends the process.
 Public Class LaunchTests
 
@@ -166,7 +166,7 @@ Public Class LaunchTests
         End Using
     End Sub
 
-    'Job 52: with "Always check for updates on startup" ticked (a new library's default), the start offers
+    'With "Always check for updates on startup" ticked (a new library's default), the start offers
     'the update server's newer version; Update ends the program and starts PriveVan beside it, which installs
     'it (EZFPUtility renames its EazyFlixPix.tmp)
     <Fact>
@@ -273,7 +273,7 @@ Public Class LaunchTests
         ProgramProcess.Click(menu, 20, ProgramProcess.Geometry(menu).Height - 12)
     End Sub
 
-    'Issue 29 (job 55): Exit keeps the main window's place as closing the window does: a window moved and
+    'Exit keeps the main window's place as closing the window does: a window moved and
     'ended with Exit has its new place saved for the next start
     <Fact>
     Public Sub ExitKeepsTheWindowWhereItWasLeft()
@@ -301,7 +301,7 @@ Public Class LaunchTests
     End Sub
 End Class
 
-'Jobs 53 (tray icon, show/hide hotkeys) and 55 (arranging the borderless main window) on the program
+'The tray icon, the show/hide hotkeys and arranging the borderless main window, on the program
 'started in the test process; each test leaves the main window as it found it.
 <Collection("Program")>
 Public Class MainWindowTests

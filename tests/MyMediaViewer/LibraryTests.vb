@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 5-11: building the library (setup wizard, adding video and image folders, importing files,
+'Building the library (setup wizard, adding video and image folders, importing files,
 'downloading, refreshing, managing folders and categories, the folder browser)
 <Collection("Program")>
 Public Class LibraryTests
@@ -217,7 +217,7 @@ Public Class LibraryTests
         Return addSlash(folder).Replace("'", "''")
     End Function
 
-    'Job 5: the setup wizard of a new library (window.external.doNewUserSetupWizard): step 1 adds a folder,
+    'The setup wizard of a new library (window.external.doNewUserSetupWizard): step 1 adds a folder,
     'which the wizard page lists without importing it yet; the 2x2 layout is chosen; the last step imports
     'the videos and ends the wizard
     <Fact>
@@ -251,7 +251,7 @@ Public Class LibraryTests
         End Try
     End Sub
 
-    'Job 6: Add ▸ video folder: the folder browser picks the folder, the folder becomes a library path
+    'Add ▸ video folder: the folder browser picks the folder, the folder becomes a library path
     'in a category named after it and its videos are imported with their details
     <Fact>
     Public Sub AddVideoFolderImportsItsVideos()
@@ -272,7 +272,7 @@ Public Class LibraryTests
         Assert.Contains("pier.mp4", File.ReadAllText(Path.Combine(p.Folder, "temp", "videolibrary.htm")))
     End Sub
 
-    'Job 7: picture page Add ▸ image folder: the folder and its sub-folders' pictures are imported
+    'Picture page Add ▸ image folder: the folder and its sub-folders' pictures are imported
     'into a new image category named after the folder
     <Fact>
     Public Sub AddImageFolderImportsItsPictures()
@@ -290,7 +290,7 @@ Public Class LibraryTests
         Assert.Equal(1, count("pictures", "filename = 'frog.jpg' AND fullpath = '" & sqlPath(Path.Combine(d, "pond")) & "' AND rootpath = '" & sqlPath(d) & "'"))
     End Sub
 
-    'Job 7: an image category of two folders shows a tile for each; a click on a tile (the page's handler:
+    'An image category of two folders shows a tile for each; a click on a tile (the page's handler:
     'doValidateImageFolder, doSelectImageFolder, doNavigateImageFolder with the tile's data) shows that
     'folder's pictures
     <Fact>
@@ -326,7 +326,7 @@ Public Class LibraryTests
               End Sub)
     End Sub
 
-    'Job 8: library page, Add ▸ video files (nav 40): the files chosen in the open-file dialog are moved
+    'Library page, Add ▸ video files (nav 40): the files chosen in the open-file dialog are moved
     'into the library folder chosen in the folder browser and imported
     <Fact>
     Public Sub ImportChosenVideoFilesIntoALibraryFolder()
@@ -345,7 +345,7 @@ Public Class LibraryTests
         Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(target) & "'"))
     End Sub
 
-    'Job 10: Refresh (doRefreshMediaContent, nav 7): new files in a library folder are imported and,
+    'Refresh (doRefreshMediaContent, nav 7): new files in a library folder are imported and,
     'with "check for deleted videos" on, rows of files gone from disk are removed
     <Fact>
     Public Sub RefreshImportsNewAndDropsDeletedVideos()
@@ -371,7 +371,7 @@ Public Class LibraryTests
         End Try
     End Sub
 
-    'Job 11: folders and categories: a video category renamed in the category page
+    'Folders and categories: a video category renamed in the category page
     '(window.external.doEZFPEditableUpdate), a folder removed from the library (files stay on disk), an
     'image folder pinned to quick access from its picture page (doFolderCommand 2) and listed in the
     'quick-access menu
@@ -417,7 +417,7 @@ Public Class LibraryTests
         End Try
     End Sub
 
-    'Job 11: a folder removed from the library takes only its own rows: a folder of the same category whose
+    'A folder removed from the library takes only its own rows: a folder of the same category whose
     'name has another character where the removed one has "_" keeps its videos and its library path
     <Fact>
     Public Sub RemovingAFolderKeepsASiblingOfLikeName()
@@ -438,7 +438,7 @@ Public Class LibraryTests
         Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(sib) & "'"))
     End Sub
 
-    'Job 11: a library folder renamed on its tile of the folder page (window.external.doEZFPEditableUpdate) is
+    'A library folder renamed on its tile of the folder page (window.external.doEZFPEditableUpdate) is
     'renamed on disk, its videos (its sub-folder's too) and its library path follow and the page shows the new
     'name; a name already taken is refused; a picture folder renamed on its tile likewise
     <Fact>
@@ -550,7 +550,7 @@ Public Class LibraryTests
         End Sub
     End Class
 
-    'Job 9: the EazyFlixPix browser (toolbar Browser, doViewEazyFlixPixBrowser) lists the video and the
+    'The EazyFlixPix browser (toolbar Browser, doViewEazyFlixPixBrowser) lists the video and the
     'picture a page links to; both are downloaded into the folder chosen and added to the library
     <Fact>
     Public Sub BrowserDownloadsPageContentIntoTheLibrary()
@@ -589,7 +589,7 @@ Public Class LibraryTests
         End Using
     End Sub
 
-    'Job 11 / folder browser: Add ▸ video folder in frmFolderBrowser: the folder picked in the tree
+    'Folder browser: Add ▸ video folder in frmFolderBrowser: the folder picked in the tree
     '(ExpTree) is the selection, "New folder" makes a sub-folder there (named in an input box) and
     'selects it, and OK adds that folder to the library
     <Fact>

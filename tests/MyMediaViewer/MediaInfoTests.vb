@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 25-29: media information (frmMediaInfo, TMDb import, cast, media art, rating/favourites/watch later)
+'Media information (frmMediaInfo, TMDb import, cast, media art, rating/favourites/watch later)
 <Collection("Program")>
 Public Class MediaInfoTests
     Implements IClassFixture(Of WebServicesStandIn)
@@ -66,7 +66,7 @@ Public Class MediaInfoTests
         Return p.Run(Function() getRecordCountBySQL(table, where))
     End Function
 
-    'Job 25: the info dialog of a video; the page's edits (title, description, rating, a tag, the file
+    'The info dialog of a video; the page's edits (title, description, rating, a tag, the file
     'name) go through window.external as the page sends them
     <Fact>
     Public Sub EditMediaInfoOfAVideo()
@@ -138,7 +138,7 @@ Public Class MediaInfoTests
         Assert.Equal("first.mp4", p.Run(Function() MI.txtFilename.Text))
     End Sub
 
-    'Job 26: the video's context menu "Import TMDb info": the search finds the title at the TMDb stand-in,
+    'The video's context menu "Import TMDb info": the search finds the title at the TMDb stand-in,
     'the result list asks which one, and title, overview, tags, certification, poster (thumbnail and
     'media art) and the cast's pictures are imported
     <Fact>
@@ -167,7 +167,7 @@ Public Class MediaInfoTests
         Assert.True(p.Run(Function() getTagImageFilename(getActressCategory(), "Ann Keeper")).Length > 0)
     End Sub
 
-    'Job 27: a cast member's tag info (frmEditCast, from "Tag information" on the tag page): the name edited on the
+    'A cast member's tag info (frmEditCast, from "Tag information" on the tag page): the name edited on the
     'page renames the tag, and "download info" takes the biography from the TMDb stand-in
     <Fact>
     Public Sub EditCastMemberAndDownloadCastInfo()
@@ -193,7 +193,7 @@ Public Class MediaInfoTests
         Assert.Equal(0, count("searchcriteria", "movie = 'SEARCHTAGINFO' AND value1 = 'Bo Kepper'"))
     End Sub
 
-    'Job 27: a cast member who has a picture, whose new picture cannot be fetched, still gets the biography
+    'A cast member who has a picture, whose new picture cannot be fetched, still gets the biography
     <Fact>
     Public Sub CastInfoIsKeptWhenTheNewPictureCannotBeFetched()
         web.WriteFile("tmdb/person/7200.json", "{""id"":7200,""name"":""Cy Harbour"",""gender"":2,""profile_path"":""/cy-missing.jpg"",""biography"":""Cy Harbour mends nets.""}")
@@ -215,7 +215,7 @@ Public Class MediaInfoTests
         Assert.Equal("Cy Harbour mends nets.", p.Run(Function() getMediaDescription(mediaTypes.tag, "TAG:Actors:Cy Harbour", "", False)))
     End Sub
 
-    'Job 28: the art page of the info dialog: a picture pasted from the clipboard and one chosen as a file
+    'The art page of the info dialog: a picture pasted from the clipboard and one chosen as a file
     'are added, the second is moved up, made the video's thumbnail and removed
     <Fact>
     Public Sub ManageMediaArt()
@@ -264,7 +264,7 @@ Public Class MediaInfoTests
         Assert.Equal(1, count("mediaart", "remoteID = " & id & " AND flag = 'M' AND position = 1"))
     End Sub
 
-    'Job 29: the page's stars rate the video, "Add to favorites" gives it the favourite rating, "Watch later"
+    'The page's stars rate the video, "Add to favorites" gives it the favourite rating, "Watch later"
     'is refused to the unregistered copy (it asks for a key, nothing is stored) and the folder goes to the
     'favourite folders
     <Fact>

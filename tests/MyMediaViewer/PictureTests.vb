@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 40-41: a picture full screen in frmMaxPic (zoom, rotate, flip, crop, save, navigate) and slideshows
+'A picture full screen in frmMaxPic (zoom, rotate, flip, crop, save, navigate) and slideshows
 <Collection("Program")>
 Public Class PictureTests
     Private ReadOnly p As ProgramFixture
@@ -206,7 +206,7 @@ Public Class PictureTests
         End Try
     End Sub
 
-    'Issue 28: the page's slideshow (doRaiseSlideshowEvent → execSlideshow) runs from tmrSlideshow, after
+    'The page's slideshow (doRaiseSlideshowEvent → execSlideshow) runs from tmrSlideshow, after
     'the page's call has returned; its preview checks the pictures' files first and says how many it can
     'show
     <Fact>
@@ -276,7 +276,7 @@ Public Class PictureTests
                   End Sub)
         End Try
     End Sub
-    'Jobs 8 and 13: on the page of a picture category of one folder (its own picture and two
+    'On the page of a picture category of one folder (its own picture and two
     'sub-folders' tiles), after a message box has closed (the main window disabled and enabled again),
     'a sub-folder tile's calls select and open its folder (the page is read), and the folder's own tile
     'opens the pictures at its top level

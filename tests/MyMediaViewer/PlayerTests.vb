@@ -3,7 +3,7 @@ Imports MyMediaViewer
 Imports MyMediaViewer.module2
 Imports WMPLib
 
-'Jobs 30-35: playing video (the built-in player over the Windows Media Player stand-in, "Play with…"
+'Playing video (the built-in player over the Windows Media Player stand-in, "Play with…"
 'custom players, bookmarks / clips, playlists, the clip creator and the video tools)
 <Collection("Program")>
 Public Class PlayerTests
@@ -11,7 +11,7 @@ Public Class PlayerTests
     Private ReadOnly p As ProgramFixture
     Public Sub New(p As ProgramFixture)
         Me.p = p
-        'These jobs run in the video library (another test may have left the pictures shown)
+        'These tests run in the video library (another test may have left the pictures shown)
         p.Run(Sub() mediaType = mediaTypes.movies)
     End Sub
 
@@ -118,7 +118,7 @@ Public Class PlayerTests
         Return p.Run(Function() Player.mvplayer.Ctlcontrols.currentPosition)
     End Function
 
-    'Job 30: a click on a video of the library opens the built-in player with the video's name; the
+    'A click on a video of the library opens the built-in player with the video's name; the
     'stand-in plays the file and the library counts the play
     <Fact>
     Public Sub PlayingAVideoOpensThePlayerWithItsName()
@@ -146,7 +146,7 @@ Public Class PlayerTests
         Assert.True(IsDBNull(scalar("SELECT lastviewdate FROM movies WHERE ID = " & id)))
     End Sub
 
-    'Issue 16: the player's buttons act on the stand-in: play/pause, seek, volume, mute, full screen
+    'The player's buttons act on the stand-in: play/pause, seek, volume, mute, full screen
     'and repeat at the end of the video
     <Fact>
     Public Sub PlayerControlsActOnTheStandIn()
@@ -216,7 +216,7 @@ Public Class PlayerTests
         End Try
     End Sub
 
-    'Issue 29 (job 53): the player's shortcuts: Space pauses, Right seeks forward by the small step
+    'The player's shortcuts: Space pauses, Right seeks forward by the small step
     <Fact>
     Public Sub SpacePausesAndRightSeeksInThePlayer()
         Dim d As String = importVideos("keys", 30, "keys.mp4")
@@ -258,7 +258,7 @@ Public Class PlayerTests
         Return File.ReadAllText(f).TrimEnd(ControlChars.Lf)
     End Function
 
-    'Job 31: "Play with" in the video's context menu lists the custom player added in the settings;
+    '"Play with" in the video's context menu lists the custom player added in the settings;
     'choosing it starts the player with the video
     <Fact>
     Public Sub PlayWithStartsTheCustomPlayerWithTheVideo()
@@ -284,7 +284,7 @@ Public Class PlayerTests
         End Try
     End Sub
 
-    'Job 31: the program's own file (the build's EazyFlixPix.exe) chosen in "Play with > Choose" is no
+    'The program's own file (the build's EazyFlixPix.exe) chosen in "Play with > Choose" is no
     'player: none is added or started
     <Fact>
     Public Sub PlayWithChoosingTheProgramItselfAddsNoPlayer()
@@ -297,7 +297,7 @@ Public Class PlayerTests
         Assert.Equal(0, CInt(scalar("SELECT COUNT(*) FROM customplayersettings WHERE exename = '" & exe & "'")))
     End Sub
 
-    'Job 32: in the player, the start and end marks and "create clip" make a bookmark of the video with
+    'In the player, the start and end marks and "create clip" make a bookmark of the video with
     'its thumbnail; the video's clips page lists it and a click on it plays the video from its start to
     'its end; the clip's "Delete" removes it with its thumbnail
     <Fact>
@@ -363,7 +363,7 @@ Public Class PlayerTests
         Assert.Equal(ids.Length, CInt(scalar("SELECT COUNT(*) FROM videoplaylists WHERE description = '" & name & "' AND bookmarkid = 0")))
     End Sub
 
-    'Job 33: a playlist's clips added to another playlist (doAddPlaylistClipsToPlaylist, as the menu calls
+    'A playlist's clips added to another playlist (doAddPlaylistClipsToPlaylist, as the menu calls
     'it) keep their order there
     <Fact>
     Public Sub PlaylistClipsAddedToAnotherPlaylistKeepTheirOrder()
@@ -378,7 +378,7 @@ Public Class PlayerTests
         Assert.Equal(two, CInt(scalar("SELECT videoid FROM videoplaylists WHERE description = '" & target & "' AND position = 2")))
     End Sub
 
-    'Job 33 and issue 16: videos selected on the page go into a new playlist through the context menu's
+    'Videos selected on the page go into a new playlist through the context menu's
     '"Add to playlist > New..."; the playlist page lists them, a click on its first video plays it and
     'the player's playlist rotation goes on to the next one
     <Fact>
@@ -457,7 +457,7 @@ Public Class PlayerTests
               End Sub)
     End Sub
 
-    'Job 35: "Trim video" of the header's video tools menu (window.external.doVideoToolsMenuCommand) on
+    '"Trim video" of the header's video tools menu (window.external.doVideoToolsMenuCommand) on
     'the selected video: the tool makes a new video of the part between its start and end times next to
     'the original, adds it to the library and closes
     <Fact>
@@ -482,7 +482,7 @@ Public Class PlayerTests
         Assert.False(p.Run(Function() Application.OpenForms.OfType(Of frmVideoTools).Any(Function(f) f.Visible)))
     End Sub
 
-    'Job 34: "Create video from clip" of the player (the clip creator) on the part between the start
+    '"Create video from clip" of the player (the clip creator) on the part between the start
     'and end marks: Go makes a new video of that part next to the original, adds it to the library and
     'closes
     <Fact>
@@ -518,7 +518,7 @@ Public Class PlayerTests
               End Sub)
     End Sub
 
-    'Issue 28: the pointer resting on a playlist of the header's playlist menu
+    'The pointer resting on a playlist of the header's playlist menu
     '(window.external.doPlaylistPreviewThumbnail) starts the preview's worker, which writes the thumbnails
     'of the playlist's videos from the thumbnail cache for the preview to draw
     <Fact>
@@ -538,7 +538,7 @@ Public Class PlayerTests
         Assert.True(waitFor(Function() File.Exists(thumb) AndAlso Not p.Run(Function() M.bgwPlaylistPreview.IsBusy)), "preview's thumbnail")
     End Sub
 
-    'Issue 28: Video tools > Combine on two selected videos: its Go hands them to the clip creator, whose
+    'Video tools > Combine on two selected videos: its Go hands them to the clip creator, whose
     'Go joins them (ffmpeg's concat list) into one video as long as both, next to them and in the library
     <Fact>
     Public Sub CombineOfTwoVideosGivesOneAsLongAsBoth()
@@ -560,7 +560,7 @@ Public Class PlayerTests
         Assert.Equal(4, CInt(scalar("SELECT length FROM movies WHERE fullpath = '" & addSlash(d) & "' AND filename = '" & made & "'")))
     End Sub
 
-    'Issue 28: the player's GIF tool (the clip creator, type 6) makes an animated GIF of the marked part at
+    'The player's GIF tool (the clip creator, type 6) makes an animated GIF of the marked part at
     'the width and height chosen in it, in the GIF folder of the settings; the tool stays open
     <Fact>
     Public Sub ClipCreatorMakesAnAnimatedGIFOfTheChosenSize()
@@ -597,7 +597,7 @@ Public Class PlayerTests
         End Using
     End Sub
 
-    'Issue 28: the player's MP3 tool (the clip creator, type 3) extracts the sound of the marked part to an
+    'The player's MP3 tool (the clip creator, type 3) extracts the sound of the marked part to an
     'MP3 next to the video
     <Fact>
     Public Sub MP3IsExtractedFromThePlayer()

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 17-19: quick search and filter panels, the advanced search dialog with saved and recent
+'Quick search and filter panels, the advanced search dialog with saved and recent
 'searches, search and browse by tag and tag category
 <Collection("Program")>
 Public Class SearchTests
@@ -175,7 +175,7 @@ Public Class SearchTests
         Return cond()
     End Function
 
-    'Job 17: the header's quick search box finds the videos whose names hold the text, and the search
+    'The header's quick search box finds the videos whose names hold the text, and the search
     'becomes the newest recent search
     <Fact>
     Public Sub QuickSearchShowsMatchingVideosAndBecomesARecentSearch()
@@ -191,7 +191,7 @@ Public Class SearchTests
         Assert.Contains(w, newest)
     End Sub
 
-    'Job 17: a filter panel of the video page narrows the list shown; clearing it shows the list again
+    'A filter panel of the video page narrows the list shown; clearing it shows the list again
     <Fact>
     Public Sub VideoFilterPanelNarrowsAndClearRestores()
         Dim w As String = Word("heron")
@@ -206,7 +206,7 @@ Public Class SearchTests
         Assert.Equal({w & "_a.mp4", w & "_b.mp4"}, ShownVideos(p))
     End Sub
 
-    'Job 18: the search dialog (openSearch) with a tag to find, then the search saved under a name and
+    'The search dialog (openSearch) with a tag to find, then the search saved under a name and
     'run again from the saved searches after the search was cleared; the tag's "_" is taken as it stands,
     'so the other video, whose tag has "x" in its place, is not found
     <Fact>
@@ -244,7 +244,7 @@ Public Class SearchTests
         Assert.True(WaitFor(Function() ShownVideos(p).SequenceEqual({w & "_tagged.mp4"})))
     End Sub
 
-    'Job 19: the header's tag menu opens a tag category page; its tile picked, "show all videos" of the
+    'The header's tag menu opens a tag category page; its tile picked, "show all videos" of the
     'tag lists the videos tagged with it
     <Fact>
     Public Sub TagCategoryPageListsTagAndShowsItsVideos()
@@ -315,7 +315,7 @@ Public Class SearchTests
     End Sub
 
     'In the search dialog a tag marked "exclude" keeps its mark after a "NONE of these tags" search,
-    'so the next search still leaves it out (issue 46)
+    'so the next search still leaves it out
     <Fact>
     Public Sub NoneOfTheseTagsSearchKeepsTheExcludeMark()
         Dim w As String = Word("newt")

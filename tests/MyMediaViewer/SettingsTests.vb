@@ -89,7 +89,7 @@ Public Class SettingsTests
         Return s
     End Function
 
-    'Issue 20: every form of the program opens (its default instance, on the program's thread, owned by the
+    'Every form of the program opens (its default instance, on the program's thread, owned by the
     'main window as the program shows them) and closes without an error
     <Fact>
     Public Sub EveryFormOpens()
@@ -158,7 +158,7 @@ Public Class SettingsTests
         Assert.True(failed.Count = 0, String.Join(vbLf & vbLf, failed))
     End Sub
 
-    'Issue 20: the folder browser shows the file system's folders: a folder expanded in its tree lists the
+    'The folder browser shows the file system's folders: a folder expanded in its tree lists the
     'folders under it, and the folder chosen is the dialog's answer
     <Fact>
     Public Sub FolderBrowserShowsTheFileSystemFolders()
@@ -180,7 +180,7 @@ Public Class SettingsTests
         Assert.Equal({"alpha", "beta"}, shown.ToArray)
     End Sub
 
-    'Job 46 / issue 5: a setting changed in the settings dialog is stored in the database and is what a
+    'A setting changed in the settings dialog is stored in the database and is what a
     'restarted program shows
     <Fact>
     Public Sub SettingChangedInTheDialogIsReadBackAfterARestart()
@@ -199,7 +199,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Issue 29: Settings... of the program options (code 100) opens the settings window on the page settingsTab
+    'Settings... of the program options (code 100) opens the settings window on the page settingsTab
     'holds, without an error
     <Fact>
     Public Sub SettingsMenuOpensTheSettingsWindow()
@@ -212,9 +212,9 @@ Public Class SettingsTests
         Assert.Equal(p.Run(Function() settingsTab), page)
     End Sub
 
-    'Issue 29: Video Settings > Player Settings: the MPlayer settings window opens, saves a change and closes,
+    'Video Settings > Player Settings: the MPlayer settings window opens, saves a change and closes,
     'and the settings window can be used again (Mono enables the windows a dialog disabled when it closes);
-    'issue 36: opened again after a restart (a new window), it shows what was saved, also without mplayer
+    'opened again after a restart (a new window), it shows what was saved, also without mplayer
     <Fact>
     Public Sub AdvancedVideoSettingsOpenAndSaveAChange()
         Dim saved() As String = {"v3fontconfig", "v3outputdriver", "v3outputdrivercmd", "v3commandline"}
@@ -261,7 +261,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Job 47 / issue 14: a colour chosen in Settings > Colors, saved as a theme and chosen again later paints
+    'A colour chosen in Settings > Colors, saved as a theme and chosen again later paints
     'the windows in that colour, and the theme is what the database holds
     <Fact>
     Public Sub SavedThemePaintsTheWindowsInItsColours()
@@ -302,7 +302,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Issue 46: a theme border's highlight (calcOpposite, as doPaintBorderPanel paints it) darkens a mid colour
+    'A theme border's highlight (calcOpposite, as doPaintBorderPanel paints it) darkens a mid colour
     '(R+G+B 300) and lightens only a dark one, in both the windows' and the border panels' copy
     <Fact>
     Public Sub BorderHighlightDarkensAMidColourAndLightensADarkOne()
@@ -311,7 +311,7 @@ Public Class SettingsTests
         Assert.Equal(Color.FromArgb(60, 60, 60).ToArgb, p.Run(Function() New EZFP_BorderPanel().calcHighlightBorder("646464", Nothing, 40, True).ToArgb))
     End Sub
 
-    'Job 47 / issue 34: a colour picked on the colour page (its "cp:" command) runs the colour change's
+    'A colour picked on the colour page (its "cp:" command) runs the colour change's
     'page updates to their end, past the tag pages' backgrounds (doToggleTagPageBackground, a page script,
     'which shows nothing where no script runs): the settings' folder trees are reloaded, its last step
     <Fact>
@@ -328,7 +328,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Job 47: the Colors tab builds its page with the background swatches, a background chosen there is written
+    'The Colors tab builds its page with the background swatches, a background chosen there is written
     'to graphics/ezfp-background.png, and the colours' CSS is in the plugin folders the build makes
     <Fact>
     Public Sub ColorsTabWritesItsPageSwatchesAndBackground()
@@ -353,7 +353,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Job 47 / issue 20: the DPI table loads for the DPI in use, and a custom scaling set in Settings picks
+    'The DPI table loads for the DPI in use, and a custom scaling set in Settings picks
     'the table of that DPI at the next start (frmSplash.detectDPI)
     <Fact>
     Public Sub CustomDPIScalingPicksTheTableOfThatDPI()
@@ -396,7 +396,7 @@ Public Class SettingsTests
               End Sub)
     End Sub
 
-    'Job 48: a password set in Settings is stored encrypted; after a restart the login window lets in only
+    'A password set in Settings is stored encrypted; after a restart the login window lets in only
     'that password
     <Fact>
     Public Sub PasswordSetInSettingsIsAskedAtStart()
@@ -424,7 +424,7 @@ Public Class SettingsTests
         Assert.Equal("", p.Run(Function() security_pwd))
     End Sub
 
-    'Job 48: a new password shorter than 5 characters, or one typed differently twice, is refused
+    'A new password shorter than 5 characters, or one typed differently twice, is refused
     <Fact>
     Public Sub ShortOrUnconfirmedPasswordIsRefused()
         Dim before As String = StoredConfig(p, "password")
@@ -434,7 +434,7 @@ Public Class SettingsTests
         Assert.Equal("", p.Run(Function() security_pwd))
     End Sub
 
-    'Job 49: Movie Thumbnailer: a copy chosen in the plugin settings is used and stored, and the plugin's own
+    'Movie Thumbnailer: a copy chosen in the plugin settings is used and stored, and the plugin's own
     'copy (plugins\mtn\mtn.exe) is used again when chosen
     <Fact>
     Public Sub MovieThumbnailerPathChosenInPluginSettingsIsUsed()
@@ -447,7 +447,7 @@ Public Class SettingsTests
                                                    ClickOn(f.cbClose)
                                                End Sub)
         'Settings > Video Settings > Thumbnail Settings: Movie Thumbnailer; then Settings can be used and closed
-        '(issue 36: Mono enables the windows a dialog disabled only when it closes)
+        '(Mono enables the windows a dialog disabled only when it closes)
         Dim settingsEnabled As Boolean = False
         AnswerDialogs(Of frmSettings)(p, Sub(f)
                                              ClickOn(f.cbMovieThumbnailer)
@@ -472,7 +472,7 @@ Public Class SettingsTests
         Assert.Equal("X", StoredConfig(p, "useprogrammtnpath"))
     End Sub
 
-    'Issue 40: a saved Custom Movie Thumbnailer copy is shown and used after a start, whose recolouring
+    'A saved Custom Movie Thumbnailer copy is shown and used after a start, whose recolouring
     'makes the plugin settings window anew with "Plugin directory" ticked
     <Fact>
     Public Sub MovieThumbnailerPathSavedIsUsedAfterAStart()
@@ -497,7 +497,7 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    'Job 54: About shows the version, a tip page is written with its picture, and the tag usage report
+    'About shows the version, a tip page is written with its picture, and the tag usage report
     'counts the library's tags
     <Fact>
     Public Sub AboutTipsAndTagUsageReport()

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 21-24: tagging selected media, managing tags and tag categories, parsing file and folder names
+'Tagging selected media, managing tags and tag categories, parsing file and folder names
 'into tags, importing tags from .nfo files and file metadata
 <Collection("Program")>
 Public Class TagTests
@@ -51,7 +51,7 @@ Public Class TagTests
                                                     End Sub, Sub() tagMenuItem(item).PerformClick())
     End Sub
 
-    'Job 21: "Add tags ▸ New..." tags every selected video (several tags split at ";"), the tags become
+    '"Add tags ▸ New..." tags every selected video (several tags split at ";"), the tags become
     'recent tags; "Remove tag..." takes one off again
     <Fact>
     Public Sub TagMenuAddsTagsToSelectedVideosAndRemovesThem()
@@ -68,7 +68,7 @@ Public Class TagTests
         Assert.Equal({w & "b"}, tagsOf(d, w & "_2.mp4"))
     End Sub
 
-    'Job 22: a tag renamed on its tag category page is renamed on the videos that carry it
+    'A tag renamed on its tag category page is renamed on the videos that carry it
     <Fact>
     Public Sub RenamedTagIsRenamedOnItsVideos()
         Dim w As String = SearchTests.Word("crane")
@@ -82,7 +82,7 @@ Public Class TagTests
         Assert.Equal({w & "new", "other" & w}, tagsOf(d, w & ".mp4"))
     End Sub
 
-    'Job 22: a tag deleted from its tag category page, with "remove from all media" ticked, is taken off
+    'A tag deleted from its tag category page, with "remove from all media" ticked, is taken off
     'the videos that carry it
     <Fact>
     Public Sub TagDeletedFromItsPageLeavesTheVideos()
@@ -104,7 +104,7 @@ Public Class TagTests
         Assert.Equal({w & "kept"}, tagsOf(d, w & ".mp4"))
     End Sub
 
-    'Job 22: a picture that is not a .jpg, chosen for a tag on its page ("Tag information"), is kept as the
+    'A picture that is not a .jpg, chosen for a tag on its page ("Tag information"), is kept as the
     'tag's picture (converted to .jpg in the tag pictures' folder)
     <Fact>
     Public Sub PngPictureChosenOnTheTagPageIsKept()
@@ -132,7 +132,7 @@ Public Class TagTests
         Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
     End Sub
 
-    'Job 22: on a tag category page, Tag image ▸ From file with a .jpg: the picture is saved as the tag's
+    'On a tag category page, Tag image ▸ From file with a .jpg: the picture is saved as the tag's
     'image, then the page is updated (it reads the page's Document, after the file dialog has closed)
     <Fact>
     Public Sub TagImageFromFileGivesTheTagItsPicture()
@@ -155,7 +155,7 @@ Public Class TagTests
         Assert.True(File.Exists(Path.Combine(p.Folder, "tag_images", "Birds" & w, w & ".jpg")))
     End Sub
 
-    'Job 23: "Parse filename..." lists the selected videos with the tags their file name (split at the
+    '"Parse filename..." lists the selected videos with the tags their file name (split at the
     'replaced characters) and their folder name give; the tags are added to the videos
     <Fact>
     Public Sub ParseFilenameAddsNameAndFolderAsTags()
@@ -181,7 +181,7 @@ Public Class TagTests
         Assert.Equal({"beach", folderTag, w, "sun"}.OrderBy(Function(s) s), tagsOf(d, w & "_sun-beach.mp4"))
     End Sub
 
-    'Job 24: "Import NFO data" takes the genres, studios and actors of the .nfo file beside each selected
+    '"Import NFO data" takes the genres, studios and actors of the .nfo file beside each selected
     'video as its tags
     <Fact>
     Public Sub ImportNfoTagsTheVideosFromTheirNfoFiles()
@@ -206,7 +206,7 @@ Public Class TagTests
         End Try
     End Sub
 
-    'Issue 31: "Import NFO data" on a video whose .nfo holds a title, a plot, a thumb and a fanart thumb
+    '"Import NFO data" on a video whose .nfo holds a title, a plot, a thumb and a fanart thumb
     '(pictures beside it), the boxes of Settings > Import Settings for title, description, thumbnail
     'and fan art set to ticked; the video's title, description, custom thumbnail and media art count
     Private Function importNfoWithBoxes(w As String, ticked As Boolean) As String
@@ -235,7 +235,7 @@ Public Class TagTests
     Public Sub ImportNfoLeavesTitlePlotThumbnailAndFanartWhenUnticked()
         Assert.Equal("0||False|0", importNfoWithBoxes(SearchTests.Word("skua"), False))
     End Sub
-    'Job 24: "Import metadata" takes the title in each selected video file's metadata as a tag
+    '"Import metadata" takes the title in each selected video file's metadata as a tag
     <Fact>
     Public Sub ImportMetadataTagsTheVideosWithTheirTitle()
         Dim w As String = SearchTests.Word("gull")

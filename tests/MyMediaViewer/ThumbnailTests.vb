@@ -4,7 +4,7 @@ Imports MyMediaViewer
 Imports MyMediaViewer.module2
 Imports EazyFlixPix.Tests.LibraryTests
 
-'Jobs 36-39: video thumbnails (frmMakeVidThumbs, mtn / ffmpeg), custom thumbnails and export, picture
+'Video thumbnails (frmMakeVidThumbs, mtn / ffmpeg), custom thumbnails and export, picture
 'thumbnails, folder / category / tag thumbnails
 <Collection("Program")>
 Public Class ThumbnailTests
