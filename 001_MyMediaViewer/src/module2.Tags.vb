@@ -528,13 +528,13 @@ Partial Module module2
             If Not IsNothing(contentID) AndAlso contentID.Trim.Length > 0 Then Integer.TryParse(contentID.Trim, rid)
             Dim rows As New List(Of String)
             If medType = mediaTypes.clips AndAlso rid > -1 Then
-                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE type = {0} AND remoteID = {1}", CInt(medType), rid).ToList
+                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE type = {0} AND remoteID = {1}", medType, rid).ToList
             End If
             If rows.Count = 0 Then
-                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE keyword = {0} AND type = {1}", contentKey, CInt(medType)).ToList
+                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE keyword = {0} AND type = {1}", contentKey, medType).ToList
             End If
             If rows.Count = 0 AndAlso rid > 0 AndAlso (medType = mediaTypes.movie OrElse medType = mediaTypes.picture) Then
-                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE type = {0} AND remoteID = {1}", CInt(medType), rid).ToList
+                rows = db.ExecuteStoreQuery(Of String)("SELECT keytags FROM keyword WHERE type = {0} AND remoteID = {1}", medType, rid).ToList
             End If
             For Each keytags As String In rows
                 result.AddRange(getTagsFromKeytags(keytags))

@@ -838,7 +838,7 @@ Partial Module module2
     Public Function doGetVideoFPS(ByVal filename As String, ByVal movieID As Integer, ByVal bypassSave As Boolean) As Double
         Dim fps As Double = 0
         Try
-            fps = Val(CStr(getMediaInfo(filename, MediaInfoNET.StreamKind.Visual, "FrameRate", 0) & ""))
+            fps = Val(getMediaInfo(filename, MediaInfoNET.StreamKind.Visual, "FrameRate", 0) & "")
             If fps > 0 AndAlso Not bypassSave Then
                 ExecSQL("UPDATE movies SET fps = {0} WHERE ID = {1}", fps, movieID)
             End If
