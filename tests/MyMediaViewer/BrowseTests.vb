@@ -103,7 +103,7 @@ Public Class BrowseTests
                      End Function)
     End Function
 
-    '12: the page lists the videos as thumbnails, the details view and the grid show the same videos
+    'The page lists the videos as thumbnails, the details view and the grid show the same videos
     <Fact>
     Public Sub VideoPageShowsThumbnailsDetailsAndGrid()
         Dim d As String = importVideos("views", "view one.mp4", "view two.mp4", "view three.mp4")
@@ -133,7 +133,7 @@ Public Class BrowseTests
         End Try
     End Sub
 
-    '12: with two videos a page the third is on page 2, which the page's page link shows
+    'With two videos a page the third is on page 2, which the page's page link shows
     <Fact>
     Public Sub PageLinkShowsTheNextPage()
         Dim d As String = importVideos("pages", "page a.mp4", "page b.mp4", "page c.mp4")
@@ -155,7 +155,7 @@ Public Class BrowseTests
         End Try
     End Sub
 
-    '12: rows the page reports selected become the selection; one selected row is the current video
+    'Rows the page reports selected become the selection; one selected row is the current video
     <Fact>
     Public Sub SelectedRowsBecomeTheSelection()
         Dim d As String = importVideos("select", "sel one.mp4", "sel two.mp4")
@@ -171,7 +171,7 @@ Public Class BrowseTests
         Assert.Equal(0, p.Run(Function() M.videogrid_getSelectedGridRowsCount()))
     End Sub
 
-    '13: Home lists the categories; a category shows its videos and no others
+    'Home lists the categories; a category shows its videos and no others
     <Fact>
     Public Sub HomeListsCategoriesAndACategoryShowsItsVideos()
         importVideos("catother", "cat other.mp4")
@@ -185,7 +185,7 @@ Public Class BrowseTests
         Assert.Equal({"cat one", "cat two"}, pageVideos().OrderBy(Function(s) s).ToArray)
     End Sub
 
-    '13: a category with subfolders shows its folder page; back returns to Home, forward to the folders
+    'A category with subfolders shows its folder page; back returns to Home, forward to the folders
     <Fact>
     Public Sub BackAndForwardStepBetweenHomeAndFolders()
         Dim d As String = p.NewFolder("navfolder")
@@ -206,7 +206,7 @@ Public Class BrowseTests
         Assert.Contains("navsub", page())
     End Sub
 
-    '13: the folder that Home counts and the folder page lists are the folder its videos are stored under
+    'The folder that Home counts and the folder page lists are the folder its videos are stored under
     <Fact>
     Public Sub CategoryCountsAndShowsItsSubfolder()
         Dim d As String = p.NewFolder("nature")
@@ -225,7 +225,7 @@ Public Class BrowseTests
         Assert.Equal({"bird one", "bird two"}, pageVideos().OrderBy(Function(s) s).ToArray)
     End Sub
 
-    '14: favourites, most viewed and watch later each list only their videos
+    'Favourites, most viewed and watch later each list only their videos
     <Fact>
     Public Sub SpecialListsShowTheirVideos()
         Dim d As String = importVideos("lists", "fav video.mp4", "viewed video.mp4", "later video.mp4", "plain video.mp4")
@@ -249,7 +249,7 @@ Public Class BrowseTests
         Assert.DoesNotContain("plain video", pageVideos())
     End Sub
 
-    '14: shuffle shows the same videos in another order
+    'Shuffle shows the same videos in another order
     <Fact>
     Public Sub ShuffleReordersTheVideos()
         Dim names As String() = Enumerable.Range(1, 8).Select(Function(i) "shuffle " & i & ".mp4").ToArray
@@ -262,7 +262,7 @@ Public Class BrowseTests
         Assert.NotEqual(before, after)
     End Sub
 
-    '15: the page's "show scenes" icon makes frames of the video with ffmpeg and shows them
+    'The page's "show scenes" icon makes frames of the video with ffmpeg and shows them
     <Fact>
     Public Sub ShowScenesMakesFrames()
         Dim d As String = p.NewFolder("scenes")
@@ -283,7 +283,7 @@ Public Class BrowseTests
         Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
     End Sub
 
-    '15: hovering a thumbnail makes its preview with ffmpeg
+    'Hovering a thumbnail makes its preview with ffmpeg
     <Fact>
     Public Sub HoverMakesAPreview()
         Dim d As String = p.NewFolder("hover")
@@ -315,7 +315,7 @@ Public Class BrowseTests
         End Try
     End Sub
 
-    '15: hovering in "Image slideshow" mode makes the frames with ffmpeg and their videopreview rows; the next
+    'Hovering in "Image slideshow" mode makes the frames with ffmpeg and their videopreview rows; the next
     'hover writes the frames (deleted when a preview ends) back from those rows
     <Fact>
     Public Sub HoverSlideshowMakesFramesAndTheirRows()
@@ -337,7 +337,7 @@ Public Class BrowseTests
                                          End Sub)
     End Sub
 
-    '16: the lightbox of a video is filled from the video's details
+    'The lightbox of a video is filled from the video's details
     <Fact>
     Public Sub LightboxShowsTheVideosDetails()
         Dim d As String = importVideos("lightbox", "light one.mp4", "light two.mp4")
@@ -355,7 +355,7 @@ Public Class BrowseTests
         Assert.Contains("160w x 120h", details)
     End Sub
 
-    '20: the two copies of a video are listed as duplicates; purging keeps the chosen one and deletes the other
+    'The two copies of a video are listed as duplicates; purging keeps the chosen one and deletes the other
     <Fact>
     Public Sub DuplicatesAreListedAndPurged()
         Dim d As String = p.NewFolder("dupes")
@@ -383,7 +383,7 @@ Public Class BrowseTests
         Assert.True(File.Exists(Path.Combine(d, "dupe keep.mp4")))
     End Sub
 
-    '20: a video whose file is gone is listed as inaccessible, the others are not
+    'A video whose file is gone is listed as inaccessible, the others are not
     <Fact>
     Public Sub InaccessibleVideosAreListed()
         Dim d As String = importVideos("gone", "gone video.mp4", "here video.mp4")
@@ -394,7 +394,7 @@ Public Class BrowseTests
         Assert.DoesNotContain("here video", pageVideos())
     End Sub
 
-    '13: the storage-location tree, from its root: ticking a folder lists its videos and its sub-folder's, each once (not a sibling's)
+    'The storage-location tree, from its root: ticking a folder lists its videos and its sub-folder's, each once (not a sibling's)
     <Fact>
     Public Sub StorageTreeFolderListsItsVideos()
         Dim d As String = p.NewFolder("storage")

@@ -133,7 +133,7 @@ Public Class SettingsTests
                                                                               If ticks >= 10 Then tm.Stop()
                                                                           End Sub
                                                       tm.Start()
-                                                      'Mono's modal loop leaves a form that was hidden meanwhile disabled (see the report)
+                                                      'Mono's modal loop leaves a form that was hidden meanwhile disabled
                                                       f.Enabled = True
                                                       f.ShowDialog(ProgramFixture.Main)
                                                       tm.Stop()
@@ -266,7 +266,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub SavedThemePaintsTheWindowsInItsColours()
         Dim theme As String = "k47 " & Guid.NewGuid.ToString("N").Substring(0, 6)
-        'the installed graphics the header backgrounds are made from (nothing here writes them: see the report)
+        'the installed graphics the header backgrounds are made from (nothing here writes them)
         Directory.CreateDirectory(Path.Combine(p.Folder, "graphics"))
         For Each n As String In {"black75", "black50", "black90"}
             Dim f As String = Path.Combine(p.Folder, "graphics", n & ".png")
