@@ -554,7 +554,7 @@ Partial Public Class frmMain
             ' On page 1 the open category becomes the default, except for the favorites and
             ' quick-access lists, which are not real categories.
             Select Case iImagePage
-                Case 1
+                Case IMAGE_PAGE_FOLDERS
                     If Not IsNothing(currentinavData.category) Then
                         If Not currentinavData.category.Equals(EZFP_FAVORITE_FOLDERS) And Not currentinavData.category.Equals(EZFP_QUICKACCESS_FOLDERS) Then
                             defCat = currentinavData.category
@@ -567,7 +567,7 @@ Partial Public Class frmMain
                     If (System.IO.File.GetAttributes(Files(i)) And IO.FileAttributes.Directory) = IO.FileAttributes.Directory Then
                         If System.IO.Directory.Exists(Files(i)) Then
                             Select Case iImagePage
-                                Case 1
+                                Case IMAGE_PAGE_FOLDERS
                                     ' The third argument is True for every folder but the last, so
                                     ' the follow-up work for the batch is done once, at the final
                                     ' folder.
@@ -582,7 +582,7 @@ Partial Public Class frmMain
             Next
             If isMediaImported Then
                 Select Case iImagePage
-                    Case 1
+                    Case IMAGE_PAGE_FOLDERS
                         refreshPicFolders()
                         doClearNavigationImageDataCache(False)
                         If defCat.Trim.Length > 0 Then

@@ -360,11 +360,11 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub doShowTagCategoryViewByNode(ByVal X As Integer)
         Select Case mediaType
-            Case 0
+            Case MEDIATYPE_VIDEO
                 If rbVidTagsSearch.Checked Then
                     doShowTagCategory(X, 0)
                 End If
-            Case 1
+            Case MEDIATYPE_PICTURE
                 If rbPicTagsSearch.Checked Then
                     doShowTagCategory(X, 1)
                 End If

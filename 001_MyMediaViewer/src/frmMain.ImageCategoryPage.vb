@@ -143,7 +143,7 @@ Partial Public Class frmMain
         ' The previous page number is kept so the display mask can choose its transition: 0
         ' when coming from page 0, 1 otherwise.
         iLastImagePage = iImagePage
-        iImagePage = 0
+        iImagePage = IMAGE_PAGE_CATEGORIES
         g_ImageObjectContext = 0
         WebBrowser2.ContextMenuStrip = PopupMenuCategoriesFolders
         updateStatusStrip(1, False, "")
@@ -480,7 +480,7 @@ Partial Public Class frmMain
         ' The same temp file is overwritten on every build.
         QuickWriteFile(LocalAppDataTempFolder & "\imagelibrary.htm", sb.ToString, False, False)
 
-        doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(bWasFromQuickFilter Or iLastImagePage = 0, 0, 1))
+        doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(bWasFromQuickFilter Or iLastImagePage = IMAGE_PAGE_CATEGORIES, 0, 1))
         elapsedTimerInit()
         ' The flag is set before navigating. Messages are pumped until something clears it or
         ' elapsedTime() exceeds 8, so a page that never completes loading cannot block this

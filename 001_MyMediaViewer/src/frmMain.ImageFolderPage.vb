@@ -140,7 +140,7 @@ Partial Public Class frmMain
         ' The previous page value is kept before iImagePage is reset. It picks the navigation mask
         ' direction further down: 1 gives 0, 2 gives 1, anything else gives -1.
         iLastImagePage = iImagePage
-        iImagePage = 1
+        iImagePage = IMAGE_PAGE_FOLDERS
         g_ImageObjectContext = 1
         WebBrowser2.ContextMenuStrip = PopupMenuCategoriesFolders
         brefreshPicsPage = True
@@ -840,7 +840,7 @@ Partial Public Class frmMain
             If Not loadmore Then
                 galleryHTML.Append("</BODY></HTML>")
                 ' The mask direction comes from the page value saved before the reset.
-                Call doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(iLastImagePage = 1, 0, If(iLastImagePage = 2, 1, -1)))
+                Call doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(iLastImagePage = IMAGE_PAGE_FOLDERS, 0, If(iLastImagePage = IMAGE_PAGE_IMAGES, 1, -1)))
                 QuickWriteFile(LocalAppDataTempFolder & "\imagelibrary.htm", galleryHTML.ToString, False, False)
                 bWebWait = True
                 webnav(WebBrowser2, LocalAppDataTempFolder & "\imagelibrary.htm")

@@ -574,7 +574,7 @@ Partial Public Class frmMain
             tFiles.Append("</BODY></HTML>")
             ' The transition argument is 0 when the previous page was this kind, 1 when it was
             ' page kind 2, and -1 otherwise.
-            doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(iLastImagePage = 3, 0, If(iLastImagePage = 2, 1, -1)))
+            doMaskDisplayForNavigate(WebBrowser2, pnlPictureWeb, Me, swipeImageWeb, If(iLastImagePage = 3, 0, If(iLastImagePage = IMAGE_PAGE_IMAGES, 1, -1)))
             Call QuickWriteFile(LocalAppDataTempFolder & "\imagelibrary.htm", tFiles.ToString, False, False)
             elapsedTimerInit()
             bWebWait = True

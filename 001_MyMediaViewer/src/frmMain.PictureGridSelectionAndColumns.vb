@@ -331,7 +331,7 @@ Partial Public Class frmMain
 
     Public Sub picturegrid_doClearSelectedRows()
         ' Nothing is cleared until loading is complete and iImagePage is 2.
-        If bLoadInitComplete = False Or iImagePage <> 2 Then Exit Sub
+        If bLoadInitComplete = False Or iImagePage <> IMAGE_PAGE_IMAGES Then Exit Sub
         execJSScript(WebBrowser2, "doClearSelectedRows();", True)
 
         doClearSelectedImages()

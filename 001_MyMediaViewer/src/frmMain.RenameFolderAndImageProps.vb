@@ -234,7 +234,7 @@ Partial Public Class frmMain
                     End Select
                 Case eumMediaType.Pictures
                     Select Case iImagePage
-                        Case 1 'initial folder page
+                        Case IMAGE_PAGE_FOLDERS 'initial folder page
                             If currentFolderIdx > -1 Then
                                 aboveCodeDone = False
                                 execJSScript(WebBrowser2, "ezfp_background_edit = true; $('#" & stripCharacters(currentFolderName) & "_td_fldr').click();", False)
@@ -339,7 +339,7 @@ Partial Public Class frmMain
 
     Public Sub doGetImageProps(position As Integer, imgID As Integer)
         ' Only the picture grid page (page 2) loads tags and titles.
-        If iImagePage = 2 Then
+        If iImagePage = IMAGE_PAGE_IMAGES Then
             ' Keyed by grid position, so a position already queued is not added again.
             If Not g_ezfpImageProps.ContainsKey(position) Then
                 Dim iProp As New ezfpImageProps
@@ -396,10 +396,10 @@ Partial Public Class frmMain
                         g_ezfpImageProps(iProp.position) = iProp
                     End If
                 End Try
-                If iImagePage <> 2 OrElse bgwImageProps.CancellationPending Then Exit For
+                If iImagePage <> IMAGE_PAGE_IMAGES OrElse bgwImageProps.CancellationPending Then Exit For
             Next
 
-            If iImagePage <> 2 OrElse bgwImageProps.CancellationPending Then Exit Do
+            If iImagePage <> IMAGE_PAGE_IMAGES OrElse bgwImageProps.CancellationPending Then Exit Do
         Loop
         e.Cancel = bgwImageProps.CancellationPending
     End Sub
@@ -407,7 +407,7 @@ Partial Public Class frmMain
     Private Sub bgwImageProps_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgwImageProps.ProgressChanged
         Try
             ' Results that arrive after leaving page 2 are dropped.
-            If iImagePage = 2 Then
+            If iImagePage = IMAGE_PAGE_IMAGES Then
                 Dim iProp As ezfpImageProps = CType(e.UserState, ezfpImageProps)
                 If iProp.ptags.Trim.Length > 0 Then
                     ' Text is HTML-encoded before it becomes inner HTML. Empty values leave the
@@ -425,7 +425,7 @@ Partial Public Class frmMain
 
     Private Sub bgwImageProps_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgwImageProps.RunWorkerCompleted
         ' Leaving page 2, cancelling, or finishing the work all empty the queue.
-        If iImagePage = 2 Then
+        If iImagePage = IMAGE_PAGE_IMAGES Then
             If e.Cancelled Then
                 g_ezfpImageProps.Clear()
             Else

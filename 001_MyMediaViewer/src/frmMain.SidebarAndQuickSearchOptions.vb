@@ -405,11 +405,11 @@ Partial Public Class frmMain
                     End If
                 Case 1
                     Select Case iImagePage
-                        Case 0
+                        Case IMAGE_PAGE_CATEGORIES
                             dest_ele = "#cat_" & ID & "_img_overlay"
-                        Case 1
+                        Case IMAGE_PAGE_FOLDERS
                             dest_ele = "#f_" & ID & "_img_overlay"
-                        Case 2
+                        Case IMAGE_PAGE_IMAGES
                             dest_ele = "#" & If(imagePageView = 3, "g", "i") & ID & "_img_overlay"
                     End Select
             End Select
