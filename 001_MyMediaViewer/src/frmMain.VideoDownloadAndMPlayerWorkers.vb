@@ -377,7 +377,7 @@ Partial Public Class frmMain
                     If InStr(tmpstr, "MPlayer Team") > 0 Then mplayerBeginHit = 0
                     mplayerBeginHit += 1
                     If mplayerBeginHit > 5 Then
-                        Dim commandStr As String = DirectCast(sender, Diagnostics.Process).StartInfo.Arguments.ToString
+                        Dim commandStr As String = DirectCast(sender, Diagnostics.Process).StartInfo.Arguments
                         Select Case commandStr
                             Case "-demuxer help"
                                 ' Demuxer lines give the first word as the key, skip the second
