@@ -33,7 +33,7 @@ Public Class DatabaseTests
     'database does not have it
     <Fact>
     Public Sub NewDatabaseIsMadeChosenAndQueried()
-        Dim name As String = "k50new" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim name As String = "newdb" & Guid.NewGuid.ToString("N").Substring(0, 6)
         Dim file As String = p.Folder & Path.DirectorySeparatorChar & name & ".sdf"
         Dim oldDB As String = p.Run(Function() ezfpDBName)
         Dim oldDefault As String = p.Run(Function() MyMediaViewer.My.Settings.defaultUserDatabase)
@@ -50,10 +50,10 @@ Public Class DatabaseTests
             Assert.Contains(p.Folder & "\" & name & ".sdf", IO.File.ReadAllLines(Path.Combine(p.Folder, "ezfp_databases.txt")))
             p.Run(Sub()
                       connectDatabase(db)
-                      setConfigValueByParam("k50", "in " & name)
+                      setConfigValueByParam("dbcheck", "in " & name)
                   End Sub)
-            Assert.Equal(1, count("configsettings", "parameter = 'k50' AND value1 = 'in " & name & "'"))
-            Assert.Equal("in " & name, p.Run(Function() db.configsettings.Where(Function(c) c.parameter = "k50").Select(Function(c) c.value1).FirstOrDefault))
+            Assert.Equal(1, count("configsettings", "parameter = 'dbcheck' AND value1 = 'in " & name & "'"))
+            Assert.Equal("in " & name, p.Run(Function() db.configsettings.Where(Function(c) c.parameter = "dbcheck").Select(Function(c) c.value1).FirstOrDefault))
         Finally
             p.Run(Sub()
                       ezfpDBName = oldDB
@@ -61,14 +61,14 @@ Public Class DatabaseTests
                       MyMediaViewer.My.Settings.defaultUserDatabase = oldDefault
                   End Sub)
         End Try
-        Assert.Equal(0, count("configsettings", "parameter = 'k50'"))
-        Assert.Equal("", p.Run(Function() getConfigValueByParam("k50")))
+        Assert.Equal(0, count("configsettings", "parameter = 'dbcheck'"))
+        Assert.Equal("", p.Run(Function() getConfigValueByParam("dbcheck")))
     End Sub
 
     'In the database window a database is backed up, compacted, renamed and deleted as files
     <Fact>
     Public Sub DatabaseIsBackedUpCompactedRenamedAndDeleted()
-        Dim name As String = "k50m" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim name As String = "filedb" & Guid.NewGuid.ToString("N").Substring(0, 6)
         Dim listed As String = p.Folder & "\" & name & ".sdf"
         Dim renamed As String = p.Folder & "\" & name & "x.sdf"
         SettingsTests.AnswerDialogs(p, answer(name), answer())
@@ -138,7 +138,7 @@ Public Class DatabaseTests
     'the picture search and a DELETE without FROM (tag images backup)
     <Fact>
     Public Sub ProgramSqlRunsOnTheStandIn()
-        Dim k As String = "k3" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim k As String = "sql" & Guid.NewGuid.ToString("N").Substring(0, 6)
 
         SettingsTests.AnswerDialogs(Of frmEZFPMessageBox)(p, Sub(m)
                                                                  m.cmboSelect.Text = k & "cat"

@@ -265,7 +265,7 @@ Public Class SettingsTests
     'the windows in that colour, and the theme is what the database holds
     <Fact>
     Public Sub SavedThemePaintsTheWindowsInItsColours()
-        Dim theme As String = "k47 " & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim theme As String = "theme " & Guid.NewGuid.ToString("N").Substring(0, 6)
         'the installed graphics the header backgrounds are made from (nothing here writes them)
         Directory.CreateDirectory(Path.Combine(p.Folder, "graphics"))
         For Each n As String In {"black75", "black50", "black90"}
@@ -514,12 +514,12 @@ Public Class SettingsTests
         Assert.True(File.Exists(Path.Combine(p.Folder, "temp", "context_menu.png")))
 
         'a tag with "_", and a second video tagged the same with "x" in its place
-        Dim tag As String = "k54_" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim tag As String = "usage_" & Guid.NewGuid.ToString("N").Substring(0, 6)
         Dim id As Integer = p.Run(Function() getNextKeywordId())
-        p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id, "/k54/", tag & ".mp4"))
+        p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id, "/usage/", tag & ".mp4"))
         p.Run(Function() ExecSQL("INSERT INTO keyword (ID, keyword, type, remoteID, keytags) VALUES ({0}, {1}, {2}, {3}, {4})", id, tag, CInt(keywordTypeEnum.MOVIE), 900000 + id, """" & tag & """"))
         Dim id2 As Integer = p.Run(Function() getNextKeywordId())
-        p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id2, "/k54/", tag.Replace("_", "x") & ".mp4"))
+        p.Run(Function() ExecSQL("INSERT INTO movies (ID, fullpath, filename) VALUES ({0}, {1}, {2})", 900000 + id2, "/usage/", tag.Replace("_", "x") & ".mp4"))
         p.Run(Function() ExecSQL("INSERT INTO keyword (ID, keyword, type, remoteID, keytags) VALUES ({0}, {1}, {2}, {3}, {4})", id2, tag.Replace("_", "x"), CInt(keywordTypeEnum.MOVIE), 900000 + id2, """" & tag.Replace("_", "x") & """"))
         Dim report As String = Nothing
         Dim done As New ManualResetEvent(False)
@@ -527,7 +527,7 @@ Public Class SettingsTests
             p.Run(Sub()
                       Fm.frmUpdateInfo.doInitMe(3, ProgramFixture.Main)
                       AddHandler Fm.frmUpdateInfo.bgwReports.RunWorkerCompleted, Sub(s, e)
-                                                                                  report = CStr(e.Result.ToString)
+                                                                                  report = e.Result.ToString
                                                                                   done.Set()
                                                                               End Sub
                       'the report page's tree asks for the tag usage report
