@@ -247,7 +247,7 @@ Partial Public Class frmMain
             gIsRunningClickEvent = True
             elapsedTimerInit()
             'if we are navigating we want to ensure we bypass the folder node clear other wise we lost our place
-            clearSearchFilters(True, False, False, CType(IIf(bypassfoldernodeclear = 1, True, False), Boolean))
+            clearSearchFilters(True, False, False, bypassfoldernodeclear = 1)
             doClearNavigationVideoDataCache()
             ensureAllVideosIsChecked()
             Select Case typ

@@ -70,7 +70,7 @@ Partial Public Class frmMain
                         ' The id comes back as a display string and is converted to Integer. A
                         ' non-numeric value throws InvalidCastException.
                         Dim m_videoid As Integer = CType(convertVPropstoDisplayString(m_vProps, "id", counter), Integer)
-                        Dim m_checksum As String = CType(convertVPropstoDisplayString(m_vProps, "checksum", counter), String)
+                        Dim m_checksum As String = convertVPropstoDisplayString(m_vProps, "checksum", counter)
 
                         'is this an actual video or a bookmark?
                         If m_reader.Item("bookmarkid") = 0 Then
@@ -292,7 +292,7 @@ Partial Public Class frmMain
                                         html.Append("<span class='ezfp-clipspan' style='width:" & CStr(CInt(vwidth * divwh)) & "px; background: url(../graphics/black75.png); z-index:97;'>&nbsp;</span>")
                                         ' The clip's start and end are stored in seconds and shown
                                         ' as a range.
-                                        html.Append("<span class='ezfpmediacount ezfp-clipoverlay-1 ezfp-clipoverlay-wf'>" + CStr(convertSecondsToDuration(CType(m_clipReader.Item("starttime"), Integer), False, False)) + " - " + CStr(convertSecondsToDuration(CType(m_clipReader.Item("endtime"), Integer), False, False)) + "</span>")
+                                        html.Append("<span class='ezfpmediacount ezfp-clipoverlay-1 ezfp-clipoverlay-wf'>" + convertSecondsToDuration(CType(m_clipReader.Item("starttime"), Integer), False, False) + " - " + convertSecondsToDuration(CType(m_clipReader.Item("endtime"), Integer), False, False) + "</span>")
 
                                         'add an HD overlay if necessary to the screenshot
                                         Try

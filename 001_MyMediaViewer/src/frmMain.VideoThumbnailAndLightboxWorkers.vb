@@ -106,7 +106,7 @@ Partial Public Class frmMain
                 Next
                 ' The mpaa class is added only when there is a rating, so an empty span stays
                 ' unstyled.
-                l_html = l_html & "<span class=""lb_mpaa" & CStr(If(l_mpaa.Length > 0, " mpaa", "")) & """ id=""mpaa_lb" & CStr(id) & """>" & l_mpaa & "</span>"
+                l_html = l_html & "<span class=""lb_mpaa" & If(l_mpaa.Length > 0, " mpaa", "") & """ id=""mpaa_lb" & CStr(id) & """>" & l_mpaa & "</span>"
                 Dim l_ratings As New Movie_Ratings(l_MediaInfoDetails.movieDetails(0).imdb.ToString, l_MediaInfoDetails.movieDetails(0).imdb_url, l_MediaInfoDetails.movieDetails(0).rottentomatoes.ToString, l_MediaInfoDetails.movieDetails(0).rottentomatoes_url, l_MediaInfoDetails.movieDetails(0).metacritic.ToString, l_MediaInfoDetails.movieDetails(0).metacritic_url)
                 l_html = l_html & l_ratings.getHTML(CStr(id), 1, Not showVideoMPAA_Ratings(l_MediaInfoDetails.movieDetails))
 
