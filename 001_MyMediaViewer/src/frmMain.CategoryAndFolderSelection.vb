@@ -424,7 +424,7 @@ Partial Public Class frmMain
     Private Function isSelectedFolderAMultiFolder(ByRef fid As String) As Boolean
         ' The video pane is asked when mediaType is 0, otherwise the picture pane. Any result
         ' greater than zero counts as a multi-folder.
-        Dim i As Object = If(mediaType = 0, WebBrowser1, WebBrowser2).Document.InvokeScript("eval", {"getFolderMulti('" & fid & "');"})
+        Dim i As Object = If(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2).Document.InvokeScript("eval", {"getFolderMulti('" & fid & "');"})
         If i > 0 Then
             Return True
         Else

@@ -35,8 +35,8 @@ Partial Public Class frmMain
 
     Private Sub doUnHighlightMediaOnPage(ByVal ID As Integer)
         ' mediaType 0 uses the video browser. Any other value uses WebBrowser2.
-        Dim webB As WebBrowser = IIf(mediaType = 0, WebBrowser1, WebBrowser2)
-        If (mediaType = 0 And Not videoPageView = 3) Or (mediaType = 1 And Not imagePageView = 3) Then
+        Dim webB As WebBrowser = IIf(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2)
+        If (mediaType = mediaTypes.movies And Not videoPageView = EZFPVideoPageView.GridView) Or (mediaType = mediaTypes.pictures And Not imagePageView = 3) Then
             execJSScript(webB, "$('.mediaitem.m" & ID & "').each(function(){ $(this).removeClass('mediaitemhighlight'); });")
             execJSScript(webB, "$('.mediaitemtext.m" & ID & "').each(function(){ $(this).removeClass('mediaitemtexthighlight'); });")
         End If
@@ -48,10 +48,10 @@ Partial Public Class frmMain
     ''' Highlights one media item on the current video or picture page, matched by its "m" ID class.
     ''' </summary>
     Public Sub doHighlightMediaOnPage(ByVal ID As Integer, Optional ByVal forcepicturescroll As Boolean = False, Optional bypassscrollintoview As Boolean = False)
-        Dim webB As WebBrowser = IIf(mediaType = 0, WebBrowser1, WebBrowser2)
+        Dim webB As WebBrowser = IIf(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2)
         ' Page view 3 has no per-item boxes to highlight. Only the text links and tag buttons are
         ' marked there.
-        If (mediaType = 0 And Not videoPageView = 3) Or (mediaType = 1 And Not imagePageView = 3) Then
+        If (mediaType = mediaTypes.movies And Not videoPageView = EZFPVideoPageView.GridView) Or (mediaType = mediaTypes.pictures And Not imagePageView = 3) Then
             execJSScript(webB, "$('.mediaitem.m" & ID & "').each(function(){ $(this).addClass('mediaitemhighlight'); });")
             execJSScript(webB, "$('.mediaitemtext.m" & ID & "').each(function(){ $(this).addClass('mediaitemtexthighlight'); });")
         End If
@@ -60,7 +60,7 @@ Partial Public Class frmMain
         ' Scrolls the item's "_td" cell into view only outside view 3. It does this only for
         ' videos, or for pictures when forcepicturescroll is set, and never when
         ' bypassscrollintoview is set.
-        If (Not ((mediaType = 0 And videoPageView = 3) Or (mediaType = 1 And imagePageView = 3)) AndAlso ((mediaType = 0 Or forcepicturescroll) _
+        If (Not ((mediaType = mediaTypes.movies And videoPageView = EZFPVideoPageView.GridView) Or (mediaType = mediaTypes.pictures And imagePageView = 3)) AndAlso ((mediaType = mediaTypes.movies Or forcepicturescroll) _
             And Not bypassscrollintoview)) Then _
             execJSScript(webB, "var pElement = document.getElementById('" & ID & "_td'); if (!isScrolledIntoView(pElement)){scrollElementIntoView('#" & ID & "_td', 100);}")
     End Sub
@@ -100,7 +100,7 @@ Partial Public Class frmMain
     ''' Acts only on the browser for the current media type.
     ''' </summary>
     Public Sub highlightAllMedia()
-        Dim webB As WebBrowser = IIf(mediaType = 0, WebBrowser1, WebBrowser2)
+        Dim webB As WebBrowser = IIf(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2)
         execJSScript(webB, "$('.mediaitem').each(function(){ $(this).addClass('mediaitemhighlight'); });")
         execJSScript(webB, "$('.mediaitemtext').each(function(){ $(this).addClass('mediaitemtexthighlight'); });")
         execJSScript(webB, "$('.mediaitemtextlink').each(function(){ $(this).addClass('mediaitemtexthighlight'); });")
@@ -108,7 +108,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub doUnhighlightAllMedia()
-        Dim webB As WebBrowser = IIf(mediaType = 0, WebBrowser1, WebBrowser2)
+        Dim webB As WebBrowser = IIf(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2)
         execJSScript(webB, "$('.mediaitem').each(function(){ $(this).removeClass('mediaitemhighlight'); });")
         execJSScript(webB, "$('.mediaitemtext').each(function(){ $(this).removeClass('mediaitemtexthighlight'); });")
         execJSScript(webB, "$('.mediaitemtextlink').each(function(){ $(this).removeClass('mediaitemtexthighlight'); });")

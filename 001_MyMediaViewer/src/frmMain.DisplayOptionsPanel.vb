@@ -108,7 +108,7 @@ Partial Public Class frmMain
                 ' Exactly one of the grid-columns row and the detail-fields row is visible. The
                 ' grid row shows when videoPageView is 3, and the detail row below shows in every
                 ' other view.
-                vPageHTML.Append("<tr id='video-grid-fields-row' style='display:" & If(videoPageView = 3, "table-row", "none") & ";'>")
+                vPageHTML.Append("<tr id='video-grid-fields-row' style='display:" & If(videoPageView = EZFPVideoPageView.GridView, "table-row", "none") & ";'>")
                 vPageHTML.Append("<td>")
                 ' Both the grid and the detail buttons call doMovieOptions('toggledetailfields');
                 ' the host side handles either row.
@@ -167,7 +167,7 @@ Partial Public Class frmMain
                 vPageHTML.Append("</script>")
                 vPageHTML.Append("</td>")
                 vPageHTML.Append("</tr>")
-                vPageHTML.Append("<tr id='video-detail-fields-row' style='display:" & If(videoPageView = 3, "none", "table-row") & ";'>")
+                vPageHTML.Append("<tr id='video-detail-fields-row' style='display:" & If(videoPageView = EZFPVideoPageView.GridView, "none", "table-row") & ";'>")
                 vPageHTML.Append("<td>")
                 vPageHTML.Append("<div title=""Select which fields to show in detail view"" class=""ezfp-display-settings-btn"" onclick=""window.external.doMovieOptions('toggledetailfields');"">Detail fields<span id=""ezfp-detail-arrow"" class=""glyphicon glyphicon-triangle-bottom""></span></div>")
 

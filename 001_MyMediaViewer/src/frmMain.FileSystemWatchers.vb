@@ -88,7 +88,7 @@ Partial Public Class frmMain
                             ' Answering No falls through to the disable below. The collected
                             ' folders are then discarded when the watchers are rebuilt.
                             If frmEZFPMessageBox.showEZFPMsgBox(If(_ezfpBackgroundContentCheck.changeType = WatcherChangeTypes.Created, "New videos found", "Video content has changed") + ", would you like to refresh?",
-                                     CType(1001, MsgBoxStyle), MsgBoxStyle.YesNo, "EazyFlixPix", "", False, False, Nothing, 0, "",
+                                     CType(MsgBoxAdditionalStyle.Videos, MsgBoxStyle), MsgBoxStyle.YesNo, "EazyFlixPix", "", False, False, Nothing, 0, "",
                                      False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False) = MsgBoxResult.Yes Then
                                 ' current media type 
                                 If _ezfpBackgroundContentCheck.mediaType <> mediaType Then
@@ -107,7 +107,7 @@ Partial Public Class frmMain
 
                         Case EZFPMediaType.Picture
                             If frmEZFPMessageBox.showEZFPMsgBox(If(_ezfpBackgroundContentCheck.changeType = WatcherChangeTypes.Created, "New images found", "Image content has changed") + ", would you like to refresh?",
-                                                               CType(1002, MsgBoxStyle), MsgBoxStyle.YesNo, "EazyFlixPix", "", False, False, Nothing, 0, "",
+                                                               CType(MsgBoxAdditionalStyle.Images, MsgBoxStyle), MsgBoxStyle.YesNo, "EazyFlixPix", "", False, False, Nothing, 0, "",
                                                                False, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False) = MsgBoxResult.Yes Then
                                 ' current media type 
                                 If _ezfpBackgroundContentCheck.mediaType <> mediaType Then

@@ -477,7 +477,7 @@ Partial Public Class frmMain
         ' A mediaType of 0 selects the videos background and any other value selects images.
         ' AbsoluteUri turns the local path into an escaped file URI that can sit inside CSS url().
         ' createEZFPBackgroundImages is called before this tag points at the png.
-        vPageHTML.Append("<BODY class=""ezfp-body-main"" style=""background-image: url('" & New System.Uri(LocalAppDataFolder & "\graphics\ezfp-background-" & If(mediaType = 0, "videos", "images") & ".png").AbsoluteUri & "'); background-size: 384px 384px; background-repeat: no-repeat; background-position: center;"">")
+        vPageHTML.Append("<BODY class=""ezfp-body-main"" style=""background-image: url('" & New System.Uri(LocalAppDataFolder & "\graphics\ezfp-background-" & If(mediaType = mediaTypes.movies, "videos", "images") & ".png").AbsoluteUri & "'); background-size: 384px 384px; background-repeat: no-repeat; background-position: center;"">")
     End Sub
 
     Private Sub doAddNoMediaFoundCSS(ByRef vPageHTML As StringBuilder)

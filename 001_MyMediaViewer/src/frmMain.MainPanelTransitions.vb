@@ -351,7 +351,7 @@ Partial Public Class frmMain
             If bIsDifferent Then
 
                 m_bShowingVideo = 1
-                mediaType = 1
+                mediaType = mediaTypes.pictures
                 If isVideoThumbnailPreview() Then
                     Call doStopVideoThumbnailHoverPreviewBackgroundGenerationProcess()
                     doMovieThumbPreview(0, 0, 0)
@@ -400,7 +400,7 @@ Partial Public Class frmMain
             If bIsDifferent Then
 
                 m_bShowingVideo = 0
-                mediaType = 0
+                mediaType = mediaTypes.movies
                 doToggleVideoDisplaySettings()
                 doToggleNavigationControls(0, True)
 

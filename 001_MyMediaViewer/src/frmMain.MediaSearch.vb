@@ -39,7 +39,7 @@ Partial Public Class frmMain
 
         Dim cmboKeywords As ComboBox
         ' mediaType 0 reads the video keyword box; any other value reads the picture box.
-        If mediaType = 0 Then
+        If mediaType = mediaTypes.movies Then
             cmboKeywords = VideoSearch.cmboKeyword
         Else
             cmboKeywords = VideoSearch.cmboKeyword1
@@ -66,7 +66,7 @@ Partial Public Class frmMain
                         cmboKeywords.Items.Add(sInputKeyword)
                         ' Picture keywords are stored with a "{PIC}" prefix and video keywords
                         ' without one, so both kinds share the keyword table.
-                        Dim kwdd As keyword = keyword.Createkeyword(getNextKeywordId(), IIf(mediaType = 0, sInputKeyword, "{PIC}" + sInputKeyword))
+                        Dim kwdd As keyword = keyword.Createkeyword(getNextKeywordId(), IIf(mediaType = mediaTypes.movies, sInputKeyword, "{PIC}" + sInputKeyword))
                         kwdd.type = 1
 
                         db.keyword.AddObject(kwdd)

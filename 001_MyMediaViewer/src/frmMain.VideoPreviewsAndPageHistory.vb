@@ -128,7 +128,7 @@ Partial Public Class frmMain
 
     Public Sub ToggleWizardOverlay(show As Boolean)
         ' Videos (mediaType 0) use WebBrowser1, and every other type uses WebBrowser2.
-        Dim wv As EZFP_Webbrowser = If(mediaType = 0, WebBrowser1, WebBrowser2)
+        Dim wv As EZFP_Webbrowser = If(mediaType = mediaTypes.movies, WebBrowser1, WebBrowser2)
         Dim jScript As String = "$('div.wizard-overlay')." & If(show, "show", "hide") & "();"
         execJSScript(wv, jScript, False)
     End Sub
