@@ -7,7 +7,7 @@ Partial Public Class frmMain
 
     Public bEZFPAllowImageRefresh As Boolean
     Private _ezfpBackgroundContentCheck As ezfpBackgroundContentCheck
-    Private jo As Boolean
+    Private bWatcherSetupTried As Boolean
     Private ReadOnly _videoPathsLock As New Object
 
 #Region "Form Events"
@@ -72,7 +72,7 @@ Partial Public Class frmMain
         Dim bDisableWatcher As Boolean = True
         If myAppHasFocus Then
             ' Cleared on every focus gain so the next loss of focus builds the watchers again.
-            jo = False ' reset
+            bWatcherSetupTried = False ' reset
             If _ezfpBackgroundContentCheck.foundFiles Then
                 ' disable current watcher when we found content
                 If _ezfpBackgroundContentCheck.watchers.Count > 0 Then disableContentFileSystemWatcher()
@@ -136,10 +136,10 @@ Partial Public Class frmMain
                     bDisableWatcher = False
 
                     ' add file system watcher
-                    If Not jo And Not _ezfpBackgroundContentCheck.enabled Then
+                    If Not bWatcherSetupTried And Not _ezfpBackgroundContentCheck.enabled Then
                         ' This is set before the database read, so an exception below still blocks
                         ' retries until focus returns and resets it.
-                        jo = True
+                        bWatcherSetupTried = True
 
                         Dim videoPaths As New ArrayList, mPaths As ArrayList
                         ' helpful when user has chosen to move parent folder from 1 location to another since we can miss the deletion event, also, small subfolders overlapping 
@@ -180,7 +180,7 @@ Partial Public Class frmMain
                                 doAddNewFileSystemWatcher(videoPaths(i).ToString, EZFPMediaType.Video)
                             Next
                             ' enabled is only set when at least one watcher was added. With none,
-                            ' jo still blocks another attempt until focus returns.
+                            ' bWatcherSetupTried still blocks another attempt until focus returns.
                             _ezfpBackgroundContentCheck.foundFiles = False
                             _ezfpBackgroundContentCheck.enabled = True
                         End If

@@ -308,22 +308,22 @@ Partial Public Class frmMain
 
             Case 4
                 'button 
-                Dim onchage As String = ""
+                Dim onchange As String = ""
                 Select Case mtype
                     Case 0
                         ' The value sent is fixed when the HTML is built. It is the inverse of the
                         ' stored state: "X" when the filter is not "X", and "" when it is.
-                        onchage = "      window.external.setVideoFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
+                        onchange = "      window.external.setVideoFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
                     Case 1
-                        onchage = "      window.external.setImageFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
+                        onchange = "      window.external.setImageFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
                     Case 2
-                        onchage = "      window.external.setImageFolderFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
+                        onchange = "      window.external.setImageFolderFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
                     Case 3
-                        onchage = "      window.external.setVideoFolderFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
+                        onchange = "      window.external.setVideoFolderFilterValue('" + clsid + "', '" + If(currValue = "X", "", "X") + "'); "
                 End Select
 
 
-                createSwitcheryOptionsControl(vPageHTML, clsid, currValue, "", onchage)
+                createSwitcheryOptionsControl(vPageHTML, clsid, currValue, "", onchange)
 
         End Select
 

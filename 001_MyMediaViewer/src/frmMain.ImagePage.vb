@@ -986,14 +986,14 @@ Partial Public Class frmMain
 
                 If loadmore = False Then
 
-                    Dim tSlidething As String = ""
+                    Dim pageTitle As String = ""
                     Dim imagepath As String = ""
                     Dim bHasPreviousPage As Boolean = False
 
                     If g_PictureSavedSearch.Trim.Length > 0 Then
-                        tSlidething = g_PictureSavedSearch
+                        pageTitle = g_PictureSavedSearch
                     ElseIf bShowAllImagesInFolders Then
-                        tSlidething = "Selected Folders"
+                        pageTitle = "Selected Folders"
                     Else
                         ' The newest navigation entry supplies the title and path. A previous
                         ' page is reported once there are at least two entries.
@@ -1001,58 +1001,58 @@ Partial Public Class frmMain
                             If imgnavigationObj.Count - 2 >= 0 Then
                                 bHasPreviousPage = True
                             End If
-                            tSlidething = imgnavigationObj(imgnavigationObj.Count - 1).displayname
+                            pageTitle = imgnavigationObj(imgnavigationObj.Count - 1).displayname
                             imagepath = imgnavigationObj(imgnavigationObj.Count - 1).fpath
                         End If
-                        If tSlidething.Length = 0 Then
+                        If pageTitle.Length = 0 Then
                             If path = "SHOWFAVPICS" Then
-                                tSlidething = EZFP_FAVORITE_IMAGES_STRING
+                                pageTitle = EZFP_FAVORITE_IMAGES_STRING
                             ElseIf navData.lastfolder <> "" Then
                                 'first check for tagged selection, filters
-                                tSlidething = getFolderFromPath(path)
+                                pageTitle = getFolderFromPath(path)
                             ElseIf multiFolderShowAllImages Then
                                 'multifolder show all
-                                tSlidething = path
+                                pageTitle = path
                             ElseIf EZFPCurrentMediaInfo_Images.Count = 1 Then
                                 ' When exactly one picture is loaded, its folder becomes the
                                 ' title.
-                                tSlidething = getFolderFromPath(EZFPCurrentMediaInfo_Images.Values(0).path)
+                                pageTitle = getFolderFromPath(EZFPCurrentMediaInfo_Images.Values(0).path)
                             ElseIf Trim(sPath).Length <= 0 Then
                                 'For category search the "path.Trim.Length <= 0"
                                 'For the fullpath expression, if sPath <> "" then we're nagivating to the context of an open folder
-                                tSlidething = path
+                                pageTitle = path
                                 If path = "Filtered Search" Then
-                                    tSlidething = "Search Results"
+                                    pageTitle = "Search Results"
                                 ElseIf g_selectedPicFolderNodeText.Length > 0 Then
-                                    tSlidething = g_selectedPicFolderNodeText
+                                    pageTitle = g_selectedPicFolderNodeText
                                 End If
                             Else
-                                tSlidething = sPath
+                                pageTitle = sPath
                             End If
                         End If
 
                         ' Favourite and quick access folder markers show as "Back", and the
                         ' home and search markers show as "Search Results".
-                        Dim lastPageName As String = tSlidething
+                        Dim lastPageName As String = pageTitle
                         Select Case lastPageName
                             Case EZFP_FAVORITE_FOLDERS, EZFP_QUICKACCESS_FOLDERS
-                                tSlidething = "Back"
+                                pageTitle = "Back"
                             Case "HOMEPICTURES:", "SEARCH:"
-                                tSlidething = "Search Results"
+                                pageTitle = "Search Results"
                         End Select
                     End If
 
                     'if this is from duplicate checking override title
                     If bFindImgDuplicates Then
-                        tSlidething = "Duplicate Images"
+                        pageTitle = "Duplicate Images"
                     End If
 
                     doExportPictureDataToJson()
 
-                    updateStatusStrip(1, True, tSlidething)
+                    updateStatusStrip(1, True, pageTitle)
 
                     '----start header generator
-                    doGenerateImageHeader(sb, False, "", tSlidething, path, tSlidething, bHasPreviousPage, False, False, 3, False)
+                    doGenerateImageHeader(sb, False, "", pageTitle, path, pageTitle, bHasPreviousPage, False, False, 3, False)
                     doAddDropTargetComponents(sb, mediaTypes.picture)
 
                     sb.Append("<div class='headerpagediv'>")
@@ -1067,17 +1067,17 @@ Partial Public Class frmMain
                     sb.Append("<span class='ezfpheadertitle'>")
                     buildNavigationBreadCrumbs(sb, 1)
                     ' For example, "\Pics\Trips\" is shown as "Pics \ Trips".
-                    If tSlidething.StartsWith("\") Then
-                        tSlidething = tSlidething.Substring(1)
+                    If pageTitle.StartsWith("\") Then
+                        pageTitle = pageTitle.Substring(1)
                     End If
-                    If tSlidething.EndsWith("\") Then
-                        tSlidething = tSlidething.Substring(0, tSlidething.Length - 1)
+                    If pageTitle.EndsWith("\") Then
+                        pageTitle = pageTitle.Substring(0, pageTitle.Length - 1)
                     End If
-                    tSlidething = tSlidething.Replace("\", " \ ")
+                    pageTitle = pageTitle.Replace("\", " \ ")
                     If imagepath.Trim.Length = 0 Then
-                        imagepath = tSlidething
+                        imagepath = pageTitle
                     End If
-                    doSetApplicationTitle(sb, tSlidething, False, imagepath, 0)
+                    doSetApplicationTitle(sb, pageTitle, False, imagepath, 0)
                     sb.Append("<span id='ezfp-image-header-cnt' style='color:#" & g_programColors.cPageLinkFontColor & " !important; vertical-align:middle; padding-left:5px; padding-right:10px;' class='hh1cnt'>")
                     sb.Append(" (<span id='ezfp-image-header-cnt-display'>")
                     ' With filters active the count reads "n of m". The format gives 1234 as

@@ -40,7 +40,7 @@ Partial Public Class frmMain
         Dim ezfpMouseEventsInVideoPlayer As Boolean = False
         Static vidSeekIntervalInProgress As Boolean = False
 
-        Static vidTimeDrsintervalCounter As Integer = 0
+        Static vidTimeIntervalCounter As Integer = 0
         Static vidSeekIntervalInProgressCount As Integer = 0
         Static vidSkipIntervalEventDelay As Integer = 0
         Static ezfpPlayerCommand As ezfpPlayerCommands = ezfpPlayerCommands.none
@@ -171,11 +171,11 @@ Partial Public Class frmMain
             End If
 
             ' This counter paces the heavier work below, which runs once every five ticks.
-            vidTimeDrsintervalCounter += 1
+            vidTimeIntervalCounter += 1
             If frmEmbeddedWMP.Visible And Not frmEmbeddedWMP.WindowState = FormWindowState.Minimized Then
                 ' Converted to Boolean, this is True on ticks one to four and False on the fifth
                 ' tick, when the counter reaches 5.
-                Dim bCheckToggleMsgOverlay As Boolean = If(vidTimeDrsintervalCounter >= 5, 0, 1)
+                Dim bCheckToggleMsgOverlay As Boolean = If(vidTimeIntervalCounter >= 5, 0, 1)
                 checkEZFPMessageOverlay(bCheckToggleMsgOverlay)
 
                 If frmSettings.rbMoviePlayerWMP.Checked And Not EZFPGlobalMovieName = "" Then
@@ -208,8 +208,8 @@ Partial Public Class frmMain
                 End If
             End If
 
-            If vidTimeDrsintervalCounter >= 5 Then
-                vidTimeDrsintervalCounter = 0
+            If vidTimeIntervalCounter >= 5 Then
+                vidTimeIntervalCounter = 0
 
                 doClipboardPasteImage(ezfpMyAppHasFocus)
 

@@ -59,7 +59,7 @@ Partial Public Class frmMain
                         ' pid is derived from the playlist entry id and prefixes the ids of the
                         ' image and every overlay in the tile.
                         Dim pid As String = "itmplay" & m_reader.Item("playlistid")
-                        Dim video80 As String = ""
+                        Dim clipThumb As String = ""
                         Dim m_vProps As New videoProps
                         Dim m_displayFilename As String
                         Dim m_videoExists As Boolean = True
@@ -178,9 +178,9 @@ Partial Public Class frmMain
 
                             html.Append("<span class='ezfp-clipspan' style='width:" & CStr(CInt(vwidth * divwh)) & "px; background: url(../graphics/black75.png); z-index:97;'>&nbsp;</span>")
                             ' The length column is in seconds.
-                            Dim videoDlrxLen As String = convertSecondsToDuration(CType(m_reader.Item("length"), Integer), False, False)
+                            Dim videoDuration As String = convertSecondsToDuration(CType(m_reader.Item("length"), Integer), False, False)
 
-                            addDurationToVideo(html, m_videoid, videoDlrxLen, False, "", "", True)
+                            addDurationToVideo(html, m_videoid, videoDuration, False, "", "", True)
 
                             'add an HD overlay if necessary to the screenshot
                             Try
@@ -248,27 +248,27 @@ Partial Public Class frmMain
                                         ' Clip thumbnails live in the clip folder and are named by
                                         ' clip ID plus ".jpg".
                                         Dim fileName As String = ezfpVideoClipFolder & m_clipReader.Item("ID") & ".jpg"
-                                        video80 = resizeClipThumb(fileName, False, "", True, False, "", -1)
+                                        clipThumb = resizeClipThumb(fileName, False, "", True, False, "", -1)
 
                                         ' A missing clip thumbnail triggers a file-existence check
                                         ' on the source video and a rebuild, then one more resize.
                                         ' That second result is used even if it is still the
                                         ' "none" image.
-                                        If video80.Equals(EZFP_THUMBNAIL_NONE_LOCAL) Then
+                                        If clipThumb.Equals(EZFP_THUMBNAIL_NONE_LOCAL) Then
                                             m_videoExists = File.Exists(m_vProps.fullpath & m_vProps.fileName)
                                             doRemakeVideoClipThumbnail(m_vObject, True, False)
                                             fileName = ezfpVideoClipFolder & m_clipReader.Item("ID") & ".jpg"
-                                            video80 = resizeClipThumb(fileName, False, "", True, False, "", -1)
+                                            clipThumb = resizeClipThumb(fileName, False, "", True, False, "", -1)
                                         End If
 
-                                        m_vObject.thumbname = video80
+                                        m_vObject.thumbname = clipThumb
 
                                         doUpdateVideoClipObjectToCollection(CType(m_reader.Item("playlistid"), Integer), 1, m_vObject)
 
                                         html.Append("<span class='ezfp-media-img-container' style='height:" & CInt(vheight * divwh) & "px; width:" & CInt(vwidth * divwh) & "px;'>")
                                         html.Append("<IMG id='" & pid & "_img' class='ezfp-vclip2 ezfp-lazy cimg ezfp-hover-image ezfp-video-img' title=""" & System.Net.WebUtility.HtmlEncode("" & m_clipReader.Item("description")) & """" & " ")
                                         html.Append(" height=" & CInt(vheight * divwh) & " width=" & CInt(vwidth * divwh) & " src=""" & EZFP_THUMBNAIL_PLACEHOLDER & """ ")
-                                        html.Append(" data-original-src=""" & video80 & """ ")
+                                        html.Append(" data-original-src=""" & clipThumb & """ ")
                                         html.Append(" data-vid=""" & CStr(m_videoid) & """ ")
                                         html.Append(" data-rid1=""" & m_clipReader.Item("ID") & """ ")
                                         html.Append(">")

@@ -300,7 +300,7 @@ Partial Public Class frmMain
 
 
     ' doMovieNavigate command that shows the watch later list again from its first page.
-    Private Enum g_x_PageView
+    Private Enum WatchLaterNavCommand
         changePage = 26
     End Enum
 
@@ -343,7 +343,7 @@ Partial Public Class frmMain
             'and move to the top of the list
             If (removeall) Then
                 'Reset the page to the first one
-                doMovieNavigate(g_x_PageView.changePage, "")
+                doMovieNavigate(WatchLaterNavCommand.changePage, "")
             Else
                 If (typ = 1) Then
                     If (g_videoDisplayObject.watchlater) Then
