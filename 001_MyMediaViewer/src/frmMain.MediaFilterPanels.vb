@@ -13,8 +13,6 @@ Partial Public Class frmMain
     Inherits EZFPExtendedForm
     Implements module2.FormSnapToggleFullScreen
 
-    Private lt As Bitmap
-
     Private Sub doAddImageFilterPanel(ByRef vPageHTML As StringBuilder)
         vPageHTML.Append("<div class='ezfp-filter-panel ezfp-allow-togglepanel' id='ezfp-filter-panel'>")
         vPageHTML.Append("<table class=""ezfp-filter-table"">")

@@ -512,8 +512,6 @@ Partial Public Class frmMain
     End Sub
 #End Region
 
-    Private li As HeaderStatusConfig
-
     Public Function isMenuInputVisible()
         Return menuInputOptions.Visible
     End Function
