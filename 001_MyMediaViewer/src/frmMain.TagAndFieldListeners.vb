@@ -283,7 +283,7 @@ Partial Public Class frmMain
         ' means video folders for typ 0 and image categories for typ 1. Pages 2 and 3 set their
         ' flag whatever typ is. Any other page leaves every flag false and uses the generic
         ' data-id branch.
-        Dim gvp_typ As Integer = CInt(If(typ = 0, iVideoPage, iImagePage))
+        Dim gvp_typ As Integer = If(typ = 0, iVideoPage, iImagePage)
 
         Select Case gvp_typ
             Case 0
