@@ -286,9 +286,9 @@ Partial Public Class frmMain
                                                         navData.page = pageno
                                                         ezfpImageNavigationData.page = pageno
                                                         Select Case iImagePage
-                                                            Case 1
+                                                            Case IMAGE_PAGE_FOLDERS
                                                                 ezfpImageNavigationData.key = 26
-                                                            Case 2
+                                                            Case IMAGE_PAGE_IMAGES
                                                                 ezfpImageNavigationData.key = 10
                                                         End Select
                                                         tmrNavImages.Enabled = True
@@ -305,9 +305,9 @@ Partial Public Class frmMain
                                 'do nothing
                         End Select
                         Select Case iImagePage
-                            Case 1
+                            Case IMAGE_PAGE_FOLDERS
                                 doNavigateFolderPage(pageno, IEVersion > 8, action)
-                            Case 2
+                            Case IMAGE_PAGE_IMAGES
                                 ' While the thumbnail viewer is shown, scrolling in this view
                                 ' loads nothing.
                                 If Not bThumbnailViewerVisible Then

@@ -510,7 +510,7 @@ Partial Public Class frmMain
         End If
         If bLoadLastVideoView = False Then
             If mtype = mediaTypes.all Or mtype = mediaTypes.movie Then updateStatusStrip(0, IIf(iVideoPage = 2, True, False))
-            If mtype = mediaTypes.all Or mtype = mediaTypes.picture Then updateStatusStrip(1, IIf(iImagePage = 2, True, False))
+            If mtype = mediaTypes.all Or mtype = mediaTypes.picture Then updateStatusStrip(1, IIf(iImagePage = IMAGE_PAGE_IMAGES, True, False))
         End If
         bLoadLastVideoView = False
     End Sub

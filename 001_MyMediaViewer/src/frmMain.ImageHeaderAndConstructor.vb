@@ -138,7 +138,7 @@ Partial Class frmMain
 
         ' The Edit menu and the folder buttons appear only on page 2. Other pages get just the Add
         ' menu in this left cell.
-        If iImagePage = 2 Then
+        If iImagePage = IMAGE_PAGE_IMAGES Then
             vPageHTML.Append("<td id='editmenu' class='ezfp-header-cell-space ezfp-hover ezfpmenuheader'>")
 
             ' Build Edit main image menu

@@ -497,7 +497,7 @@ Partial Public Class frmMain
 
             Case 3
                 'picturesearch (pictureinfo)
-                buildPictureSearchMenu(vPageHTML, IIf(iImagePage = 2, True, False), imore, tot, False, False)
+                buildPictureSearchMenu(vPageHTML, IIf(iImagePage = IMAGE_PAGE_IMAGES, True, False), imore, tot, False, False)
                 ret = vPageHTML.ToString()
                 ret = Replace(ret, "\", "\\")
                 ret = Replace(Replace(ret, "'", "\'"), """", "\""")

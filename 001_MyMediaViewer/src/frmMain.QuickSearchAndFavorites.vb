@@ -18,7 +18,7 @@ Partial Public Class frmMain
             Case 0
                 ' The last argument depends on the media type and on whether the first page is
                 ' shown.
-                doCalculateCategoryThumbDimensions(thumb, l_width, l_height, l_bCropped, l_maxWidth, l_maxHeight, l_clipTop, l_clipRight, l_clipBottom, l_clipLeft, l_offsetTop, l_offsetLeft, If(mediaType = MEDIA_TYPE_VIDEOS, If(iVideoPage = 0, 7, 8), If(iImagePage = 0, 3, 4)))
+                doCalculateCategoryThumbDimensions(thumb, l_width, l_height, l_bCropped, l_maxWidth, l_maxHeight, l_clipTop, l_clipRight, l_clipBottom, l_clipLeft, l_offsetTop, l_offsetLeft, If(mediaType = MEDIA_TYPE_VIDEOS, If(iVideoPage = 0, 7, 8), If(iImagePage = IMAGE_PAGE_CATEGORIES, 3, 4)))
                 l_bUpdate = True
             Case 1
                 foldername = addSlash(foldername)
