@@ -194,7 +194,7 @@ Partial Public Class frmMain
         ' The overlay variables are declared only when this setting is on, and the overlay code in
         ' HideMenu and ShowMenu is emitted under the same check. All three checks must stay in
         ' step, or the script will reference undeclared variables.
-        If TryCast(My.Forms.frmSettings, frmSettings).chkShowMenuBackgroundOverlay.Checked = True Then
+        If My.Forms.frmSettings.chkShowMenuBackgroundOverlay.Checked = True Then
             vPageHTML.Append("var backgroundfadetmr;")
             vPageHTML.Append("var backgroundfade = 0;")
         End If
@@ -295,7 +295,7 @@ Partial Public Class frmMain
         ' The hide is delayed 250 ms and stored in menutmr. Entering any header before it fires
         ' calls ShowMenu, which clears menutmr and so cancels the pending hide.
         vPageHTML.Append("  menutmr = setTimeout(function(){ ")
-        If TryCast(My.Forms.frmSettings, frmSettings).chkShowMenuBackgroundOverlay.Checked = True Then
+        If My.Forms.frmSettings.chkShowMenuBackgroundOverlay.Checked = True Then
             vPageHTML.Append("  if(backgroundfade == 1){backgroundfadetmr = setTimeout(function(){$('div.ezfpmenuoverlay').fadeTo('fast', 0, function() {backgroundfade = 0; $('div.ezfpmenuoverlay').hide();});}, 200);} ")
         End If
         ' Leaving the playlist menu also clears the host's playlist preview by passing an empty
@@ -311,7 +311,7 @@ Partial Public Class frmMain
         vPageHTML.Append("  try{if(typeof menutmr !== " & Chr(34) & "undefined" & Chr(34) & "){clearTimeout(menutmr);}}catch(e){}")
         vPageHTML.Append("}")
         vPageHTML.Append("function ShowMenu(id) { ")
-        If TryCast(My.Forms.frmSettings, frmSettings).chkShowMenuBackgroundOverlay.Checked = True Then
+        If My.Forms.frmSettings.chkShowMenuBackgroundOverlay.Checked = True Then
             vPageHTML.Append(" try{if(typeof backgroundfadetmr !== " & Chr(34) & "undefined" & Chr(34) & "){clearTimeout(backgroundfadetmr);}}catch(e){} ")
             vPageHTML.Append("  if(backgroundfade == 0){$('div.ezfpmenuoverlay').fadeTo('fast', 1.0, function() {backgroundfade = 1;});} ")
         End If
@@ -381,8 +381,8 @@ Partial Public Class frmMain
     ''' Here mType 0 means videos and 1 means pictures, unlike buildAddMenu, which uses 2 and 3.
     ''' </summary>
     Private Sub addQuickSearchMenuToHeader(ByRef vPageHTML As System.Text.StringBuilder, mType As Integer, ByRef addClearFilter As String, showSaveIcon As Boolean, Optional showClearIcon As Boolean = True)
-        Dim _tbox As ComboBox = If(mType = 0, TryCast(My.Forms.VideoSearch, VideoSearch).cmboKeyword, TryCast(My.Forms.VideoSearch, VideoSearch).cmboKeyword1)
-        Dim searchALLTags As Boolean = If(If(mType = 0, TryCast(My.Forms.VideoSearch, VideoSearch).rbSearchCriteria2.Checked, TryCast(My.Forms.VideoSearch, VideoSearch).rbSearchPicCriteria2.Checked), True, False)
+        Dim _tbox As ComboBox = If(mType = 0, My.Forms.VideoSearch.cmboKeyword, My.Forms.VideoSearch.cmboKeyword1)
+        Dim searchALLTags As Boolean = If(mType = 0, My.Forms.VideoSearch.rbSearchCriteria2.Checked, My.Forms.VideoSearch.rbSearchPicCriteria2.Checked)
         ' This guards against a null Text so the Length checks below cannot fail.
         Dim quicksearchkeyword As String = If(_tbox.Text, "")
         ' Stored keywords fill the box only when the combo box is empty, so typed text always

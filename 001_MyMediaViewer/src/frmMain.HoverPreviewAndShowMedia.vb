@@ -284,7 +284,7 @@ Partial Public Class frmMain
         ' to a temp file and replaces the original only after the Using blocks end.
         Using bmp As New Bitmap(thumbnail)
 
-            Using g As Graphics = Graphics.FromImage(DirectCast(bmp, Image))
+            Using g As Graphics = Graphics.FromImage(bmp)
 
                 g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
                 g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality

@@ -406,7 +406,7 @@ Partial Public Class frmMain
         Try
             e.Graphics.FillRectangle(brush, rect)
         Finally
-            If brush IsNot Nothing Then CType(brush, IDisposable).Dispose()
+            If brush IsNot Nothing Then brush.Dispose()
         End Try
 
         Using font As New Font("Arial", 9, FontStyle.Regular, GraphicsUnit.Point)
