@@ -481,12 +481,12 @@ Partial Public Class frmMain
             ' Display numbers are 1-based and follow the order of g_ezfpVideoObject.
             For i As Integer = 0 To g_ezfpVideoObject.Count - 1
                 Dim elem As String = "itmplay"
-                Dim idork As String
-                Dim theklipid As ezfpVideoObject = g_ezfpVideoObject.Values(i)
-                idork = elem & theklipid.clipid.ToString
+                Dim elementID As String
+                Dim clipObject As ezfpVideoObject = g_ezfpVideoObject.Values(i)
+                elementID = elem & clipObject.clipid.ToString
                 ' Counter elements are named "itmplay" plus clip ID plus "_cnt".
-                execJSScript(WebBrowser3, "document.getElementById('" & idork & "_cnt').innerHTML = '" & (i + 1) & "'", False)
-                execJSScript(frmEmbeddedWMP.WebBrowser3, "document.getElementById('" & idork & "_cnt').innerHTML = '" & (i + 1) & "'", False)
+                execJSScript(WebBrowser3, "document.getElementById('" & elementID & "_cnt').innerHTML = '" & (i + 1) & "'", False)
+                execJSScript(frmEmbeddedWMP.WebBrowser3, "document.getElementById('" & elementID & "_cnt').innerHTML = '" & (i + 1) & "'", False)
             Next
         Catch ex As Exception
         End Try

@@ -434,15 +434,15 @@ Partial Public Class frmMain
     Public Sub selectMovieInList(ByVal sfile As String)
         If bShowingVideoClips Or bShowingPlaylist Then Exit Sub
 
-        Dim dohit As Boolean = False
+        Dim alreadySelected As Boolean = False
         ' If the file is already among the selected rows, the selection is left untouched.
         For Each r In g_videoSelectedParams
             If sfile = r.Value.fullpath & r.Value.filename Then
-                dohit = True
+                alreadySelected = True
                 Exit For
             End If
         Next
-        If dohit = False Then
+        If alreadySelected = False Then
             doUnselectAllMovies(False)
             ' A name not found in g_videoGridRowsByName leaves nothing selected, because the
             ' selection was already cleared.

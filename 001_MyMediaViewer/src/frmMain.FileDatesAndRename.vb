@@ -378,16 +378,16 @@ Partial Public Class frmMain
     ''' or the lookups throw before anything changes.
     ''' </summary>
     Private Sub swapVideoClipObjects(ByVal id1 As Integer, ByVal id2 As Integer)
-        Dim zz As ezfpVideoObject = getVideoClipObjectById(id1)
-        Dim yy As ezfpVideoObject = getVideoClipObjectById(id2)
+        Dim clip1 As ezfpVideoObject = getVideoClipObjectById(id1)
+        Dim clip2 As ezfpVideoObject = getVideoClipObjectById(id2)
         Dim n As New Dictionary(Of Integer, ezfpVideoObject)
         With n
             Dim i As Integer
             For i = 0 To g_ezfpVideoObject.Count - 1
                 If id1 = g_ezfpVideoObject.Keys(i) Then
-                    n.Add(id2, yy)
+                    n.Add(id2, clip2)
                 ElseIf id2 = g_ezfpVideoObject.Keys(i) Then
-                    n.Add(id1, zz)
+                    n.Add(id1, clip1)
                 Else
                     n.Add(g_ezfpVideoObject.Keys(i), g_ezfpVideoObject(g_ezfpVideoObject.Keys(i)))
                 End If

@@ -169,7 +169,7 @@ Partial Public Class frmMain
                                             ByVal imgformat As Imaging.ImageFormat _
                                            ) As Boolean
 
-        Dim getDirecty As Boolean = False
+        Dim previewExists As Boolean = False
 
         Using con As New SqlCeConnection()
 
@@ -191,7 +191,7 @@ Partial Public Class frmMain
                     ' Returns True as soon as any row matches, even when the stored image is null
                     ' or cannot be decoded. The file is written only when it is missing on disk.
                     While reader.Read
-                        getDirecty = True
+                        previewExists = True
                         If Not IO.File.Exists(thumbnailname) Then
 
                             Try
@@ -223,7 +223,7 @@ Partial Public Class frmMain
 
         End Using
 
-        Return getDirecty
+        Return previewExists
 
     End Function
 
