@@ -340,7 +340,7 @@ Partial Public Class frmMain
                             ' Builds an OR list of categories. For example, two categories with
                             ' ids 3 and 7 give "categoryid = 3 OR categoryid = 7". The list is
                             ' wrapped in parentheses in the query.
-                            lastPicStr = lastPicStr & "categoryid = " & CStr(getCategoryIdByName(CStr(p), 1))
+                            lastPicStr = lastPicStr & "categoryid = " & getCategoryIdByName(p, 1)
                         Next
                         tblPictures = getImagesBySQLMain(totalpics, 0, 0, "SELECT * FROM pictures WHERE (" & lastPicStr & ")")
                     Else

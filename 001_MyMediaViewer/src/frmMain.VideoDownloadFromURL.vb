@@ -530,12 +530,12 @@ RETRY_DOWNLOAD_VIDEO_URL:
                     If EZFPCurrentMediaInfo_Videos.Count = 1 And iVideoPage = 2 Then
                         doRefreshCurrentVideoPage(False)
                     Else
-                        doRefreshDownloadedVideoFolder(CStr(splitFileAndPath(localpath, True)))
+                        doRefreshDownloadedVideoFolder(splitFileAndPath(localpath, True))
                     End If
                     'save metadata
                     Try
                         If originalURL.Trim.Length > 0 Then
-                            setMediaDescription("Downloaded from: " & originalURL, mediaTypes.videos, localpath, getMovieIDByName(CStr(splitFileAndPath(localpath, True)), CStr(splitFileAndPath(localpath, False))), False, False)
+                            setMediaDescription("Downloaded from: " & originalURL, mediaTypes.videos, localpath, getMovieIDByName(splitFileAndPath(localpath, True), splitFileAndPath(localpath, False)), False, False)
                         End If
                     Catch ex As Exception
 

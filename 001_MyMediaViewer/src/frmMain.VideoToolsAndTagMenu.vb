@@ -415,7 +415,7 @@ Partial Public Class frmMain
             For ndx As Integer = 0 To keywords.Count - 1
                 ' The second argument is True for every tag except the last one, so three tags
                 ' pass True, True, False.
-                updateUncategorizedTags(keywords.Values(ndx), CBool(IIf(ndx = keywords.Count - 1, False, True)))
+                updateUncategorizedTags(keywords.Values(ndx), ndx <> keywords.Count - 1)
             Next
         End If
     End Sub
