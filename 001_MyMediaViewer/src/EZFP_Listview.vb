@@ -116,14 +116,14 @@ Public Class EZFP_Listview
             Dim thisIcon As Bitmap = CType(_CheckBoxOnImg, Bitmap)
 
             resizeBitmapByRef(thisIcon, _IconSize, _IconSize)
-            _CheckBoxOnImg = CType(thisIcon, Image)
+            _CheckBoxOnImg = thisIcon
         End If
         If IsNothing(_CheckBoxOffImg) Then
             _CheckBoxOffImg = My.Resources.ezfp_checkbox_off
             Dim thisIcon As Bitmap = CType(_CheckBoxOffImg, Bitmap)
 
             resizeBitmapByRef(thisIcon, _IconSize, _IconSize)
-            _CheckBoxOffImg = CType(thisIcon, Image)
+            _CheckBoxOffImg = thisIcon
         End If
 
         ' Selected rows get a flat fill rather than DrawBackground, so the selection colour

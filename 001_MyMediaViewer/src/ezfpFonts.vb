@@ -24,7 +24,7 @@ Public Class ezfpFonts
     Public Function getFontConfig() As String
         Dim fontName As String = If(Me.fontName, "")
         If fontName.Trim.Length = 0 Then fontName = "Arial"
-        Dim fontSize As String = If(CType(Me.fontSize, String), "")
+        Dim fontSize As String = CStr(Me.fontSize)
         If fontSize.Trim.Length = 0 Then fontSize = "14"
         Dim fontWeight As String = If(Me.fontWeight, "")
         If fontWeight.Trim.Length = 0 Then fontWeight = "normal"

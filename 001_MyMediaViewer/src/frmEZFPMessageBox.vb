@@ -378,7 +378,7 @@ Public Class frmEZFPMessageBox
     Private Sub setMyLabelFont()
         ' Any lblFont passed to an earlier showEZFPMsgBox is replaced here, so the next plain
         ' message is back to Arial 12.
-        If lblMessage.Font.FontFamily.Name.ToString <> "Arial" Or lblMessage.Font.Size <> 12 Or lblMessage.Font.Style <> FontStyle.Regular Then
+        If lblMessage.Font.FontFamily.Name <> "Arial" Or lblMessage.Font.Size <> 12 Or lblMessage.Font.Style <> FontStyle.Regular Then
             lblMessage.Font = New Font("Arial", 12, System.Drawing.FontStyle.Regular)
         End If
     End Sub

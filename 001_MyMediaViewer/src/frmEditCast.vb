@@ -1142,7 +1142,7 @@ Partial Public Class frmEditCast
     Private Sub lblLaunchWebbrowser_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblLaunchWebbrowser.LinkClicked
         Try
             If Not IsNothing(wbTagWebDetails.Document) Then
-                doLaunchHyperlink(wbTagWebDetails.Document.Url.AbsoluteUri.ToString)
+                doLaunchHyperlink(wbTagWebDetails.Document.Url.AbsoluteUri)
             End If
         Catch ex As Exception
         End Try
@@ -1176,7 +1176,7 @@ Partial Public Class frmEditCast
             End If
         End If
 
-        Dim turl As String = wbTagWebDetails.Document.Url.AbsoluteUri.ToString
+        Dim turl As String = wbTagWebDetails.Document.Url.AbsoluteUri
         ' Blank pages leave the URL box unchanged.
         If Not (turl.Trim.Length = 0 Or turl = "about:blank" Or turl.Contains("blank.htm")) Then
             txtWebUrl.MyText = turl

@@ -459,7 +459,7 @@ Public Class frmInternetContentBrowser
                     getMediaContentByDirectory(folder, mediaTypes.movie, True, filename, -1, False)
                     ' As for videos downloaded from a link, the page goes into the description.
                     If st.description.Trim.Length > 0 Then
-                        Dim id As Integer = getMovieIDByName(CStr(splitFileAndPath(st.localfilename, True)), CStr(splitFileAndPath(st.localfilename, False)))
+                        Dim id As Integer = getMovieIDByName(splitFileAndPath(st.localfilename, True), splitFileAndPath(st.localfilename, False))
                         If id > 0 Then setMediaDescription("Downloaded from: " & st.description, mediaTypes.videos, st.localfilename, id, False, False)
                     End If
                 Case Else
@@ -578,7 +578,7 @@ Public Class frmInternetContentBrowser
         Dim st As RequestState = Nothing
         If g_InternetContentBrowserHistory.downloadFilesList.TryGetValue(CStr(lstvDownloads.SelectedItems(0).Tag), st) Then
             If st.status = RequestState.ezfpFileDownloadStatus.completed AndAlso File.Exists(st.localfilename) AndAlso st.typ = contentType.video Then
-                Dim id As Integer = getMovieIDByName(CStr(splitFileAndPath(st.localfilename, True)), CStr(splitFileAndPath(st.localfilename, False)))
+                Dim id As Integer = getMovieIDByName(splitFileAndPath(st.localfilename, True), splitFileAndPath(st.localfilename, False))
                 If id > 0 Then doNavMediaItem(st.localfilename, VParts.Videos, id)
             End If
         End If

@@ -314,7 +314,7 @@ Public Class frmMakeVidThumbs
         Dim c As Color
         ' The sum of R, G and B of the main back color above 200 picks the light-background
         ' shades. Otherwise the dark-background shades are used.
-        If CInt(DirectCast(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor), System.Drawing.Color).R) + CInt(DirectCast(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor), System.Drawing.Color).G) + CInt(DirectCast(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor), System.Drawing.Color).B) > 200 Then
+        If CInt(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor).R) + CInt(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor).G) + CInt(System.Drawing.ColorTranslator.FromHtml("#" & g_programColors.cMainBackcolor).B) > 200 Then
             calcHighlightBorder(g_programColors.cMainBackcolor, Nothing, 40, True)
             c = calcHighlightBorder(g_programColors.cMainBackcolor, Nothing, 120, True)
         Else

@@ -667,7 +667,7 @@ Public Class frmVideoTools
             If filesCreated.Count > 1 Then
                 frmMain.doMovieNavigate(6, "")
             Else
-                Dim id As Integer = getMovieIDByName(CStr(splitFileAndPath(filesCreated(0), True)), CStr(splitFileAndPath(filesCreated(0), False)))
+                Dim id As Integer = getMovieIDByName(splitFileAndPath(filesCreated(0), True), splitFileAndPath(filesCreated(0), False))
                 If id > 0 Then doNavMediaItem(filesCreated(0), VParts.Videos, id)
             End If
         End If
