@@ -64,7 +64,7 @@ Friend Class MyListView
 
             ' WM_REFLECT is &H400+&H1C00=&H2000, plus WM_NOTIFY &H4E. The message still goes on to
             ' MyBase.WndProc.
-            Case &H204E 'WM_REFLECT + WM_NOTIFY
+            Case NativeMethods.WM_REFLECT + NativeMethods.WM_NOTIFY
                 Me.OnWmReflectNotify(m)
         End Select
 
