@@ -305,8 +305,7 @@ Public Class EZFP_MediaButton
                 Dim r As New Rectangle(0, 0, Me.Width, Me.Height)
                 ' Uses the nearest non-transparent ancestor color, and Clear fills the whole
                 ' client area with it.
-                Dim cgn As Color = doGetParentBackColor(Me)
-                Dim c As Color = cgn
+                Dim c As Color = doGetParentBackColor(Me)
                 Dim bDoneIcon As Boolean = False
                 initMouseImages()
                 e.Graphics.CompositingQuality = Drawing2D.CompositingQuality.HighQuality

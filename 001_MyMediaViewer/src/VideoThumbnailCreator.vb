@@ -67,8 +67,7 @@ Public Class VideoThumbnailCreator
             Case Else
                 Dim bResult = createVideoThumbnailV2()
                 If bResult = False Then
-                    bResult = createVideoThumbnailV1()
-                    Return bResult
+                    Return createVideoThumbnailV1()
                 End If
                 Return bResult
         End Select
@@ -221,8 +220,7 @@ Public Class VideoThumbnailCreator
         Dim bPortraitMode As Boolean = isPortrait(_videoThumbnailParameters.width, _videoThumbnailParameters.height)
         ' A missing movie returns False before any existing thumbnail is touched.
         If Dir(_videoThumbnailParameters.movieName) = "" Then
-            bThumb = False
-            Return bThumb
+            Return False
         Else
             bThumb = True
         End If

@@ -295,10 +295,8 @@ Public NotInheritable Class frmSplash
             '10/8/06 2.9.34.11 fixed process lock-up when XML user settigns file is corrupt and tlls startup till file is deleted
 
             'user settings are loaded when frmMain gets loaded, so reference it.
-            Dim cex As System.Configuration.ConfigurationException
-            cex = CType(ex, System.Configuration.ConfigurationException)
             ' The corrupt file's path is carried by the inner exception, not the outer one.
-            Dim exceptionInfo As System.Configuration.ConfigurationException = CType(cex.InnerException, System.Configuration.ConfigurationException)
+            Dim exceptionInfo As System.Configuration.ConfigurationException = CType(ex.InnerException, System.Configuration.ConfigurationException)
             Dim sBadConfigFile As String = exceptionInfo.Filename
 
             If MessageBox.Show("EazyFlixPix has detected that your user settings file has become corrupted. This may be due to a crash or improper exiting of the program. EazyFlixPix must reset your user settings in order to continue." & Environment.NewLine & Environment.NewLine & _

@@ -265,8 +265,7 @@ Public Class frmVideoTools
     End Sub
 
     Private Sub SelectFolderToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SelectFolderToolStripMenuItem.Click
-        Dim theForm As System.Windows.Forms.Form = Me
-        If globalShowFolderBrowserDialog(theForm) = DialogResult.OK Then
+        If globalShowFolderBrowserDialog(Me) = DialogResult.OK Then
             setGIFFolder(frmFolderBrowser.txtSelectedFolder.Text)
         End If
     End Sub
