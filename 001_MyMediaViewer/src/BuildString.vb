@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Hands a string to the copy of the program that is already running. On Windows the string goes
 ''' as one window message per character (lParam = character code, 0 ends the string); the running
-''' copy's WndProc passes each LParam to dk, which raises StringOK once the string is complete.
+''' copy's WndProc passes each LParam to addCharacter, which raises StringOK once the string is complete.
 ''' Where user32 cannot be called (Mono on Linux), PostString leaves the string as a file in the
 ''' "messages" folder beside the program instead, and every BuildString that has a StringOK handler
 ''' looks there once a second and raises StringOK for each file it finds.
@@ -45,7 +45,7 @@ Public Class BuildString
     ''' <summary>
     ''' One character per call; a zero lParam ends the string and raises StringOK with it.
     ''' </summary>
-    Public Sub dk(ByVal lParam As IntPtr)
+    Public Sub addCharacter(ByVal lParam As IntPtr)
         Dim code As Integer = lParam.ToInt32
         If code = 0 Then
             Dim result As String = _received.ToString

@@ -135,7 +135,7 @@ Partial Public Class frmMain
         ' raises StringOK once the string is complete.
         If iMsg = SEE_MASK_FLAG_NO_UI Then
 
-            BS.dk(m.LParam)
+            BS.addCharacter(m.LParam)
             Exit Sub
 
         ElseIf m.Msg = &H312 Then

@@ -241,7 +241,7 @@ RETRY_DOWNLOAD_VIDEO_URL:
                 Try
                     g_downloadVideoParams.errormsg = ""
                     htmlWeb = New HtmlWeb
-                    htmlDoc = htmlWeb.Load($"{fkod89dEWRnvdsQQWDc8c7y0e}{Uri.EscapeDataString(g_downloadVideoParams.url)}")
+                    htmlDoc = htmlWeb.Load($"{videoSearchServiceURL}{Uri.EscapeDataString(g_downloadVideoParams.url)}")
                     movieurls = New Dictionary(Of String, KVideoData)
                     searchXpath = ""
                     Try

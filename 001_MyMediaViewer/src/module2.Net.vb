@@ -107,7 +107,7 @@ Partial Module module2
     ''' doDownloadVideoFromURL, step 1000); the escaped video address is appended. Setting
     ''' VideoSearchServiceURL, empty by default because the code names no address.
     ''' </summary>
-    Public ReadOnly Property fkod89dEWRnvdsQQWDc8c7y0e As String
+    Public ReadOnly Property videoSearchServiceURL As String
         Get
             Return My.Settings.VideoSearchServiceURL
         End Get

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports MyMediaViewer
 Imports MyMediaViewer.module2
 
-'Jobs 51-52: registration and the trial, and the check for updates, against the stand-in of the vendor's
+'Registration and the trial, and the check for updates, against the stand-in of the vendor's
 'services (stubs/EZFPWebServices). The licence server knows no key: registration always ends in the
 'program's own refusal.
 <Collection("Program")>
@@ -44,7 +44,7 @@ Public Class LicenceTests
                      End Function)
     End Function
 
-    'Job 51: Register ▸ the 25 characters of a key ▸ Validate: the licence server knows no key, the
+    'Register ▸ the 25 characters of a key ▸ Validate: the licence server knows no key, the
     'program refuses and stays the unregistered trial; nothing is stored
     <Fact>
     Public Sub RegistrationOfAKeyIsRefused()
@@ -67,7 +67,7 @@ Public Class LicenceTests
         Assert.Empty(Directory.GetFiles(p.Folder, "*.ezreg"))
     End Sub
 
-    'Job 51, the trial as implemented: a new library starts its 30 days on the first day; the start date
+    'The trial as implemented: a new library starts its 30 days on the first day; the start date
     'is kept encrypted in the configuration and the copy runs as the unregistered, unrestricted trial
     <Fact>
     Public Sub NewLibraryRunsTheTrialFromToday()
@@ -78,7 +78,7 @@ Public Class LicenceTests
         Assert.False(p.Run(Function() isLicenseRestricted))
     End Sub
 
-    'Job 52: Help ▸ Check for updates: the update server has this version, so the program says it is up
+    'Help ▸ Check for updates: the update server has this version, so the program says it is up
     'to date; the request carries the trial copy's state (uid 1) and version, and the server's date
     'refreshes the trial check
     <Fact>
