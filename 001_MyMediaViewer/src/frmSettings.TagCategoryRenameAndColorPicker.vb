@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmSettings
     Inherits EZFPManagedContainer
 
-    Private ok As Boolean
+    Private colorPickerPageBuilt As Boolean
 
     Private Sub cbRenameMovieTagCategory_Click(sender As Object, e As EventArgs) Handles cbRenameMovieTagCategory.Click
         Dim qCriteria As Linq.IQueryable(Of searchcriteria)
@@ -140,7 +140,7 @@ Partial Public Class frmSettings
     End Sub
     Private Sub TabPage11_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage11.Enter
         ' Runs on every entry to the tab. The theme list fills only while empty, and the page is
-        ' written only when ok is False.
+        ' written only when colorPickerPageBuilt is False.
         buildEZFPColorPicker()
     End Sub
 
@@ -260,7 +260,7 @@ Partial Public Class frmSettings
         stringHeaderName = "Program;Main Content;Menus;Miscellaneous"
         aHeaders = Split(stringHeaderName, ";")
 
-        ' Exits before ok is set, so the next tab entry checks again and builds the page once the
+        ' Exits before colorPickerPageBuilt is set, so the next tab entry checks again and builds the page once the
         ' plugin folder exists.
         If Not Directory.Exists(LocalAppDataFolder & "\plugins\jquery-colorpicker") Then
             'Notify something didn't install correctly
@@ -289,17 +289,17 @@ Partial Public Class frmSettings
             ' Re-read so the third field holds the values stored by the reset.
             initcOptions()
 
-            ok = False
+            colorPickerPageBuilt = False
         End If
 
         If bforceRebuild Then
-            ok = False
+            colorPickerPageBuilt = False
         End If
 
-        ' ok caches the written page. After the first build, entering the tab only renavigates
+        ' colorPickerPageBuilt caches the written page. After the first build, entering the tab only renavigates
         ' nothing; a rewrite happens only on reset or forced rebuild.
-        If Not ok Then
-            ok = True
+        If Not colorPickerPageBuilt Then
+            colorPickerPageBuilt = True
 
             Dim colcnt As Integer = 0
 
