@@ -114,7 +114,7 @@ Partial Public Class frmSettings
             End If
 
             If Me.Visible Then
-                selectFolderNodeByText(path, newCategory, 2)
+                selectFolderNodeByText(path, newCategory, mediaTypes.movie)
             End If
             refreshPaths(2, False)
 
@@ -236,7 +236,7 @@ Partial Public Class frmSettings
                 deletePictureCategory(oldCategory, 0, True)
             End If
 
-            selectFolderNodeByText(path, newCategory, 3)
+            selectFolderNodeByText(path, newCategory, mediaTypes.picture)
             refreshPaths(3, False)
 
             frmMain.displayStatus("", False, -1, False)
@@ -305,7 +305,7 @@ Partial Public Class frmSettings
                     Case 1
                         doVideoFoldersUpdated(True, True, "", Nothing, False)
                     Case Else
-                        selectFolderNodeByText("", newCategory, 2)
+                        selectFolderNodeByText("", newCategory, mediaTypes.movie)
                         refreshPaths(2, False)
                         moviePathsUpdated = True
                 End Select
@@ -353,7 +353,7 @@ Partial Public Class frmSettings
                     Case 1
                         doImageFoldersUpdated(True, False, False)
                     Case Else
-                        selectFolderNodeByText("", newCategory, 3)
+                        selectFolderNodeByText("", newCategory, mediaTypes.picture)
                         refreshPaths(3, False)
                         picCatsUpdated = True
                 End Select

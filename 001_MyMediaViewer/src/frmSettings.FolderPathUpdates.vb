@@ -105,7 +105,7 @@ Partial Public Class frmSettings
         frmMain.displayStatus("", False, -1, False)
 
         If bypassUINotice = False Then
-            selectFolderNodeByText(newPath, "", 2)
+            selectFolderNodeByText(newPath, "", mediaTypes.movie)
             showCursor(0)
             frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
         End If
@@ -223,7 +223,7 @@ Partial Public Class frmSettings
         removeDuplicateImagesFromDBByPath(newPath)
 
         If bypassUINotice = False Then
-            selectFolderNodeByText(newPath, "", 3)
+            selectFolderNodeByText(newPath, "", mediaTypes.picture)
             frmMain.displayStatus("", False, -1, False)
             showCursor(0)
             frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
@@ -368,7 +368,7 @@ Partial Public Class frmSettings
         picCatsUpdated = True
 
         If bypassUINotice = False Then
-            selectFolderNodeByText(newPath, "", 3)
+            selectFolderNodeByText(newPath, "", mediaTypes.picture)
             frmMain.displayStatus("", False, -1, False)
             showCursor(0)
             frmEZFPMessageBox.showEZFPMsgBox("Done", MsgBoxStyle.Information, MsgBoxStyle.OkOnly, "EazyFlixPix", "", False, False, Nothing, 0, "", False, 0, False, 0, New Size(), False, False, Nothing, False, "", False, False, "", False, False, False, False)
