@@ -446,19 +446,19 @@ Partial Public Class frmSettings
     ''' </summary>
     Private Sub rbThumbnailHoverPreview0_CheckedChanged(sender As Object, e As EventArgs) Handles rbThumbnailHoverPreview0.CheckedChanged
         If rbThumbnailHoverPreview0.Checked Then
-            setThumbnailHoverPreview(0)
+            setThumbnailHoverPreview(VideoThumbnailPreviewOptions.Off)
         End If
     End Sub
 
     Private Sub rbThumbnailHoverPreview1_CheckedChanged(sender As Object, e As EventArgs) Handles rbThumbnailHoverPreview1.CheckedChanged
         If rbThumbnailHoverPreview1.Checked Then
-            setThumbnailHoverPreview(1)
+            setThumbnailHoverPreview(VideoThumbnailPreviewOptions.Slideshow)
         End If
     End Sub
 
     Private Sub rbThumbnailHoverPreview2_CheckedChanged(sender As Object, e As EventArgs) Handles rbThumbnailHoverPreview2.CheckedChanged
         If rbThumbnailHoverPreview2.Checked Then
-            setThumbnailHoverPreview(2)
+            setThumbnailHoverPreview(VideoThumbnailPreviewOptions.Video)
         End If
     End Sub
 

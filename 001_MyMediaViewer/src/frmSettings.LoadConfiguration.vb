@@ -416,11 +416,11 @@ Partial Public Class frmSettings
                                     ' Only 0, 1 and 2 select a radio button. Other values are kept
                                     ' in videoThumbnailPreview, but no radio button changes.
                                     Select Case videoThumbnailPreview
-                                        Case 0
+                                        Case VideoThumbnailPreviewOptions.Off
                                             rbThumbnailHoverPreview0.Checked = True
-                                        Case 1
+                                        Case VideoThumbnailPreviewOptions.Slideshow
                                             rbThumbnailHoverPreview1.Checked = True
-                                        Case 2
+                                        Case VideoThumbnailPreviewOptions.Video
                                             rbThumbnailHoverPreview2.Checked = True
                                     End Select
                                 Case "ezfphoverthumbnails"
