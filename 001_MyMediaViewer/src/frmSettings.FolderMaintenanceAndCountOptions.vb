@@ -173,7 +173,7 @@ Partial Public Class frmSettings
     Private Sub chkShowImageCategoryCounts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkShowImageCategoryCounts.CheckedChanged
         If Not bypassUpdateConfig Then
             setConfigValueByParam("showimagecategorycounts", CStr(chkShowImageCategoryCounts.Checked), Nothing, False, False)
-            If iImagePage = 0 Then
+            If iImagePage = IMAGE_PAGE_CATEGORIES Then
                 frmMain.doRaiseImageCategoryPageEvent(False)
             End If
         End If
@@ -182,7 +182,7 @@ Partial Public Class frmSettings
     Private Sub chkShowImageFolderCounts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkShowImageFolderCounts.CheckedChanged
         If Not bypassUpdateConfig Then
             setConfigValueByParam("showimagefoldercounts", CStr(chkShowImageFolderCounts.Checked), Nothing, False, False)
-            If iImagePage = 1 Then
+            If iImagePage = IMAGE_PAGE_FOLDERS Then
                 frmMain.doRaiseImageFolderPageEvent("", 0, False, 0)
             End If
         End If

@@ -131,7 +131,7 @@ Partial Public Class frmSettings
             ' view layout. They are cleared before the page is rebuilt in the new one.
             ExecSQL("DELETE picturefolders")
             inavHistory.Clear()
-            iImagePage = 0
+            iImagePage = IMAGE_PAGE_CATEGORIES
 
             rebuildPicturePage()
         End If
