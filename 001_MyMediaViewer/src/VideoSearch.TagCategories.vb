@@ -166,13 +166,13 @@ Partial Public Class VideoSearch
                         ' mediaType 0 drops categories with header "M" or "B", and 1 drops "P" or
                         ' "B". Any other mediaType keeps every category.
                         Select Case mediaType
-                            Case 0
+                            Case mediaTypes.movies
                                 If criteriaHdr = "M" OrElse criteriaHdr = "B" Then
                                     doInclude = False
                                 Else
                                     doInclude = True
                                 End If
-                            Case 1
+                            Case mediaTypes.pictures
                                 If criteriaHdr = "P" OrElse criteriaHdr = "B" Then
                                     doInclude = False
                                 Else
@@ -187,7 +187,7 @@ Partial Public Class VideoSearch
         End If
         ' The uncategorized entry is offered only while its setting for the current media type is
         ' empty.
-        If (getConfigValueByParam("searchtagsettings:" & If(mediaType = 0, "M", "P") & ":" & EZFP_UNCATEGORIZED_TAGS) = "") Then
+        If (getConfigValueByParam("searchtagsettings:" & If(mediaType = mediaTypes.movies, "M", "P") & ":" & EZFP_UNCATEGORIZED_TAGS) = "") Then
             addTagCategoryMenuItem(cms, EZFP_UNCATEGORIZED_TAGS, addTagCategoryMenuOptions.category_uncategorized, addTagCategoryMenuFlags.category_new)
         End If
         ' The separator goes in only after real items, so the menu never starts with one.

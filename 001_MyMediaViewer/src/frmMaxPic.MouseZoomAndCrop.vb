@@ -363,10 +363,10 @@ ShowFileDetailsToolStripMenuItem.Click
     Private Sub doUpdateMaxMouseWheelCmd(cmd As Integer)
         ' mediaType values other than 0 and 1 change nothing.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 MaxVideoThumbMouseWheelCmd = cmd
                 setConfigValueByParam("maxvideothumbmousewheelcmd", MaxVideoThumbMouseWheelCmd)
-            Case 1
+            Case mediaTypes.pictures
                 MaxImageThumbMouseWheelCmd = cmd
                 setConfigValueByParam("maximagethumbmousewheelcmd", MaxImageThumbMouseWheelCmd)
         End Select

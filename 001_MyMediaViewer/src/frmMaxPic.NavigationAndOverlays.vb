@@ -73,7 +73,7 @@ Partial Public Class frmMaxPic
             For Each menuItem In PopupMenu2.Items
                 ' Items tagged "ALL" are shown for every media type; for pictures (mediaType 1)
                 ' every item is shown.
-                If menuItem.Tag = "ALL" Or mediaType = 1 Then
+                If menuItem.Tag = "ALL" Or mediaType = mediaTypes.pictures Then
                     menuItem.Visible = True
                 Else
                     menuItem.Visible = False
@@ -83,10 +83,10 @@ Partial Public Class frmMaxPic
             ' Videos (mediaType 0) read the video wheel setting, everything else the image
             ' setting. Values 1 to 4 check zoom, navigate, horizontal scroll and vertical scroll,
             ' so exactly one item matches a valid setting.
-            ZoomImageToolStripMenuItem.Checked = IIf(mediaType = 0, IIf(MaxVideoThumbMouseWheelCmd = 1, True, False), IIf(MaxImageThumbMouseWheelCmd = 1, True, False))
-            NavigateImagesToolStripMenuItem.Checked = IIf(mediaType = 0, IIf(MaxVideoThumbMouseWheelCmd = 2, True, False), IIf(MaxImageThumbMouseWheelCmd = 2, True, False))
-            ScrollImageHorizontallyToolStripMenuItem.Checked = IIf(mediaType = 0, IIf(MaxVideoThumbMouseWheelCmd = 3, True, False), IIf(MaxImageThumbMouseWheelCmd = 3, True, False))
-            ScrollImageVerticallyToolStripMenuItem.Checked = IIf(mediaType = 0, IIf(MaxVideoThumbMouseWheelCmd = 4, True, False), IIf(MaxImageThumbMouseWheelCmd = 4, True, False))
+            ZoomImageToolStripMenuItem.Checked = IIf(mediaType = mediaTypes.movies, IIf(MaxVideoThumbMouseWheelCmd = 1, True, False), IIf(MaxImageThumbMouseWheelCmd = 1, True, False))
+            NavigateImagesToolStripMenuItem.Checked = IIf(mediaType = mediaTypes.movies, IIf(MaxVideoThumbMouseWheelCmd = 2, True, False), IIf(MaxImageThumbMouseWheelCmd = 2, True, False))
+            ScrollImageHorizontallyToolStripMenuItem.Checked = IIf(mediaType = mediaTypes.movies, IIf(MaxVideoThumbMouseWheelCmd = 3, True, False), IIf(MaxImageThumbMouseWheelCmd = 3, True, False))
+            ScrollImageVerticallyToolStripMenuItem.Checked = IIf(mediaType = mediaTypes.movies, IIf(MaxVideoThumbMouseWheelCmd = 4, True, False), IIf(MaxImageThumbMouseWheelCmd = 4, True, False))
 
             ' Hidden for every type first; only the picture case shows the thumbnail item again.
             MaxPicThumbnailToolStripMenuItem.Visible = False
@@ -94,11 +94,11 @@ Partial Public Class frmMaxPic
             SavePictureToolStripMenuItem.Visible = False
 
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
 
                     doCreateSaveImageToMenuSelection(SaveImageToToolStripMenuItem, False)
 
-                Case 1
+                Case mediaTypes.pictures
 
                     doCreateSaveImageToMenuSelection(SaveImageToToolStripMenuItem, False)
 
@@ -159,9 +159,9 @@ Partial Public Class frmMaxPic
         Try
 
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     frmMediaInfo.navMovieInfo(i)
-                Case 1
+                Case mediaTypes.pictures
                     If frmMediaInfo.Visible Then
 
                         frmMediaInfo.doPicNav(i)
@@ -371,7 +371,7 @@ Partial Public Class frmMaxPic
 
                     pnlMousewheel.BringToFront()
 
-                    If mediaType = 0 Or bViewingImageFavorites Then
+                    If mediaType = mediaTypes.movies Or bViewingImageFavorites Then
                         picFavImg.Visible = False
                         pnlControls.Width = picCloseImg.Width * 7
                     Else
@@ -439,12 +439,12 @@ Partial Public Class frmMaxPic
 
         ' The strip is only for pictures on image page 2 or higher; videos never get it.
         Select Case mediaType
-            Case 1
+            Case mediaTypes.pictures
                 Select Case iImagePage
                     Case 0, 1
                         Exit Sub
                 End Select
-            Case 0
+            Case mediaTypes.movies
                 Exit Sub
         End Select
 
@@ -740,7 +740,7 @@ Partial Public Class frmMaxPic
 
         ' Details are shown only for pictures (mediaType 1) on image page 2, in the max view,
         ' outside a slideshow.
-        If (Not bSlideShowOn) And (bShowingMax) And (mediaType = 1) And (iImagePage = 2) Then
+        If (Not bSlideShowOn) And (bShowingMax) And (mediaType = mediaTypes.pictures) And (iImagePage = 2) Then
 
             If ShowFileDetailsToolStripMenuItem.Checked Then
 

@@ -140,8 +140,8 @@ Partial Public Class frmMaxPic
             ZoomPictureBox1.EnableMouseDragging = True
             ' Wheel zoom is allowed only when the wheel setting for the current media type is 1
             ' and the slideshow is not paused.
-            If (mediaType = 0 And MaxVideoThumbMouseWheelCmd <> 1) Or
-                (mediaType = 1 And MaxImageThumbMouseWheelCmd <> 1) Or
+            If (mediaType = mediaTypes.movies And MaxVideoThumbMouseWheelCmd <> 1) Or
+                (mediaType = mediaTypes.pictures And MaxImageThumbMouseWheelCmd <> 1) Or
                 PauseSlideshowToolStripMenuItem.Checked Then
                 ZoomPictureBox1.EnableMouseWheelZooming = False
             Else
@@ -724,7 +724,7 @@ Partial Public Class frmMaxPic
             Me.Top = bottomOfScreen
             animating = False
             doHighlightImageSelectorItem()
-            If bMaxNav And mediaType = 1 Then
+            If bMaxNav And mediaType = mediaTypes.pictures Then
                 With frmDidYouKnow
                     .showTips(0, Me, False, False, False, False, Nothing, "")
                     If frmDidYouKnow.Visible Then
@@ -793,7 +793,7 @@ Partial Public Class frmMaxPic
     ''' marked and scrolled into view.
     ''' </summary>
     Private Sub doHighlightImageSelectorItem()
-        If mediaType <> 0 Then
+        If mediaType <> mediaTypes.movies Then
             If wbThumbChooser.Visible Then
                 If bMaxNav And Not bypassShowNav And Not bSlideShowOn Then
                     If IsNothing(tblPictures) Then Exit Sub

@@ -254,7 +254,7 @@ Partial Public Class frmMediaInfo
                 Dim tmpTag = ""
                 Dim tmpCategory = ""
 
-                getTagAndCategoryFromAssignedTagsByIdx(_ID, If(mediaType = 0, g_movieInfoKeywords, g_pictureInfoKeywords), tmpTag, tmpCategory)
+                getTagAndCategoryFromAssignedTagsByIdx(_ID, If(mediaType = mediaTypes.movies, g_movieInfoKeywords, g_pictureInfoKeywords), tmpTag, tmpCategory)
 
                 Select Case _cmd
                     ' Commands 1 and 3 do the same edit in this branch.
@@ -357,7 +357,7 @@ Partial Public Class frmMediaInfo
             Case Else
                 Dim tmpTag = ""
                 Dim tmpCategory = ""
-                getTagAndCategoryFromAssignedTagsByIdx(_ID, If(mediaType = 0, g_movieInfoKeywords, g_pictureInfoKeywords), tmpTag, tmpCategory)
+                getTagAndCategoryFromAssignedTagsByIdx(_ID, If(mediaType = mediaTypes.movies, g_movieInfoKeywords, g_pictureInfoKeywords), tmpTag, tmpCategory)
 
                 If tmpTag.Length > 0 And tmpCategory.Length > 0 Then
                     tmpFilename = getTagImageFilename(tmpCategory, tmpTag)

@@ -72,18 +72,18 @@ Partial Public Class frmMediaInfo
         If currentContentInfo.Trim.Length Then
             ' Only media types 0 and 1 are rated; any other value does nothing.
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     setVidRating(Index, currentContentInfo, False, False, False)
-                Case 1
+                Case mediaTypes.pictures
                     setPicRating(Index, currentContentInfo, False, False)
             End Select
         End If
     End Sub
     Public Sub doNavContent(ByVal direction As Integer)
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 navMovieInfo(direction)
-            Case 1
+            Case mediaTypes.pictures
                 doPicNav(direction)
         End Select
     End Sub
@@ -169,7 +169,7 @@ Partial Public Class frmMediaInfo
     End Sub
     Public Sub doAddTagToMedia(ByVal d As Integer, ByVal itm As Integer)
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 doGlobalAddTagToMedia(d, itm, wbMediaInfo, g_movieInfoKeywords, 1)
             ' Any media type other than 0 uses the picture keyword list.
             Case Else

@@ -63,7 +63,7 @@ Partial Public Class frmMediaInfo
         '- 2.5 sub
         If lblShowTMDB.IsChecked Then
             ' Only mediaType 0 runs a title search; other types just show the base page.
-            If mediaType = 0 Then
+            If mediaType = mediaTypes.movies Then
                 Call getTMDbSearchResultsByTitle()
             Else
                 Call navDefaultCustomWebsite(TMDB_BASE_URL)
@@ -120,7 +120,7 @@ Partial Public Class frmMediaInfo
             Case 1
                 ' URL polling applies only to mediaType 0. Other types collapse the side panel
                 ' instead.
-                If mediaType = 0 Then
+                If mediaType = mediaTypes.movies Then
                     tmrTMDb.Enabled = True
                 Else
                     If splitTMDbMainPanel.Panel2Collapsed = False Then
@@ -530,7 +530,7 @@ Partial Public Class frmMediaInfo
         Static _prevState As String = "X"
         Dim _newState As Boolean = False
 
-        If mediaType = 0 Then
+        If mediaType = mediaTypes.movies Then
             '- Check if tmdb button is currently selected
             If lblShowTMDB.IsChecked Then
                 If frmMain.isValidVideoItem() Then

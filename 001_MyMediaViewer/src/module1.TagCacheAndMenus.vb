@@ -209,7 +209,7 @@ Partial Module module1
             newitem.ForeColor = ColorTranslator.FromHtml("#" & g_programColors.cMenuForecolor)
             newitem.BackColor = ColorTranslator.FromHtml("#" & g_programColors.cMenuBackcolor)
 
-            If mediaType = 1 Then
+            If mediaType = mediaTypes.pictures Then
                 Dim breadcrumb As String = ""
                 ' This takes the entry keyed Count - 1 as the current folder.
                 If Not IsNothing(imgnavigationObj) AndAlso imgnavigationObj.Count > 0 AndAlso imgnavigationObj(imgnavigationObj.Count - 1).fpath <> "" Then
