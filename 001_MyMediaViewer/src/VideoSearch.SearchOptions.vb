@@ -58,8 +58,7 @@ Partial Public Class VideoSearch
                 doToggleTagCategories(True)
         End If
 
-        Dim dNow As Date = New Date(2000, 1, 1) 'default of 12:00:00 AM
-        Me.nMovieLength.Value = dNow
+        Me.nMovieLength.Value = New Date(2000, 1, 1) 'default of 12:00:00 AM
         If Me.chkMovieLength.Checked = True Then
             Me.chkMovieLength.Checked = False  'must reset if it was populated from last time
         End If
