@@ -286,13 +286,13 @@ Partial Public Class frmMediaInfo
                                                 CInt(_SqlDataReader.Item("remoteid")), _
                                                 CType(_SqlDataReader.Item("position"), Integer), _
                                                 CType(_SqlDataReader.Item("imagetype"), Integer), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("description")), "", _SqlDataReader.Item("description"))), String), _
-                                                CType(CType(If(IsDBNull(_SqlDataReader.Item("img")), Nothing, _SqlDataReader.Item("img")), Byte()), Byte()), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("category")), "", _SqlDataReader.Item("category"))), String), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("tag")), "", _SqlDataReader.Item("tag"))), String), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("name1")), "", _SqlDataReader.Item("name1"))), String), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("name2")), "", _SqlDataReader.Item("name2"))), String), _
-                                                CType(CStr(If(IsDBNull(_SqlDataReader.Item("flag")), "M", _SqlDataReader.Item("flag"))), String) _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("description")), "", _SqlDataReader.Item("description"))), _
+                                                CType(If(IsDBNull(_SqlDataReader.Item("img")), Nothing, _SqlDataReader.Item("img")), Byte()), _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("category")), "", _SqlDataReader.Item("category"))), _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("tag")), "", _SqlDataReader.Item("tag"))), _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("name1")), "", _SqlDataReader.Item("name1"))), _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("name2")), "", _SqlDataReader.Item("name2"))), _
+                                                CStr(If(IsDBNull(_SqlDataReader.Item("flag")), "M", _SqlDataReader.Item("flag"))) _
                                                 )
 
                                 ' Each row goes to the UI thread, where its panel is created.

@@ -26,7 +26,7 @@ Partial Module module1
                     DES.IV = ASCIIEncoding.ASCII.GetBytes(cacheCryptoKey)
                     Using sFile As New FileStream(ezfpCacheFolder & "\utcache.bin", FileMode.Open)
                         Using cryptostream As ICryptoTransform = DES.CreateDecryptor()
-                            Using decryptedStream As Stream = New CryptoStream(DirectCast(sFile, Stream), cryptostream, CryptoStreamMode.Read)
+                            Using decryptedStream As Stream = New CryptoStream(sFile, cryptostream, CryptoStreamMode.Read)
                                 Using reader As New BinaryReader(decryptedStream)
                                     Dim tags As New Dictionary(Of String, String)
                                     ' The file layout is an Int32 count, then for each tag its
