@@ -125,7 +125,7 @@ Partial Module module2
     End Enum
 
     ''' <summary>
-    ''' Values of settingsTab (frmSettings.8): Asc("a") opens Video Settings > Thumbnail Settings.
+    ''' Values of settingsTab (frmSettings.LoadCloseAndThumbnailCache): Asc("a") opens Video Settings > Thumbnail Settings.
     ''' </summary>
     Public Enum EZFPSettingsFormTab
         videoremakethumbnails = 97

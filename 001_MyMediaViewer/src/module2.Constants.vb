@@ -457,7 +457,7 @@ Partial Module module2
     End Enum
 
     ''' <summary>
-    ''' iVideoPage/iImagePage in the tag tree's select handler (frmMain.82): the tag goes to the
+    ''' iVideoPage/iImagePage in the tag tree's select handler (frmMain.PlaylistReorderAndPaging): the tag goes to the
     ''' selected categories (0), folders (1) or media (2).
     ''' </summary>
     Public Enum ezfpPageNumber

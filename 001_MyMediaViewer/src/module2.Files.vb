@@ -456,7 +456,7 @@ Partial Module module2
 
     Public Sub cloneGenericList(ByVal source As IList, ByVal target As IList)
         If IsNothing(source) OrElse IsNothing(target) Then Exit Sub
-        ' A clone: the target becomes a copy of the source (frmMain.17 restores the full list this way).
+        ' A clone: the target becomes a copy of the source (frmMain.SetFilterValues restores the full list this way).
         target.Clear()
         For Each item As Object In source
             target.Add(item)

@@ -97,7 +97,7 @@ Partial Module module2
 #Region "Constants"
 
     ''' <summary>
-    ''' videoPageView values of the hover preview (frmMain.78): thumbnails and details share the
+    ''' videoPageView values of the hover preview (frmMain.HoverPreviewStart): thumbnails and details share the
     ''' ezfp-media-img-container-id element; the grid's elements carry a "g" before the id.
     ''' </summary>
     Public Const EZFP_IMAGEVIEWER_VIEW As Integer = 1

@@ -1200,7 +1200,7 @@ Partial Module module2
 #Region "Folder tree"
 
     ''' <summary>
-    ''' Clicks on the sidebar panel headers (see AddHandler in frmMain.51): each header expands or
+    ''' Clicks on the sidebar panel headers (see AddHandler in frmMain.FormLoadAndPopupMenus): each header expands or
     ''' collapses its panel through frmMain.doPanelClickEvent.
     ''' </summary>
     Public Sub treenode_Click(ByVal sender As Object, ByVal e As EventArgs)

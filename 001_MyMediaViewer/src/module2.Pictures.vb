@@ -14,7 +14,7 @@ Partial Module module2
 #Region "Enums"
 
     ''' <summary>
-    ''' Tag of the items of the "Set as thumbnail" and "Save image to" menus (module1.8): odd/even
+    ''' Tag of the items of the "Set as thumbnail" and "Save image to" menus (module1.TagCacheAndMenus): odd/even
     ''' pairs are category/folder items of the main window (1, 2) and of the viewer (3, 4); 5/6 save
     ''' a screenshot to a folder or a file, 8/9 the image itself, 7 replaces the current image and
     ''' 10/11 set the wallpaper from a screenshot or the image.

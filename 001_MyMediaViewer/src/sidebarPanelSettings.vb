@@ -1,7 +1,7 @@
 ''' <summary>
 ''' State of the collapsible side panels (library folders/tags, left panels, video scenes and the
 ''' player's info and scenes/clips panels). A distance is the splitter position kept while its
-''' panel is collapsed. Saved as the config value "sidebarpanelsettings" (frmMain.104).
+''' panel is collapsed. Saved as the config value "sidebarpanelsettings" (frmMain.SidebarAndQuickSearchOptions).
 ''' </summary>
 Public Structure sidebarPanelSettings
     Dim vidFoldersCollapsed As Boolean
