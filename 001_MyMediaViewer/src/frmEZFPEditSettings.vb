@@ -96,9 +96,9 @@ Public Class frmEZFPEditSettings
                     If Trim(newname) <> "" Then
                         ' Only rows under the current marker with the old name are renamed. The
                         ' last-search rows are never listed, so they cannot be selected here.
-                        ExecSQL("UPDATE searchcriteria SET category = {0} WHERE movie = {1} AND category = {2}", Trim(newname), IIf(mediaType = 0, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}"), lstSearches.Items(lstSearches.SelectedIndex))
+                        ExecSQL("UPDATE searchcriteria SET category = {0} WHERE movie = {1} AND category = {2}", Trim(newname), IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}"), lstSearches.Items(lstSearches.SelectedIndex))
                     End If
-                    initMySearches(CStr(IIf(mediaType = 0, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}")))
+                    initMySearches(CStr(IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}")))
                     rebuildWebSearchMenu(False)
                 End If
             Case 4
@@ -169,19 +169,19 @@ Public Class frmEZFPEditSettings
                             ' The global mediaType, not meType, picks which search marker's rows
                             ' are removed.
                             Select Case mediaType
-                                Case 0
+                                Case mediaTypes.movies
                                     ' The search_settings ID is looked up by marker and name
                                     ' before the criteria rows for that name are deleted.
                                     i = getSearchSettingsID("{EZFPSEARCHVIDS}", srch)
                                     ExecSQL("DELETE search_settings WHERE ID = {0}", i)
                                     ExecSQL("DELETE searchcriteria WHERE movie = {0} AND category = {1}", "{EZFPSEARCHVIDS}", srch)
-                                Case 1
+                                Case mediaTypes.pictures
                                     i = getSearchSettingsID("{EZFPSEARCHPICS}", srch)
                                     ExecSQL("DELETE search_settings WHERE ID = {0}", i)
                                     ExecSQL("DELETE searchcriteria WHERE movie = {0} AND category = {1}", "{EZFPSEARCHPICS}", srch)
                             End Select
                         Next
-                        initMySearches(CStr(IIf(mediaType = 0, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}")))
+                        initMySearches(CStr(IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}")))
                         rebuildWebSearchMenu(False)
                     Case 4
                         For Each sname In ct.SelectedItems

@@ -29,9 +29,9 @@ Public Class frmEZFPProcessFiles
     ''' </summary>
     Private Sub frmEZFPProcessFiles_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 lastVideoFolder = Me.txtFolder.Text
-            Case 1
+            Case mediaTypes.pictures
                 lastImageFolder = Me.txtFolder.Text
         End Select
 
@@ -288,7 +288,7 @@ Public Class frmEZFPProcessFiles
         Me.txtFolder.Items.Clear()
         ' mediaType 0 uses the video folders and any other value uses the image folders. A path
         ' listed under several categories is added once.
-        For Each kvp As KeyValuePair(Of String, Generic.List(Of ezfpCategoryPathNode)) In If(mediaType = 0, _
+        For Each kvp As KeyValuePair(Of String, Generic.List(Of ezfpCategoryPathNode)) In If(mediaType = mediaTypes.movies, _
                                                                                             gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList, _
                                                                                             gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList)
             For Each p As ezfpCategoryPathNode In kvp.Value
@@ -298,10 +298,10 @@ Public Class frmEZFPProcessFiles
 
         'load default
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 Me.txtFolder.Text = lastVideoFolder
 
-            Case 1
+            Case mediaTypes.pictures
                 Me.txtFolder.Text = lastImageFolder
 
         End Select
@@ -381,7 +381,7 @@ Public Class frmEZFPProcessFiles
                 id = itm.SubItems(3).Text
 
                 Select Case mediaType
-                    Case 0
+                    Case mediaTypes.movies
                         ' A cached jpg named by the media id is used first. Otherwise the
                         ' thumbnail object is used, and it is regenerated when its file is
                         ' missing, unless it is a placeholder or "none" marker.
@@ -414,7 +414,7 @@ Public Class frmEZFPProcessFiles
                             End If
                         End If
 
-                    Case 1
+                    Case mediaTypes.pictures
                         thumb = getImageThumbnailByID(CInt(id))
                         'shorten file length
                         Do While Len(ezfpImageThumbFolder & thumb) > 260

@@ -32,10 +32,10 @@ Public Class frmFolderBrowser
     Private Sub frmFolderBrowser_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only media types 0 and 1 remember a folder; other values keep nothing.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 'current video
                 lastVideoFolder = Me.txtSelectedFolder.Text
-            Case 1
+            Case mediaTypes.pictures
                 'current images/photos
                 lastImageFolder = Me.txtSelectedFolder.Text
         End Select
@@ -113,7 +113,7 @@ Public Class frmFolderBrowser
                 If useCurrentFolders Then
                     useCurrentFolders = False
                     Dim ezfpCurrentArray As Generic.Dictionary(Of String, ezfpCategoryPathNode).ValueCollection
-                    ezfpCurrentArray = If(mediaType = 0, EZFPCurrentMediaInfo_Videos.Values, EZFPCurrentMediaInfo_Images.Values)
+                    ezfpCurrentArray = If(mediaType = mediaTypes.movies, EZFPCurrentMediaInfo_Videos.Values, EZFPCurrentMediaInfo_Images.Values)
                     For Each node As ezfpCategoryPathNode In ezfpCurrentArray
                         ' Several category nodes can share one path; the check keeps each path
                         ' listed once, and the sorted combo orders them.
@@ -123,7 +123,7 @@ Public Class frmFolderBrowser
                     Next
                 Else
                     Dim ezfpArray As Generic.Dictionary(Of String, Generic.List(Of ezfpCategoryPathNode))
-                    ezfpArray = If(mediaType = 0, gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList, gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList)
+                    ezfpArray = If(mediaType = mediaTypes.movies, gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList, gEZFP_MediaFolderCache.ezfp_ImageCategoryFolderList)
                     For Each node In ezfpArray
                         For Each childnode As ezfpCategoryPathNode In node.Value
                             If Not Me.txtSelectedFolder.Items.Contains(childnode.path) Then
@@ -137,10 +137,10 @@ Public Class frmFolderBrowser
                 Me.txtSelectedFolder.Items.Clear()
             End If
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     'current video
                     Me.txtSelectedFolder.Text = lastVideoFolder
-                Case 1
+                Case mediaTypes.pictures
                     'current images/photos
                     Me.txtSelectedFolder.Text = lastImageFolder
             End Select

@@ -269,7 +269,7 @@ Partial Public Class frmMain
         ' mediaType here is a form member, not a parameter of this method, and 0 selects the video
         ' text. A box still holding that text returns the '[ezfpnovalue]' marker instead of a
         ' keyword.
-        vPageHTML.Append(" if (document.getElementById(""quicksearch"").value == '" & IIf(mediaType = 0, "Search videos", "Search images") & "') ")
+        vPageHTML.Append(" if (document.getElementById(""quicksearch"").value == '" & IIf(mediaType = mediaTypes.movies, "Search videos", "Search images") & "') ")
         vPageHTML.Append("  return '[ezfpnovalue]'; ")
         vPageHTML.Append(" else ")
         vPageHTML.Append("  return document.getElementById(""quicksearch"").value; ")

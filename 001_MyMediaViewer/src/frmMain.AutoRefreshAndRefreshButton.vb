@@ -29,8 +29,8 @@ Partial Public Class frmMain
 
     Private Sub doUpdateRefreshMediaButton(ByRef _autoRefreshMedia As autoRefreshMedia)
         Select Case mediaType
-            Case 0
-            Case 1
+            Case mediaTypes.movies
+            Case mediaTypes.pictures
         End Select
         If _autoRefreshMedia.newCount <> _autoRefreshMedia.currentCount Then
             ' For example, currentCount 120 and newCount 115 give " Refresh (-5)", and newCount
@@ -276,26 +276,26 @@ Partial Public Class frmMain
             ' #refresh-content. For videos it runs only outside clips and playlists.
             tooltip = "$('#refresh-content').attr('title');"
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     If Not bShowingVideoClips And Not bShowingPlaylist Then
                         tooltip = CType(WebBrowser1.Document.InvokeScript("eval", New Object() {tooltip}), [String])
                     Else
                         tooltip = ""
                     End If
-                Case 1
+                Case mediaTypes.pictures
                     tooltip = CType(WebBrowser2.Document.InvokeScript("eval", New Object() {tooltip}), [String])
 
             End Select
         End If
         ' A tooltip stored for the current media type takes precedence over the page's title.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 If tbRefresh.Tooltip1.Length > 0 Then
                     tbRefresh.ToolTipText = tbRefresh.Tooltip1
                 Else
                     tbRefresh.ToolTipText = tooltip
                 End If
-            Case 1
+            Case mediaTypes.pictures
                 If tbRefresh.Tooltip2.Length > 0 Then
                     tbRefresh.ToolTipText = tbRefresh.Tooltip2
                 Else
@@ -390,13 +390,13 @@ Partial Public Class frmMain
         Static ptext As String = ""
         If switchCollection = True Then
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     If newVideoContent = True Then
                         doColorizeRefreshButton(True)
                     Else
                         doColorizeRefreshButton(False)
                     End If
-                Case 1
+                Case mediaTypes.pictures
                     If newPictureContent = True Then
                         doColorizeRefreshButton(True)
                     Else
@@ -406,11 +406,11 @@ Partial Public Class frmMain
 
         ElseIf highlight = True Then
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     vtext = _text
                     vtooltip = _tooltip
                     newVideoContent = True
-                Case 1
+                Case mediaTypes.pictures
                     ptext = _text
                     ptooltip = _tooltip
                     newPictureContent = True
@@ -420,11 +420,11 @@ Partial Public Class frmMain
             doColorizeRefreshButton(True)
         Else
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     vtooltip = ""
                     vtext = ""
                     newVideoContent = False
-                Case 1
+                Case mediaTypes.pictures
                     ptooltip = ""
                     ptext = ""
                     newPictureContent = False
@@ -432,22 +432,22 @@ Partial Public Class frmMain
             doColorizeRefreshButton(False)
         End If
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 tbRefresh.Tooltip1 = vtooltip
                 tbRefresh.Text1 = vtext
-            Case 1
+            Case mediaTypes.pictures
                 tbRefresh.Tooltip2 = ptooltip
                 tbRefresh.Text2 = ptext
         End Select
         ' The shown text falls back to " Refresh", whose leading space matches the count labels.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 If tbRefresh.Text1.Length > 0 Then
                     tbRefresh.Text = tbRefresh.Text1
                 Else
                     tbRefresh.Text = " Refresh"
                 End If
-            Case 1
+            Case mediaTypes.pictures
                 If tbRefresh.Text2.Length > 0 Then
                     tbRefresh.Text = tbRefresh.Text2
                 Else

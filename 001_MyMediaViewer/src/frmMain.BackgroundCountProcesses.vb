@@ -668,7 +668,7 @@ Partial Public Class frmMain
             ' Hover previews start only on the video page in preview mode 2, with previews queued,
             ' no player open and no thumbnail generation running, so thumbnail work goes first.
             If frmSettings.chkBackgroundGenerateVideoPreviewGif.Checked Then
-                If mediatype = 0 Then
+                If mediatype = mediaTypes.movies Then
                     If iVideoPage = 2 And videoThumbnailPreview = 2 Then
                         If g_videoThumbPreviewDict.Count > 0 Then
                             If playingExternalMediaPlayer = False And playingInternalMediaPlayer = False Then

@@ -53,7 +53,7 @@ Partial Public Class frmMain
         ' Context 0 means the category list was clicked; any other value means a folder inside a
         ' category. Media type 0 is video, anything else is images.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 AddToPlaylistToolStripMenuItem2.Visible = True
                 folderCategories = gEZFP_MediaFolderCache.ezfp_VideoCategoryFolderList
                 folderData = g_vidFolderCount
@@ -111,14 +111,14 @@ Partial Public Class frmMain
                                 DeleteFolderToolStripMenuItem.Visible = True
                                 RemoveFolderFromCategoryToolStripMenuItem.Visible = True
                                 RenameFolderToolStripMenuItem.Visible = True
-                                PasteToFolderToolStripMenuItem.Enabled = If(mediaType = 0, doesClipboardHaveVideos() > 0, doesClipboardHaveImages() > 0)
+                                PasteToFolderToolStripMenuItem.Enabled = If(mediaType = mediaTypes.movies, doesClipboardHaveVideos() > 0, doesClipboardHaveImages() > 0)
                                 OpenFolderToolStripMenuItem.Visible = True
                                 MoveFolderToDifferentCategoryToolStripMenuItem.Text = "Move folder to a different category"
                                 MoveFolderToDifferentCategoryToolStripMenuItem.Visible = True
                                 UpdatePathToolStripMenuItem.Visible = True
 
                                 ' Quick access pinning is offered for image folders only.
-                                If mediaType = 1 Then doSetQAMenuItem(currentFolder)
+                                If mediaType = mediaTypes.pictures Then doSetQAMenuItem(currentFolder)
                             End If
                         End If
                     End If
@@ -129,11 +129,11 @@ Partial Public Class frmMain
                     ' Video categories offer thumbnail remaking instead of refresh; image
                     ' categories keep refresh.
                     Select Case mediaType
-                        Case 0
+                        Case mediaTypes.movies
                             RefreshFolderCategoryToolStripMenuItem.Visible = False
                             ToolStripSeparator1.Visible = False
                             RemakeThumbnailToolStripMenuItem1.Visible = True
-                        Case 1
+                        Case mediaTypes.pictures
                             RefreshFolderCategoryToolStripMenuItem.Visible = True
                             ToolStripSeparator1.Visible = True
                     End Select
@@ -157,7 +157,7 @@ Partial Public Class frmMain
             DeleteCategoryToolStripMenuItem.Visible = False
             RenameCategoryToolStripMenuItem.Visible = False
             RenameFolderToolStripMenuItem.Visible = True
-            PasteToFolderToolStripMenuItem.Enabled = If(mediaType = 0, doesClipboardHaveVideos() > 0, doesClipboardHaveImages() > 0)
+            PasteToFolderToolStripMenuItem.Enabled = If(mediaType = mediaTypes.movies, doesClipboardHaveVideos() > 0, doesClipboardHaveImages() > 0)
             AddNewPathToolStripMenuItem.Visible = False
 
             ' In folder context with no current folder, the opening is cancelled so the menu never
@@ -169,12 +169,12 @@ Partial Public Class frmMain
                 RefreshFolderCategoryToolStripMenuItem.Visible = False
                 ToolStripSeparator1.Visible = False
                 Select Case mediaType
-                    Case 0
+                    Case mediaTypes.movies
                         RemakeThumbnailToolStripMenuItem1.Visible = True
                         MoveFolderToDifferentCategoryToolStripMenuItem.Text = "Move folder" & If(g_selectedVideoFolders.Count > 1, "s", "") & " to a different category"
                         MoveFolderToDifferentCategoryToolStripMenuItem.Visible = True
                         UpdatePathToolStripMenuItem.Visible = True
-                    Case 1
+                    Case mediaTypes.pictures
 
                         ' currentFolderIdx must be a valid index into totalFolders.
                         Dim path As String = l_pictureFolderInfo.totalFolders(currentFolderIdx)
@@ -205,14 +205,14 @@ Partial Public Class frmMain
         ' Page 0 builds tag items with mode 3 and page 1 with mode 4. Any other page leaves the
         ' submenu unchanged.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 Select Case iVideoPage
                     Case 0
                         g_TagMenuStrip.doBuildTagMenuItems(AddTagsToolStripMenuItem2, 3)
                     Case 1
                         g_TagMenuStrip.doBuildTagMenuItems(AddTagsToolStripMenuItem2, 4)
                 End Select
-            Case 1
+            Case mediaTypes.pictures
                 Select Case iImagePage
                     Case 0
                         g_TagMenuStrip.doBuildTagMenuItems(AddTagsToolStripMenuItem2, 3)
@@ -239,7 +239,7 @@ Partial Public Class frmMain
         Dim category_name As String
 
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 category_name = stripCharacters(category)
                 ' This is the same key the menu handler checks, so the cached count entry for this
                 ' category is dropped before navigating.
@@ -248,7 +248,7 @@ Partial Public Class frmMain
                 End If
                 doMovieNavigate(35, category)
 
-            Case 1
+            Case mediaTypes.pictures
                 ' Clearing an active picture filter also clears navData.lastfolder.
                 If filterpics <> "" Then
                     navData.lastfolder = ""

@@ -482,9 +482,9 @@ Partial Public Class frmMain
             ' mediaType 0 uses the video folder prefix and 1 the picture prefix. Any other
             ' value leaves the prefix empty.
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     ftext = "folder_vthumb_"
-                Case 1
+                Case mediaTypes.pictures
                     ftext = "folder_thumb_"
             End Select
             KillFiles(ezfpImageThumbFolder & ftext & strippedFolder & "_*.jpg", False)

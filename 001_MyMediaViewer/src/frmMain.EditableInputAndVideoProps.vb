@@ -39,7 +39,7 @@ Partial Public Class frmMain
         ' mediaType 0 uses WebBrowser1; every other value uses WebBrowser2.
         Dim wb As WebBrowser
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 Select Case g_VideoObjectContext
                     Case eVideoObjectContext.VideoCategory
                         isVideoCategoryObject = True
@@ -183,7 +183,7 @@ Partial Public Class frmMain
                     execJSScript(wb, "if($('#ezfp-editable-input').length > 0){window.external.doEZFPEditableInput(0, $('#ezfp-editable-input').attr('data-id'), $('#ezfp-editable-input').attr('data-position'), $('#ezfp-editable-input').attr('data-parentid'), $('#ezfp-editable-input').attr('data-type'));}", True)
                     ' Video lists use a 98% wide input and image lists a 95% wide one. data-type
                     ' passes typ back, so the cancel call restores the same field.
-                    updateInnerHTML(wb, divID, "<input style=""width:" & If(mediaType = MEDIATYPE_VIDEO, "98%", "95%") & " !important;"" id=""ezfp-editable-input"" value=""" & msg & """ data-parentid=""" & divID & """ data-id=""" & CStr(id) & """ data-position=""" & CStr(idx) & """ data-type=""" & CStr(typ) & """/>")
+                    updateInnerHTML(wb, divID, "<input style=""width:" & If(mediaType = mediaTypes.movies, "98%", "95%") & " !important;"" id=""ezfp-editable-input"" value=""" & msg & """ data-parentid=""" & divID & """ data-id=""" & CStr(id) & """ data-position=""" & CStr(idx) & """ data-type=""" & CStr(typ) & """/>")
                 End If
         End Select
     End Sub
@@ -207,7 +207,7 @@ Partial Public Class frmMain
 
         Dim wb As WebBrowser
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 wb = WebBrowser1
             Case Else
                 wb = WebBrowser2

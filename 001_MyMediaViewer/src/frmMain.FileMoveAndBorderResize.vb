@@ -535,11 +535,11 @@ Partial Public Class frmMain
         Dim lineleft As Integer = 2
         Dim lineheight As Integer = 7
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 Using forecolor As New SolidBrush(ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor))
                     e.Graphics.FillRectangle(forecolor, New Rectangle(ToolBarStrip1.Left + tbMovies.Bounds.Left + lineleft, ToolBarStrip1.Top + tbMovies.Bounds.Height, tbMovies.Bounds.Width - (lineleft * 2), lineheight))
                 End Using
-            Case 1
+            Case mediaTypes.pictures
                 Using forecolor As New SolidBrush(ColorTranslator.FromHtml("#" & g_programColors.cPageHdrForecolor))
                     e.Graphics.FillRectangle(forecolor, New Rectangle(ToolBarStrip1.Left + tbPictures.Bounds.Left + lineleft, ToolBarStrip1.Top + tbPictures.Bounds.Height, tbPictures.Bounds.Width - (lineleft * 2), lineheight))
                 End Using

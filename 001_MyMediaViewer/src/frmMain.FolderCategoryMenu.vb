@@ -138,7 +138,7 @@ Partial Public Class frmMain
         Dim strmsg As String
 
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 ' Genre page: use the category last shown, falling back to the global category.
                 ' Folders page: always the global category.
                 Select Case iVideoPage
@@ -148,7 +148,7 @@ Partial Public Class frmMain
                     Case 1 'Folders page
                         strcategory = gvCategory
                 End Select
-            Case MEDIATYPE_PICTURE
+            Case mediaTypes.pictures
                 Select Case iImagePage
                     Case IMAGE_PAGE_CATEGORIES
                         strcategory = currentPictureCategory
@@ -163,7 +163,7 @@ Partial Public Class frmMain
 
         If currentFolderIdx > -1 Then
             Select Case mediaType
-                Case MEDIATYPE_VIDEO
+                Case mediaTypes.movies
                     ' In the favorites or uncategorized folder view the global category is not the
                     ' folder's own. So it is taken from the selected entry: the name after the
                     ' EZFP_CATEGORY marker, or derived from the folder path. Quick access is
@@ -178,7 +178,7 @@ Partial Public Class frmMain
                         End If
                         currentVideoCategory = strcategory
                     End If
-                Case MEDIATYPE_PICTURE
+                Case mediaTypes.pictures
                     'Determine the proper catgory based on the root folder selected in the view
                     If iImagePage = IMAGE_PAGE_FOLDERS AndAlso (gCategory.Equals(EZFP_FAVORITE_FOLDERS) Or gCategory.Equals(EZFP_QUICKACCESS_FOLDERS) Or gCategory.Trim.Length = 0) Then
                         strCatFolder = l_pictureFolderInfo.totalFolders.Item(currentFolderIdx)
@@ -193,9 +193,9 @@ Partial Public Class frmMain
             End Select
         End If
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 bEnableMoveOptions = If(g_VideoObjectContext = 0, True, False)
-            Case MEDIATYPE_PICTURE
+            Case mediaTypes.pictures
                 bEnableMoveOptions = If(g_ImageObjectContext = 0, True, False)
         End Select
 
@@ -204,25 +204,25 @@ Partial Public Class frmMain
         ' to go. strmsg is only assigned here and only read in those two refusals.
         If bEnableMoveOptions Then
             Select Case mediaType
-                Case MEDIATYPE_VIDEO
+                Case mediaTypes.movies
                     If iVideoPage = 1 Then
                         bApplyMoveToAll = False
                     End If
-                Case MEDIATYPE_PICTURE
+                Case mediaTypes.pictures
                     If iImagePage = IMAGE_PAGE_FOLDERS Then
                         bApplyMoveToAll = False
                     End If
             End Select
 
             If Not bApplyMoveToAll Then
-                strmsg = "Navigate to <b>" & If(mediaType = MEDIATYPE_VIDEO, "Video", "Image") & " Categories</b> to rename this item"
+                strmsg = "Navigate to <b>" & If(mediaType = mediaTypes.movies, "Video", "Image") & " Categories</b> to rename this item"
             End If
         End If
 
         Select Case cmd
             Case 1 'Add new item
                 Select Case mediaType
-                    Case MEDIATYPE_VIDEO
+                    Case mediaTypes.movies
                         Select Case bEnableMoveOptions
                             Case True
                                 If currentVideoCategoryID > -1 Then
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                                     showMovieInfoDialog("", False, False, False, False, currentFolderIdx, 1, -1, -1, "", -1, False)
                                 End If
                         End Select
-                    Case MEDIATYPE_PICTURE
+                    Case mediaTypes.pictures
                         Select Case bEnableMoveOptions
                             Case True
                                 If strcategory.Length > 0 Then
@@ -302,13 +302,13 @@ Partial Public Class frmMain
                 If currentFolderName <> "" Then
                     currentFolderName = stripFolderDescriptors(currentFolderName)
                     Select Case mediaType
-                        Case MEDIATYPE_VIDEO
+                        Case mediaTypes.movies
                             ' Descriptors are stripped first because deletion works on the plain
                             ' path. If deletion returns False, the page is left as it is and not
                             ' rebuilt.
                             If Not frmSettings.deleteMoviePath(currentFolderName, strcategory, True) Then Exit Sub
                             rebuildVideoPage()
-                        Case MEDIATYPE_PICTURE
+                        Case mediaTypes.pictures
                             If Not frmSettings.deletePicturePath(currentFolderName, strcategory, True) Then Exit Sub
                             ' Statistics are refreshed before rebuilding so the rebuilt page shows
                             ' the new counts.
@@ -320,9 +320,9 @@ Partial Public Class frmMain
             Case 10 'Category - Delete Category
                 If strcategory.Length > 0 Then
                     Select Case mediaType
-                        Case MEDIATYPE_VIDEO
+                        Case mediaTypes.movies
                             frmSettings.deleteMovieCategory(strcategory, 1, False)
-                        Case MEDIATYPE_PICTURE
+                        Case mediaTypes.pictures
                             frmSettings.deletePictureCategory(strcategory, 1, False)
                     End Select
                 End If
@@ -364,7 +364,7 @@ Partial Public Class frmMain
                 Dim bSuccess As Boolean = False
                 Dim msg As String = ""
                 Select Case mediaType
-                    Case MEDIATYPE_VIDEO
+                    Case mediaTypes.movies
                         'Move can work with either one selected folder or multiple selected folders
                         If g_selectedVideoFolders.Count > 1 Then
                             ' With several folders selected, each is moved with prompts
@@ -391,7 +391,7 @@ Partial Public Class frmMain
                         If Not bSuccess Then Exit Sub
                         frmSettings.moviePathsUpdated = False
                         doMovieNavigate(33, "")
-                    Case MEDIATYPE_PICTURE
+                    Case mediaTypes.pictures
                         'Move can work with either one selected folder or multiple selected folders
                         If g_selectedImageFolders.Count > 1 Then
                             ' The same multi-folder rule as for videos applies here. Success of
@@ -417,7 +417,7 @@ Partial Public Class frmMain
                 End Select
             Case 13 'Folder - Remove from Quick Access
                 doToggleQuickAccessImageFolder(False)
-                If mediaType = MEDIATYPE_PICTURE AndAlso gCategory.Equals(EZFP_QUICKACCESS_FOLDERS) Then
+                If mediaType = mediaTypes.pictures AndAlso gCategory.Equals(EZFP_QUICKACCESS_FOLDERS) Then
                     doShowFavorites(2, 1)
                 End If
             Case 14 'Video/Picture - Change Folder Settings
@@ -425,9 +425,9 @@ Partial Public Class frmMain
                     currentFolderName = stripFolderDescriptors(currentFolderName)
                     If allowChangeFolderSettings(currentFolderName, mediaType, 2) Then
                         Select Case mediaType
-                            Case MEDIATYPE_VIDEO
+                            Case mediaTypes.movies
                                 frmSettings.updateMoviePath(currentFolderName)
-                            Case MEDIATYPE_PICTURE
+                            Case mediaTypes.pictures
                                 frmSettings.updatePicturePath(currentFolderName)
                         End Select
                     End If
@@ -440,10 +440,10 @@ Partial Public Class frmMain
                     currentFolderName = stripFolderDescriptors(currentFolderName)
                     If allowChangeFolderSettings(currentFolderName, mediaType, 3) Then
                         Select Case mediaType
-                            Case MEDIATYPE_VIDEO
+                            Case mediaTypes.movies
                                 If Not frmSettings.deleteMoviePath(currentFolderName, strcategory, False) Then Exit Sub
                                 rebuildVideoPage()
-                            Case MEDIATYPE_PICTURE
+                            Case mediaTypes.pictures
                                 If Not frmSettings.deletePicturePath(currentFolderName, strcategory, False) Then Exit Sub
                                 getMediaContentStats(mediaTypes.Images)
                                 rebuildPicturePage(-1, True)
@@ -459,7 +459,7 @@ Partial Public Class frmMain
 
             Case 18 'Paste from Clipboard
                 Select Case mediaType
-                    Case MEDIATYPE_VIDEO
+                    Case mediaTypes.movies
                         ' Clear the list and add one node, so the paste targets only the folder
                         ' under the menu. The node's path gets a trailing slash but its key is the
                         ' raw currentFolderName.
@@ -518,7 +518,7 @@ Partial Public Class frmMain
                                 Next
                         End Select
 
-                    Case MEDIATYPE_PICTURE
+                    Case mediaTypes.pictures
                         EZFPCurrentMediaInfo_Images.Clear()
                         Dim ezfpPNode As New ezfpCategoryPathNode
                         ezfpPNode.path = addSlash(currentFolderName)
@@ -585,9 +585,9 @@ Partial Public Class frmMain
                     ' "folder_thumb_" for images. It must match the names used when thumbnails are
                     ' created.
                     Select Case mediaType
-                        Case MEDIATYPE_VIDEO
+                        Case mediaTypes.movies
                             foldertypeprefix = "folder_vthumb_"
-                        Case MEDIATYPE_PICTURE
+                        Case mediaTypes.pictures
                             foldertypeprefix = "folder_thumb_"
                     End Select
                     thumbfile = getCategoryFolderThumbnail(foldertypeprefix & strfolder, False)

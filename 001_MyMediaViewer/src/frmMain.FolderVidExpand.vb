@@ -360,11 +360,11 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub doShowTagCategoryViewByNode(ByVal X As Integer)
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 If rbVidTagsSearch.Checked Then
                     doShowTagCategory(X, 0)
                 End If
-            Case MEDIATYPE_PICTURE
+            Case mediaTypes.pictures
                 If rbPicTagsSearch.Checked Then
                     doShowTagCategory(X, 1)
                 End If

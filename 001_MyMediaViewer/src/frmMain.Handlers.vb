@@ -112,9 +112,9 @@ Partial Public Class frmMain
         lblTagSearchJoinVids.Text = If(anyTag, "ANY", "ALL")
         lblTagSearchJoinPics.Text = lblTagSearchJoinVids.Text
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 If rbVidTagsSearch.Checked AndAlso vidcheckedtags.Count > 0 Then performMediaSearch(False)
-            Case 1
+            Case mediaTypes.pictures
                 If rbPicTagsSearch.Checked AndAlso piccheckedtags.Count > 0 Then performMediaSearch(False)
         End Select
     End Sub

@@ -13,7 +13,7 @@ Partial Public Class frmMain
         isShowingVideoLightBox = False
         ' The page script is asked only while the plain video list is showing. A result of 1 from
         ' isLightBoxOpen means the lightbox is open.
-        If mediaType = 0 AndAlso iVideoPage = 2 AndAlso Not bShowingPlaylist And Not bShowingVideoClips AndAlso WebBrowser1.Document?.InvokeScript("eval", {"isLightBoxOpen();"}) = 1 Then
+        If mediaType = mediaTypes.movies AndAlso iVideoPage = 2 AndAlso Not bShowingPlaylist And Not bShowingVideoClips AndAlso WebBrowser1.Document?.InvokeScript("eval", {"isLightBoxOpen();"}) = 1 Then
             isShowingVideoLightBox = True
         End If
     End Function
@@ -25,7 +25,7 @@ Partial Public Class frmMain
     Private Sub AddNewTagToMediaWrapper(Optional ByVal ownerType As Integer = -1)
         If ownerType = -1 Then
             Select Case mediaType
-                Case 0 'video
+                Case mediaTypes.movies
                     ' The playlist and clip flags are checked before iVideoPage, so they win over
                     ' the page index.
                     If bShowingPlaylist Then
@@ -42,7 +42,7 @@ Partial Public Class frmMain
                                 ownerType = ownerTypes.VIDEO
                         End Select
                     End If
-                Case 1 'image
+                Case mediaTypes.pictures
                     Select Case iImagePage
                         Case 0 'albums
                             ownerType = ownerTypes.FAKEALBUM

@@ -340,7 +340,7 @@ Partial Public Class frmMain
     Private Sub thumbworkerProcessChanged()
         ' Progress is counted only while mediaType is 1; the total grows if more work was queued
         ' since launch.
-        If mediaType = 1 Then
+        If mediaType = mediaTypes.pictures Then
             l_picThumbnailProgress.processcount += 1
             If l_picThumbnailProgress.totalcount < thumbWorker.Count Then
                 l_picThumbnailProgress.totalcount = thumbWorker.Count

@@ -32,7 +32,7 @@ Partial Public Class frmMain
         ' parseCastOrTagsFromKeywords returns are held aside and the loaded set is emptied. The
         ' main write then starts from nothing, and the held entries are written back afterwards.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 loadAssignedKeywords(category, keywordsResults, searchCrit, Nothing, _mediaTypes, False, True, "", False)
 
                 If bClearAllTags = True Or bClearAllCast = True Then
@@ -42,7 +42,7 @@ Partial Public Class frmMain
 
             ' Images have no cast step. A clear skips the load, so the write starts from an empty
             ' set.
-            Case 1
+            Case mediaTypes.pictures
                 If bClearAllTags = False Then
                     loadAssignedKeywords(category, keywordsResults, searchCrit, Nothing, _mediaTypes, False, True, "", False)
                 End If
@@ -65,7 +65,7 @@ Partial Public Class frmMain
         ' This second write puts back the entries held aside by the video clear branch.
         ' castResults stays Nothing unless that branch ran, hence the check.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 If bClearAllTags = True Or bClearAllCast = True Then
                     If Not IsNothing(castResults) Then
                         addToAssignedKeywords(keywordsResults,
@@ -99,14 +99,14 @@ Partial Public Class frmMain
         ' Video always loads; on a clear, parsed entries are held aside and re-added after the
         ' main write.
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 loadAssignedKeywords(folder, keywordsResults, searchCrit, Nothing, _mediaTypes, False, True, "", False)
                 If bClearAllTags = True Or bClearAllCast = True Then
                     castResults = parseCastOrTagsFromKeywords(keywordsResults, bClearAllCast)
                     keywordsResults.Clear()
                 End If
 
-            Case 1
+            Case mediaTypes.pictures
                 If bClearAllTags = False Then
                     loadAssignedKeywords(folder, keywordsResults, searchCrit, Nothing, _mediaTypes, False, True, "", False)
                 End If
@@ -128,7 +128,7 @@ Partial Public Class frmMain
 
 
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 If bClearAllTags = True Or bClearAllCast = True Then
                     If Not IsNothing(castResults) Then
                         addToAssignedKeywords(keywordsResults,
@@ -218,7 +218,7 @@ Partial Public Class frmMain
 
         ' With no owner given, the video view picks playlist or clips from what is showing.
         ' Otherwise it falls through to the selected videos.
-        If ownerType = -1 And mediaType = 0 Then
+        If ownerType = -1 And mediaType = mediaTypes.movies Then
             If bShowingPlaylist = True Then
                 ownerType = ezfpObjectType.playlist
             ElseIf bShowingVideoClips = True Then
@@ -241,7 +241,7 @@ Partial Public Class frmMain
 
             Case ezfpObjectType.VideoCategory
                 Select Case mediaType
-                    Case 0
+                    Case mediaTypes.movies
                         totCount = g_selectedVideoCategories.Count
                         For Each cat As Object In g_selectedVideoCategories
                             doUpdateGlobalStatus(nowCount, totCount)
@@ -263,7 +263,7 @@ Partial Public Class frmMain
                             If ChvFltIBwmf4tPWU5mP5vl107 = True Then : Exit For : End If
                             If _ezfpFileOperation = ezfpFileOperations.copy Then : Exit For : End If
                         Next
-                    Case 1
+                    Case mediaTypes.pictures
                         totCount = g_selectedImageCategories.Count
                         For Each cat As Object In g_selectedImageCategories
                             doUpdateGlobalStatus(nowCount, totCount)
@@ -286,7 +286,7 @@ Partial Public Class frmMain
 
             Case ezfpObjectType.VideoFolder
                 Select Case mediaType
-                    Case 0
+                    Case mediaTypes.movies
                         totCount = g_selectedVideoFolders.Count
                         For Each _folder In g_selectedVideoFolders
                             Dim folder As String
@@ -343,7 +343,7 @@ Partial Public Class frmMain
                                 End If
                             End If
                         Next
-                    Case 1
+                    Case mediaTypes.pictures
                         totCount = g_selectedImageFolders.Count
                         For Each _folder In g_selectedImageFolders
                             Dim folder As String
@@ -440,7 +440,7 @@ Partial Public Class frmMain
 
             Case Else
                 Select Case mediaType
-                    Case 0 ' video
+                    Case mediaTypes.movies
                         totCount = g_videoSelectedParams.Count
                         For idx As Integer = 0 To g_videoSelectedParams.Count - 1
                             doUpdateGlobalStatus(nowCount, totCount)
@@ -459,7 +459,7 @@ Partial Public Class frmMain
                             End If
                         Next
 
-                    Case 1 ' image
+                    Case mediaTypes.pictures
                         ' One dictionary is reused for all pictures. It is cleared per picture so
                         ' one picture's tags never carry into the next.
                         Dim keywordsResults As New Dictionary(Of String, String)

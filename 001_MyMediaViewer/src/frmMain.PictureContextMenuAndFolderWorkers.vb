@@ -15,13 +15,13 @@ Partial Public Class frmMain
         End If
         If skipSelection = False Then ' Only select the folder if we want it selected, ie. not from a button click
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     ' Auto-select only when at most one folder is selected, so a multi-selection
                     ' is not replaced.
                     If g_selectedVideoFolders.Count <= 1 Then
                         doSelectVideoFolder(rpos)
                     End If
-                Case 1
+                Case mediaTypes.pictures
                     If g_selectedImageFolders.Count <= 1 Then
                         doSelectImageFolder(rpos)
                     End If
@@ -188,7 +188,7 @@ Partial Public Class frmMain
         g_searchMatchingContent.hasvideoTagMsg = False
         Try
             Select Case mediaType
-                Case 0
+                Case mediaTypes.movies
                     If g_movieSearchKeywords.Count > 0 Or vidcheckedtags.Count > 0 Then
                         If g_searchFlagOption <= 2 Then
                             parseTagSQL(sQTagList, SQLTags, g_movieSearchKeywords, vidcheckedtags, bSearchByTag)
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                             myparams.count = getMediaCountByTag(1, sQuery, "")
                         End If
                     End If
-                Case 1
+                Case mediaTypes.pictures
                     If g_pictureSearchKeywords.Count > 0 Or piccheckedtags.Count > 0 Then
                         If g_searchFlagOption <= 2 Then
                             parseTagSQL(sQTagList, SQLTags, g_pictureSearchKeywords, piccheckedtags, bSearchByTag)

@@ -535,7 +535,7 @@ Partial Public Class frmMain
                 ' use or after bRebuildQuickSearchMenu cleared it. mediaType 0 reads the video
                 ' keyword box; any other value reads the other one.
                 If ezfpquickSearchDropDownParams.sortlist.Count = 0 Then
-                    Dim cmbo As ComboBox = IIf(mediaType = 0, VideoSearch.cmboKeyword, VideoSearch.cmboKeyword1)
+                    Dim cmbo As ComboBox = IIf(mediaType = mediaTypes.movies, VideoSearch.cmboKeyword, VideoSearch.cmboKeyword1)
                     Dim c As New Collection
                     For Each itm In cmbo.Items
                         c.Add(itm)

@@ -287,8 +287,8 @@ Partial Public Class frmMain
         Dim sArrow As String = "'#ezfp-detail-arrow'"
 
         ' grid mode (3) uses the grid-fields-select ID; media type 0 is video
-        If (mediaType = 0 AndAlso videoPageView = 3) OrElse _
-            (mediaType <> 0 AndAlso imagePageView = 3) Then
+        If (mediaType = mediaTypes.movies AndAlso videoPageView = 3) OrElse _
+            (mediaType <> mediaTypes.movies AndAlso imagePageView = 3) Then
             sSelector = "'#grid-fields-select'"
             sArrow = "'#ezfp-grid-arrow'"
         End If

@@ -41,12 +41,12 @@ Partial Public Class frmMain
     End Sub
     Sub doGridDoubleClickEvent()
         Select Case mediaType
-            Case 0
+            Case mediaTypes.movies
                 ' Opens a video only when exactly one is selected.
                 If g_videoSelectedParams.Count = 1 Then
                     doClickMovieThumbnail(1, g_videoSelectedParams.Values.ElementAtOrDefault(0).idx)
                 End If
-            Case 1
+            Case mediaTypes.pictures
                 ' A value of -1 means no picture is selected.
                 If currentPictureID > -1 Then
                     showMaxPicture(currentPictureID, False)

@@ -20,7 +20,7 @@ Partial Public Class frmMain
             Case 1
                 Dim iCmd As Integer
                 Select Case mediaType
-                    Case MEDIATYPE_VIDEO
+                    Case mediaTypes.movies
                         ' The script returns the chosen command as a number. Video nodes use codes
                         ' 1, 2, 3 and 5; code 4 is not handled here and is ignored.
                         iCmd = wbFolderVids.Document.InvokeScript("eval", {addExecScriptErrorHandling("getNodeContextMenu();")})
@@ -34,7 +34,7 @@ Partial Public Class frmMain
                             Case 5  'Clear Recent Searches
                                 doClearRecentSearches(0)
                         End Select
-                    Case MEDIATYPE_PICTURE
+                    Case mediaTypes.pictures
                         ' Picture nodes use codes 1, 3, 4 and 5; code 2 (playlists) is not handled
                         ' here and is ignored.
                         iCmd = wbFolderPics.Document.InvokeScript("eval", {addExecScriptErrorHandling("getNodeContextMenu();")})
@@ -191,14 +191,14 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub doToggleEZFPMainWindowContextMenu(ByVal toggle As Integer)
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 Select Case toggle
                     Case 0 'remove contextmenu
                         WebBrowser1.ContextMenuStrip = Nothing
                     Case 1
                         WebBrowser1.ContextMenuStrip = PopupMenu1
                 End Select
-            Case MEDIATYPE_PICTURE
+            Case mediaTypes.pictures
                 Select Case toggle
                     Case 0 'remove contextmenu
                         WebBrowser2.ContextMenuStrip = Nothing
@@ -215,7 +215,7 @@ Partial Public Class frmMain
     Public Sub doToggleInputFieldFocus(ByVal toggle As Integer, ByVal id As String, Optional ByVal isVideoClips As Boolean = False)
         EZFPInputFieldID = id
         Select Case mediaType
-            Case MEDIATYPE_VIDEO
+            Case mediaTypes.movies
                 Select Case toggle
                     Case 0
                         ' isVideoClips is checked only by toggle 0; toggle 1 looks at just the two
@@ -258,7 +258,7 @@ Partial Public Class frmMain
                             execJSScript(WebBrowser1, "$('body').enableSelection();")
                         End If
                 End Select
-            Case MEDIATYPE_PICTURE
+            Case mediaTypes.pictures
                 EZFPInputFieldBrowser = WebBrowser2
                 Select Case toggle
                     Case 0

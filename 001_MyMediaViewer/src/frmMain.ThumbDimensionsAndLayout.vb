@@ -206,7 +206,7 @@ Partial Public Class frmMain
     Sub doCacheNextImagePage()
         If Not bLoadInitComplete Then Exit Sub
         If Not g_imageDisplayObject.chkImagePageCaching Then Exit Sub
-        If mediaType = MEDIATYPE_VIDEO Then Exit Sub
+        If mediaType = mediaTypes.movies Then Exit Sub
         If imagePageView = 3 Then Exit Sub
 
         If g_imageDisplayObject.page >= g_imageDisplayObject.totalpages Then Exit Sub
@@ -231,7 +231,7 @@ Partial Public Class frmMain
         If Not g_videoDisplayObject.chkVideoPageCaching Then Exit Sub
         If bShowingPlaylist Then Exit Sub
         If bShowingVideoClips Then Exit Sub
-        If mediaType = MEDIATYPE_PICTURE Then Exit Sub
+        If mediaType = mediaTypes.pictures Then Exit Sub
         If videoPageView = 3 Then Exit Sub
 
         If g_videoDisplayObject.page >= g_videoDisplayObject.totalpages Then Exit Sub

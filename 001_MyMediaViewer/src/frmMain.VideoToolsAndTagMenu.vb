@@ -323,9 +323,9 @@ Partial Public Class frmMain
                 frmMediaInfo.toggleTagCategories()
             Case 8 'SEARCH OPTIONS
                 Select Case mediaType
-                    Case 0
+                    Case mediaTypes.movies
                         showSearchOptions(4, True)
-                    Case 1
+                    Case mediaTypes.pictures
                         showSearchOptions(5, True)
                 End Select
             Case 9 'Clear recent list

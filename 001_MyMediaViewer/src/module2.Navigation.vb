@@ -1373,21 +1373,21 @@ Partial Module module2
         Try
             Select Case _type
                 Case 1
-                    If mediaType = 0 Then
+                    If mediaType = mediaTypes.movies Then
                         frmMain.doShowVideoByCategory(-1, _text)
                     Else
                         doClearNavigationImageDataCache(False)
                         frmMain.doShowImageLibraryFolders(_text, "", 1, False, "", False)
                     End If
                 Case 2
-                    If mediaType = 0 Then
+                    If mediaType = mediaTypes.movies Then
                         frmMain.doShowVideoByPath(-1, 0, _text)
                     Else
                         navData.backurl = doGetCategoryFromMediaPathWrapper(_text)
                         frmMain.webnav(frmMain.WebBrowser2, setPNavData("SHOWIMGS", addSlash(_text), 1, navData.backurl))
                     End If
                 Case Else
-                    If mediaType = 0 Then
+                    If mediaType = mediaTypes.movies Then
                         Dim folder As String = ""
                         If Not IsNothing(_text) AndAlso _text.Contains("\") Then folder = IO.Path.GetDirectoryName(_text)
                         If folder.Length > 0 Then frmMain.doShowVideoByPath(-1, _id, folder)

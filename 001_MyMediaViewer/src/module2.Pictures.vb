@@ -1189,7 +1189,7 @@ Partial Module module2
             Try
                 frmMain.doFolderPicExpanded("Slideshows", 3, "")
                 execJSScript(frmMain.wbFolderPics, "doUpdateNodeDataByKey(""ezfpslideshows"");", False)
-                If mediaType = 1 Then frmMain.showMenuMore(4, 0, 0)
+                If mediaType = mediaTypes.pictures Then frmMain.showMenuMore(4, 0, 0)
             Catch ex As Exception
             End Try
         End If

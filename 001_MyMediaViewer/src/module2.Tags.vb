@@ -923,7 +923,7 @@ Partial Module module2
         Try
             If frmMediaInfo.Visible Then
                 If forceRebuild Then frmMediaInfo.wbMediaInfo.Navigate("about:blank")
-                addToAssignedKeywords(If(mediaType = 0, g_movieInfoKeywords, g_pictureInfoKeywords), frmMediaInfo.currentContentInfo, If(mediaType = 0, mediaTypes.movie, mediaTypes.picture), False, Nothing, frmMediaInfo.wbMediaInfo, False, frmMediaInfo.currentContentInfo = "", False, False, True, False, False)
+                addToAssignedKeywords(If(mediaType = mediaTypes.movies, g_movieInfoKeywords, g_pictureInfoKeywords), frmMediaInfo.currentContentInfo, If(mediaType = mediaTypes.movies, mediaTypes.movie, mediaTypes.picture), False, Nothing, frmMediaInfo.wbMediaInfo, False, frmMediaInfo.currentContentInfo = "", False, False, True, False, False)
                 If forceRebuild Then frmMediaInfo.wbTagCategories.Navigate("about:blank")
                 doShowMediaTagCategories(frmMediaInfo.wbTagCategories)
             End If
@@ -1035,7 +1035,7 @@ Partial Module module2
             If IsNothing(wb) Then Exit Sub
             If IsNothing(searchCrit) Then updateTagInformation(False)
             If IsNothing(searchCrit) Then Exit Sub
-            Dim mt As String = If(mediaType = 0, "M", "P")
+            Dim mt As String = If(mediaType = mediaTypes.movies, "M", "P")
             Dim sb As New StringBuilder
             sb.Append("<div class='ezfp-tagcat-hdr'>Tag categories<span class='glyphicon glyphicon-cog' title='configure tags' onclick='window.external.configureTags();'></span></div>")
             For i As Integer = 0 To searchCrit.Count - 1
@@ -1166,13 +1166,13 @@ Partial Module module2
     ''' </summary>
     Public Sub doResetTagMode(Optional ByVal allMediaTypes As Boolean = False)
         Try
-            If allMediaTypes OrElse mediaType = 0 Then
+            If allMediaTypes OrElse mediaType = mediaTypes.movies Then
                 vidcheckedtags.Clear()
                 If allMediaTypes Then vidcheckedtagkeys.Clear()
                 clearFolderTreeSelection(frmMain.wbTagsVids, True)
                 frmMain.doToggleTagPageBackground(2)
             End If
-            If allMediaTypes OrElse mediaType = 1 Then
+            If allMediaTypes OrElse mediaType = mediaTypes.pictures Then
                 piccheckedtags.Clear()
                 If allMediaTypes Then piccheckedtagkeys.Clear()
                 clearFolderTreeSelection(frmMain.wbTagsPics, True)
@@ -1249,8 +1249,8 @@ Partial Module module2
                 If IsNothing(clipname) OrElse IsDBNull(clipname) Then Exit Sub
                 key = EZFP_CONTENT_CLIP & CStr(clipname)
             Else
-                medType = If(mediaType = 0, mediaTypes.movie, mediaTypes.picture)
-                Dim table As String = If(mediaType = 0, "movies", "pictures")
+                medType = If(mediaType = mediaTypes.movies, mediaTypes.movie, mediaTypes.picture)
+                Dim table As String = If(mediaType = mediaTypes.movies, "movies", "pictures")
                 Dim fullpath As Object = getScalarBySQL("SELECT fullpath FROM " & table & " WHERE ID = {0}", id)
                 Dim filename As Object = getScalarBySQL("SELECT filename FROM " & table & " WHERE ID = {0}", id)
                 If IsNothing(fullpath) OrElse IsDBNull(fullpath) OrElse IsNothing(filename) OrElse IsDBNull(filename) Then Exit Sub
@@ -1261,7 +1261,7 @@ Partial Module module2
             deleteAssignedKeywords(keywords, key, medType, idx, Nothing, If(isClip = 1, id, -1), -1)
 
             ' The cached tag lists of the item are read again when next shown.
-            If mediaType = 0 Then
+            If mediaType = mediaTypes.movies Then
                 For Each vp As videoProps In g_videoGridRows.Values
                     If vp.ID = id Then
                         vp.tags = "U" : vp.rawtags = "U" : vp.cast = "U" : vp.rawcast = "U"
@@ -1274,7 +1274,7 @@ Partial Module module2
             End If
             ' Later buttons of the item move up one place, as in the sorted list.
             Dim script As String = "$('span.ezfp-tag-delete-small').each(function(){ if ($(this).attr('data-id') == '" & id & "' && $(this).attr('data-clip') == '" & isClip & "'){ var i = parseInt($(this).attr('data-idx')); if (i == " & idx & "){ $(this).parent().remove(); } else if (i > " & idx & "){ $(this).attr('data-idx', i - 1); $(this).data('idx', i - 1); } } });"
-            If mediaType = 0 Then
+            If mediaType = mediaTypes.movies Then
                 execJSScript(frmMain.WebBrowser1, script, False)
                 execJSScript(frmMain.WebBrowser3, script, False)
             Else
@@ -1547,7 +1547,7 @@ Partial Module module2
     ''' </summary>
     Public Function addTagCategoryMenu_OnClick(ByVal cmd As Integer, ByVal flag As Integer) As String
         Dim category As String = ""
-        Dim letter As String = If(mediaType = 0, "M", "P")
+        Dim letter As String = If(mediaType = mediaTypes.movies, "M", "P")
         Try
             Select Case cmd
                 Case addTagCategoryMenuOptions.category_new
@@ -1744,7 +1744,7 @@ Partial Module module2
     ''' <summary>Reads the tags of the item shown in the media info again (after a tag was edited).</summary>
     Private Sub doReloadMediaInfoKeywords()
         If Not frmMediaInfo.Visible OrElse frmMediaInfo.currentContentInfo = "" Then Exit Sub
-        loadAssignedKeywords(frmMediaInfo.currentContentInfo, If(mediaType = 0, g_movieInfoKeywords, g_pictureInfoKeywords), searchCrit, frmMediaInfo.wbMediaInfo,
+        loadAssignedKeywords(frmMediaInfo.currentContentInfo, If(mediaType = mediaTypes.movies, g_movieInfoKeywords, g_pictureInfoKeywords), searchCrit, frmMediaInfo.wbMediaInfo,
                              frmMediaInfo.currentContentType, False, False, frmMediaInfo.currentContentID, True)
     End Sub
 
@@ -1782,11 +1782,11 @@ Partial Module module2
                 Dim keywords As Dictionary(Of String, String)
                 Select Case medType
                     Case 2
-                        keywords = If(mediaType = 0, g_moviePresetKeywords, g_picturePresetKeywords)
+                        keywords = If(mediaType = mediaTypes.movies, g_moviePresetKeywords, g_picturePresetKeywords)
                     Case 3
-                        keywords = If(mediaType = 0, g_movieSearchKeywords, g_pictureSearchKeywords)
+                        keywords = If(mediaType = mediaTypes.movies, g_movieSearchKeywords, g_pictureSearchKeywords)
                     Case Else
-                        keywords = If(mediaType = 0, g_movieInfoKeywords, g_pictureInfoKeywords)
+                        keywords = If(mediaType = mediaTypes.movies, g_movieInfoKeywords, g_pictureInfoKeywords)
                 End Select
                 Dim c As String = ""
                 getTagAndCategoryFromAssignedTagsByIdx(id, keywords, tag, c)
@@ -1869,13 +1869,13 @@ Partial Module module2
                 key = EZFP_CONTENT_CLIP & If(String.IsNullOrEmpty(displayName), mediaName, displayName).Replace(EZFP_CONTENT_CLIP, "")
                 medType = mediaTypes.clips
             ElseIf mediaName.StartsWith(EZFP_CONTENT_FOLDER) Then
-                medType = If(mediaType = 0, mediaTypes.videofolder, mediaTypes.imagefolder)
+                medType = If(mediaType = mediaTypes.movies, mediaTypes.videofolder, mediaTypes.imagefolder)
             ElseIf mediaName.StartsWith(EZFP_CONTENT_MULTIPLEFOLDERS) Then
-                medType = If(mediaType = 0, mediaTypes.videomultifolder, mediaTypes.multifolder)
+                medType = If(mediaType = mediaTypes.movies, mediaTypes.videomultifolder, mediaTypes.multifolder)
             ElseIf mediaName.StartsWith(EZFP_CONTENT_CATEGORY) Then
-                medType = If(mediaType = 0, mediaTypes.videocategory, mediaTypes.category)
+                medType = If(mediaType = mediaTypes.movies, mediaTypes.videocategory, mediaTypes.category)
             Else
-                medType = If(mediaType = 0, mediaTypes.movie, mediaTypes.picture)
+                medType = If(mediaType = mediaTypes.movies, mediaTypes.movie, mediaTypes.picture)
             End If
             Dim current As New Dictionary(Of String, String)
             If Not replaceTags Then loadAssignedKeywords(key, current, Nothing, Nothing, medType, False, True, If(clipID > -1, CStr(clipID), CStr(mediaID)), False)
@@ -1892,7 +1892,7 @@ Partial Module module2
     ''' Boxcover and the fanart thumbs (URLs, or paths from the .nfo's folder).
     ''' </summary>
     Private Function getNFOTags(ByVal item As SelectedMediaItem) As NFOImportData
-        Dim nfo As New NFOImportData(item.mediaID, item.mediaName, If(mediaType = 0, mediaTypes.movie, mediaTypes.picture))
+        Dim nfo As New NFOImportData(item.mediaID, item.mediaName, If(mediaType = mediaTypes.movies, mediaTypes.movie, mediaTypes.picture))
         Try
             Dim nfoFile As String = Path.ChangeExtension(item.mediaName, ".nfo")
             Dim folder() As String = Split(getConfigValueByParam("nfofolder"), UDELIM)
@@ -1959,7 +1959,7 @@ Partial Module module2
                     frmParseFilenameToTags.ShowDialog(frm)
                     If frm Is frmMediaInfo Then doReloadMediaInfoKeywords()
                 Case 2, 3
-                    If cmd = 2 AndAlso mediaType = 0 AndAlso Not (frm Is frmMediaInfo) Then
+                    If cmd = 2 AndAlso mediaType = mediaTypes.movies AndAlso Not (frm Is frmMediaInfo) Then
                         frmMain.refreshMovieMetadata()
                         Exit Sub
                     End If
@@ -1976,7 +1976,7 @@ Partial Module module2
                             If getConfigValueBooleanByParam("chkimportnfo_tags", True) Then tags = nfo.Tags
                             doImportNFOData(nfo)
                         Else
-                            Dim info As Object = getMetadatainfo(item.mediaName, If(mediaType = 0, mediaTypes.movie, mediaTypes.picture), frmMain.g_ezfpMetaDataImportParams.txtMetadata, True)
+                            Dim info As Object = getMetadatainfo(item.mediaName, If(mediaType = mediaTypes.movies, mediaTypes.movie, mediaTypes.picture), frmMain.g_ezfpMetaDataImportParams.txtMetadata, True)
                             If Not IsNothing(info) AndAlso Not IsNothing(info.tags) Then
                                 For Each t As String In Split(info.tags, ";")
                                     t = formatTag(t)
