@@ -89,13 +89,13 @@ Partial Public Class frmMain
 
             Case Is = 3 ' Pictures
                 Select Case iImagePage
-                    Case 0
+                    Case IMAGE_PAGE_CATEGORIES
                         bDefaultToCategory = True
-                    Case 1
+                    Case IMAGE_PAGE_FOLDERS
                         ' The category default is cleared only when neither favorite folders nor
                         ' quick-access folders are being viewed.
                         If Not bViewingImageFavoriteFolders And Not bViewingImageQuickAccessFolders Then bDefaultToCategory = False
-                    Case 2
+                    Case IMAGE_PAGE_IMAGES
                         ' The File item appears only when image refresh is allowed and favorites
                         ' are not being viewed.
                         If bEZFPAllowImageRefresh And Not bViewingImageFavorites Then bDefaultToCategory = False
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                 End Select
                 If Not bDefaultToCategory Then
                     Select Case iImagePage
-                        Case 1
+                        Case IMAGE_PAGE_FOLDERS
                             If imgnavigationObj.Count > 1 Then
                                 ' As with videos, a missing current folder suppresses both folder
                                 ' items.
@@ -125,7 +125,7 @@ Partial Public Class frmMain
                             vPageHTML.Append("<span class=""mnut"">Add folder to category <b>" & currentinavData.category & "</b></span>")
                             vPageHTML.Append("</li>")
                             vPageHTML.Append(doAddMenuSpacer())
-                        Case 2
+                        Case IMAGE_PAGE_IMAGES
                             vPageHTML.Append("<li class=""mnutc ezfpaddmenu"" onclick=""window.external.doPictureOptions(40);"">")
                             vPageHTML.Append("<span class=""mnut"">File</span>")
                             vPageHTML.Append("</li>")

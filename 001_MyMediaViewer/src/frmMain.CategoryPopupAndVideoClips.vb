@@ -214,9 +214,9 @@ Partial Public Class frmMain
                 End Select
             Case mediaTypes.pictures
                 Select Case iImagePage
-                    Case 0
+                    Case IMAGE_PAGE_CATEGORIES
                         g_TagMenuStrip.doBuildTagMenuItems(AddTagsToolStripMenuItem2, 3)
-                    Case 1
+                    Case IMAGE_PAGE_FOLDERS
                         g_TagMenuStrip.doBuildTagMenuItems(AddTagsToolStripMenuItem2, 4)
                 End Select
         End Select

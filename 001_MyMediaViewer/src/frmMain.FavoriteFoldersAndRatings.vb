@@ -266,7 +266,7 @@ Partial Public Class frmMain
                                 Else
                                     g_imageDisplayObject.pendingScrollAction = False
                                     Select Case iImagePage
-                                        Case 1, 2
+                                        Case IMAGE_PAGE_FOLDERS, IMAGE_PAGE_IMAGES
                                             g_imageDisplayObject.scrollpagecnt += 1
                                             ' Falls back to 10 when the combo text is not a
                                             ' number. A value of 0 or less turns the reset off.

@@ -377,7 +377,7 @@ Partial Public Class frmMain
                 End If
                 ' The picture grid's page is only updated while iImagePage is 2; otherwise only
                 ' the file on disk changes.
-                If iImagePage = 2 And typ = 2 Then
+                If iImagePage = IMAGE_PAGE_IMAGES And typ = 2 Then
                     execJSScript(WebBrowser2, "loadStyleSheet('../plugins/slickgrid/slick.grid.eazyflixpix." & typ & ".css?" & getRnd(1000) & "');")
                 End If
 
@@ -388,7 +388,7 @@ Partial Public Class frmMain
                     If typ = 1 Then
                         execJSScript(WebBrowser1, "updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');")
                     End If
-                    If iImagePage = 2 And typ = 2 Then
+                    If iImagePage = IMAGE_PAGE_IMAGES And typ = 2 Then
                         execJSScript(WebBrowser2, "updateNiceScrollCSS('" & g_highlightColor & "', '" & movieListRowHighlightBorder & "', '#" & g_programColors.cPageHdrBackcolor & "');")
                     End If
                 End If

@@ -44,11 +44,11 @@ Partial Public Class frmMain
                     End If
                 Case mediaTypes.pictures
                     Select Case iImagePage
-                        Case 0 'albums
+                        Case IMAGE_PAGE_CATEGORIES 'albums
                             ownerType = ownerTypes.FAKEALBUM
-                        Case 1 'groups of album
+                        Case IMAGE_PAGE_FOLDERS 'groups of album
                             ownerType = ownerTypes.FAKEALBUMGROUP
-                        Case 2 'images
+                        Case IMAGE_PAGE_IMAGES
                             ownerType = ownerTypes.IMAGE
                     End Select
             End Select

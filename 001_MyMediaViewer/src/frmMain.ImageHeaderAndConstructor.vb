@@ -181,7 +181,7 @@ Partial Class frmMain
         vPageHTML.Append("</td>")
 
         Select Case iImagePage
-            Case 0
+            Case IMAGE_PAGE_CATEGORIES
                 ' Add navigation menus
                 vPageHTML.Append("<td class='cell-center' width='100%'> ")
                 vPageHTML.Append("            <table cellpadding='0' cellspacing='0' class='ezfp-header-table'> ")
@@ -251,7 +251,7 @@ Partial Class frmMain
                 vPageHTML.Append("            </table> ")
                 vPageHTML.Append("</td>")
 
-            Case 1
+            Case IMAGE_PAGE_FOLDERS
                 vPageHTML.Append("<td class='cell-center' width='100%'> ")
                 vPageHTML.Append("            <table cellpadding='0' cellspacing='0' class='ezfp-header-table'> ")
                 vPageHTML.Append("                <tr> ")
@@ -320,7 +320,7 @@ Partial Class frmMain
                 vPageHTML.Append("            </table> ")
                 vPageHTML.Append("</td>")
 
-            Case 2
+            Case IMAGE_PAGE_IMAGES
                 vPageHTML.Append("<td class='cell-center' width='100%'> ")
                 vPageHTML.Append("            <table cellpadding='0' cellspacing='0' class='ezfp-header-table'> ")
                 vPageHTML.Append("                <tr> ")

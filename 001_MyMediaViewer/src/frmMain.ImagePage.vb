@@ -841,7 +841,7 @@ Partial Public Class frmMain
             ' The previous iImagePage is saved before being set to 2. doMaskDisplayForNavigate
             ' receives 0 when the saved value was already 2, and -1 otherwise.
             iLastImagePage = iImagePage
-            iImagePage = 2
+            iImagePage = IMAGE_PAGE_IMAGES
 
             g_ImageObjectContext = 2
 

@@ -441,7 +441,7 @@ Partial Public Class frmMaxPic
         Select Case mediaType
             Case mediaTypes.pictures
                 Select Case iImagePage
-                    Case 0, 1
+                    Case IMAGE_PAGE_CATEGORIES, IMAGE_PAGE_FOLDERS
                         Exit Sub
                 End Select
             Case mediaTypes.movies
@@ -740,7 +740,7 @@ Partial Public Class frmMaxPic
 
         ' Details are shown only for pictures (mediaType 1) on image page 2, in the max view,
         ' outside a slideshow.
-        If (Not bSlideShowOn) And (bShowingMax) And (mediaType = mediaTypes.pictures) And (iImagePage = 2) Then
+        If (Not bSlideShowOn) And (bShowingMax) And (mediaType = mediaTypes.pictures) And (iImagePage = IMAGE_PAGE_IMAGES) Then
 
             If ShowFileDetailsToolStripMenuItem.Checked Then
 

@@ -465,7 +465,7 @@ Partial Public Class frmMediaInfo
                         End Select
                     Case mediaTypes.image
                         Select Case iImagePage
-                            Case 0, 1 'single and multi view
+                            Case IMAGE_PAGE_CATEGORIES, IMAGE_PAGE_FOLDERS 'single and multi view
                                 frmMain.doUpdateCategoryFolderThumbnailWithLocalImage(imageFile)
                         End Select
                 End Select

@@ -219,7 +219,7 @@ Partial Public Class frmMediaInfo
             Select Case CType(e, System.Windows.Forms.MouseEventArgs).Button
                 Case Windows.Forms.MouseButtons.Left
                     'show preview - only if it's a movie folder / picture folder or category
-                    doShowMaxMediaThumbnail(imgThumb.Tag, IIf(mediaType = mediaTypes.pictures, IIf(iImagePage = 2, currentContentID, -1), -1), True, False)
+                    doShowMaxMediaThumbnail(imgThumb.Tag, IIf(mediaType = mediaTypes.pictures, IIf(iImagePage = IMAGE_PAGE_IMAGES, currentContentID, -1), -1), True, False)
                     Exit Sub
                 ' The right button falls through to the play logic below. Only movies play.
                 Case Windows.Forms.MouseButtons.Right
@@ -479,7 +479,7 @@ Partial Public Class frmMediaInfo
             inHTML = Replace(inHTML, "<td nowrap>", "<td class='tdfbold' width='30%'>")
             inHTML = Replace(inHTML, "<td>", "<td class='tdf' width='70%'>")
 
-            If mediaType = mediaTypes.movies Or (mediaType = mediaTypes.pictures And iImagePage = 2) Then
+            If mediaType = mediaTypes.movies Or (mediaType = mediaTypes.pictures And iImagePage = IMAGE_PAGE_IMAGES) Then
                 'meadiainfo has logic to return nothing if user hides "do not....
                 inHTML = Replace(inHTML, "&nbsp;General", "<div style='position:relative;'>&nbsp;General<span class='hh10small' title='open file properties dialog' style='position:absolute; top:0px; right:10px; cursor:pointer; text-decoration:underline;' onclick='window.external.doShowFileProperties();'>file properties</span></div>")
             End If
@@ -497,7 +497,7 @@ Partial Public Class frmMediaInfo
 
             ' The advanced section is built only for one selected picture on image page 2 with
             ' showAdvancedImageProps set.
-            If mediaType = mediaTypes.pictures AndAlso iImagePage = 2 AndAlso frmMain.getSelectedImages_Count = 1 AndAlso showAdvancedImageProps Then
+            If mediaType = mediaTypes.pictures AndAlso iImagePage = IMAGE_PAGE_IMAGES AndAlso frmMain.getSelectedImages_Count = 1 AndAlso showAdvancedImageProps Then
                 sb.Append("<table cellpadding='0' cellspacing='0' style='margin-bottom:12px;' width='97%'>")
                 sb.Append("<thead><tr>")
                 sb.Append("<th colspan=2 style='text-align:left;'>&nbsp;Advanced Image Details</th>")

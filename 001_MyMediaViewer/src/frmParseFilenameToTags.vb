@@ -308,7 +308,7 @@ Public Class frmParseFilenameToTags
                         doRefreshInfo = False
                     End If
                 Case EZFPMediaType.eImage
-                    If iImagePage = 2 Then doRefreshInfo = False
+                    If iImagePage = IMAGE_PAGE_IMAGES Then doRefreshInfo = False
             End Select
 
             Dim addFailed As Boolean = False

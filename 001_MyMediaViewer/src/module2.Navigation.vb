@@ -656,7 +656,7 @@ Partial Module module2
                 Next
             End If
             If Not bypassPageRebuild Then
-                If iImagePage = 0 Then
+                If iImagePage = IMAGE_PAGE_CATEGORIES Then
                     frmMain.doRaiseImageCategoryPageEvent(True)
                 Else
                     rebuildPicturePage(-1, True)

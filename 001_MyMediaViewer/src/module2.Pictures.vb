@@ -524,11 +524,11 @@ Partial Module module2
     Public Sub rebuildPicturePage(Optional ByVal page As Integer = -1, Optional ByVal refresh As Boolean = False)
         Try
             Select Case iImagePage
-                Case 0
+                Case IMAGE_PAGE_CATEGORIES
                     frmMain.doRaiseImageCategoryPageEvent(refresh)
-                Case 1
+                Case IMAGE_PAGE_FOLDERS
                     frmMain.doRaiseImageFolderPageEvent(currentinavData.category, If(page > 0, page, currentinavData.page), False, 0)
-                Case 2
+                Case IMAGE_PAGE_IMAGES
                     If refresh Then brefreshPicsPage = True
                     frmMain.doRaiseImagePageEvent("", page, False, False, 0, -1, False, False, False, False)
                 Case 3
@@ -545,8 +545,8 @@ Partial Module module2
     Public Sub doToggleImageDisplaySettings(Optional ByVal key As pageDisplaySettingsKey = 0)
         If key = 0 Then
             Select Case iImagePage
-                Case 0 : key = pageDisplaySettingsKey.image_categories
-                Case 1 : key = pageDisplaySettingsKey.image_folders
+                Case IMAGE_PAGE_CATEGORIES : key = pageDisplaySettingsKey.image_categories
+                Case IMAGE_PAGE_FOLDERS : key = pageDisplaySettingsKey.image_folders
                 Case 3 : key = pageDisplaySettingsKey.image_tagcategories
                 Case Else : key = pageDisplaySettingsKey.images
             End Select
@@ -615,7 +615,7 @@ Partial Module module2
                 Next
                 If pictureCategory.Trim.Length > 0 Then g_imgFolderCount.Remove(EZFP_CATEGORY & stripCharacters(pictureCategory))
             End If
-            If iImagePage = 2 AndAlso Not IsNothing(tblPictures) Then
+            If iImagePage = IMAGE_PAGE_IMAGES AndAlso Not IsNothing(tblPictures) Then
                 gmediaContentInfo.displayPictures = tblPictures.Count
                 execJSScript(frmMain.WebBrowser2, "$('#ezfp-image-header-cnt-display').text('" & Format(totalPictureCount, "###,###,##0") & " image" & If(totalPictureCount = 1, "", "s") & "');", True)
             End If
@@ -861,7 +861,7 @@ Partial Module module2
                 Next
             End If
             If writeToFile Then writeImageMetadata(filename, &H9C9B, title, True)
-            If Not bypassUIUpdate AndAlso iImagePage = 2 Then
+            If Not bypassUIUpdate AndAlso iImagePage = IMAGE_PAGE_IMAGES Then
                 updateInnerHTML(frmMain.WebBrowser2, "ezfp_" & id & "_title", System.Net.WebUtility.HtmlEncode(title))
                 frmMain.picturegrid_doUpdateData(id, "title", title, False)
             End If
@@ -1158,7 +1158,7 @@ Partial Module module2
             Dim htmlContents As New StringBuilder
             htmlContents.Append("<div class='mnucontainerbr'><div class='mnublock'><ul class='mnucc'>")
             htmlContents.Append("<li class='mnutc' onclick='window.external.doRaiseSlideshowEvent(1);'><span class='mnut'>" & System.Net.WebUtility.HtmlEncode(g_slideshowmenutext) & "</span></li>")
-            If iImagePage = 1 AndAlso g_selectedImageFolders.Count > 0 Then
+            If iImagePage = IMAGE_PAGE_FOLDERS AndAlso g_selectedImageFolders.Count > 0 Then
                 htmlContents.Append("<li class='mnutc' onclick='window.external.doRaiseSlideshowEvent(2);'><span class='mnut'>Play slideshow of selected folders</span></li>")
             End If
             If g_slideshowParams.cmd > 0 Then
