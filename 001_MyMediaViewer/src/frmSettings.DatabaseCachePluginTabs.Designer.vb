@@ -5,7 +5,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart9()
+    Private Sub InitializeDatabaseCachePluginTabs()
         Me.cbApplyCustomCSS.Size = New System.Drawing.Size(168, 28)
         Me.cbApplyCustomCSS.TabIndex = 48
         Me.cbApplyCustomCSS.TabStop = False

@@ -4,7 +4,7 @@ Partial Public Class frmSettings
     Inherits EZFPManagedContainer
 
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponentPart7()
+    Private Sub InitializeImageDisplaySlideshowTagTabs()
         Me.TabPage21.Controls.Add(Me.GroupBox26)
         Me.TabPage21.Controls.Add(Me.chkImagePageCaching)
         Me.TabPage21.Controls.Add(Me.chkShowImageTagCategoryCounts)

@@ -5,7 +5,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart8()
+    Private Sub InitializeImportPasswordColorFontTabs()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.cbAddMovieTagValue.Name = "cbAddMovieTagValue"
         Me.cbAddMovieTagValue.ShowDropdownArrow = False

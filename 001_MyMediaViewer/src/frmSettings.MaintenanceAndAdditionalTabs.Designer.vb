@@ -5,7 +5,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponentPart10()
+    Private Sub InitializeMaintenanceAndAdditionalTabs()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.pnlPluginDescription.Controls.Add(Me.picPluginLogo)
         Me.pnlPluginDescription.Controls.Add(Me.linkPlugin)

@@ -5,7 +5,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart3()
+    Private Sub InitializeOptionControlsAndTabControl()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.cbAddTagImage.AlwaysShowDropdownMenu = False
         Me.cbAddTagImage.Cursor = System.Windows.Forms.Cursors.Hand

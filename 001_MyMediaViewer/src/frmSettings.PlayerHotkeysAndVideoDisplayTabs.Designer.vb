@@ -10,7 +10,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializePlayerHotkeysAndVideoDisplayTabs()
         '
         'chkmmFavorite
         '

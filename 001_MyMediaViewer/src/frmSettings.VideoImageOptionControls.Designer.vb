@@ -2,7 +2,7 @@ Partial Class frmSettings
     Inherits MyMediaViewer.EZFPManagedContainer
 
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart2()
+    Private Sub InitializeVideoImageOptionControls()
 
         '
         'nhkBackwardLarge

@@ -5,7 +5,7 @@ Partial Class frmSettings
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart6()
+    Private Sub InitializeVideoThumbnailAndImageFolderTabs()
         Me.chkVideoBorder.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkVideoBorder.Font = New System.Drawing.Font("Arial", 7.8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkVideoBorder.ForeColor = System.Drawing.Color.Black
