@@ -54,6 +54,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 g_InternetContentBrowserHistory = CType(formatter.Deserialize(encryptStream), InternetContentBrowserHistory)
                             End Using
                         End Using
@@ -147,6 +148,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 g_vidFolderCount = CType(formatter.Deserialize(encryptStream), Dictionary(Of String, ezfpFolderCntParams))
                             End Using
                         End Using
@@ -230,6 +232,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 g_TagCategoryCollectionCache = CType(formatter.Deserialize(encryptStream), TagCategoryCollectionCache)
                                 searchCrit = g_TagCategoryCollectionCache.searchCrit
                                 g_TagCategoryCollectionCache.searchCrit = Nothing
@@ -320,6 +323,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 g_MPlayerSettings = CType(formatter.Deserialize(encryptStream), MPlayerSettings)
                                 doGetMPlayerSettingsCache = True
                             End Using
@@ -396,6 +400,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 g_imgFolderCount = CType(formatter.Deserialize(encryptStream), Dictionary(Of String, ezfpFolderCntParams))
                             End Using
                         End Using
@@ -436,6 +441,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 gmediaContentInfo = CType(formatter.Deserialize(encryptStream), mediaContentInfo)
                                 doGetMediaContentStatsCache = True
                             End Using
@@ -518,6 +524,7 @@ Partial Module module1
                             'DES decryption transform on incoming bytes.
                             Using encryptStream As Stream = New CryptoStream(fStream, encryptor, CryptoStreamMode.Read)
                                 Dim formatter As New BinaryFormatter
+                                formatter.Binder = New CacheSerializationBinder
                                 gEZFP_MediaFolderCache = CType(formatter.Deserialize(encryptStream), EZFP_MediaFolderCache)
                                 doGetMediaFolderCache = True
                             End Using

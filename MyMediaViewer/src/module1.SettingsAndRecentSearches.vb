@@ -52,6 +52,7 @@ Partial Module module1
                     Using decryptor As System.Security.Cryptography.ICryptoTransform = symProv.CreateDecryptor
                         Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                             Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                            binFormatter.Binder = New CacheSerializationBinder
                             existingDict = binFormatter.Deserialize(cryptStrm)
                         End Using
                     End Using
@@ -90,6 +91,7 @@ Partial Module module1
                     Using decryptor As System.Security.Cryptography.ICryptoTransform = symProv.CreateDecryptor
                         Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                             Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                            binFormatter.Binder = New CacheSerializationBinder
                             existingDict = binFormatter.Deserialize(cryptStrm)
                         End Using
                     End Using
@@ -166,6 +168,7 @@ Partial Module module1
                     Using decryptor As ICryptoTransform = symProv.CreateDecryptor
                         Using cryptStrm As Stream = New CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                             Dim binFormatter As New BinaryFormatter()
+                            binFormatter.Binder = New CacheSerializationBinder
                             Dim o As Object = binFormatter.Deserialize(cryptStrm)
                             l_videoFolderInfo = If(o Is Nothing, Nothing, DirectCast(o, videoFolderInfo))
                         End Using
@@ -194,6 +197,7 @@ Partial Module module1
                             Using decryptor As ICryptoTransform = symProv.CreateDecryptor
                                 Using cryptStrm As Stream = New CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                                     Dim binFormatter As New BinaryFormatter()
+                                    binFormatter.Binder = New CacheSerializationBinder
                                     Dim o As Object = binFormatter.Deserialize(cryptStrm)
                                     _VideoHistoryObj = If(o Is Nothing, Nothing, DirectCast(o, VideoHistoryObj))
                                 End Using
@@ -243,6 +247,7 @@ Partial Module module1
                     Using decryptor As ICryptoTransform = symProv.CreateDecryptor
                         Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                             Dim binFormatter As New BinaryFormatter()
+                            binFormatter.Binder = New CacheSerializationBinder
                             ezfp_VideoSearchHistoryCollection = binFormatter.Deserialize(cryptStrm)
                         End Using
                     End Using
@@ -387,6 +392,7 @@ Partial Module module1
                     Using decryptor As ICryptoTransform = symProv.CreateDecryptor
                         Using cryptStrm As Stream = New System.Security.Cryptography.CryptoStream(Strm, decryptor, System.Security.Cryptography.CryptoStreamMode.Read)
                             Dim binFormatter As New BinaryFormatter()
+                            binFormatter.Binder = New CacheSerializationBinder
                             ezfp_ImageSearchHistoryCollection = binFormatter.Deserialize(cryptStrm)
                         End Using
                     End Using

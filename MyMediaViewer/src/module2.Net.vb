@@ -877,7 +877,7 @@ Partial Module module2
         Try
             If File.Exists(getActorDetailsFile()) Then
                 Using fs As New FileStream(getActorDetailsFile(), FileMode.Open, FileAccess.Read)
-                    Dim d As Dictionary(Of String, ActorDetail) = CType(New BinaryFormatter().Deserialize(fs), Dictionary(Of String, ActorDetail))
+                    Dim d As Dictionary(Of String, ActorDetail) = CType(New BinaryFormatter() With {.Binder = New CacheSerializationBinder}.Deserialize(fs), Dictionary(Of String, ActorDetail))
                     For Each kv In d
                         l_actorDetails(kv.Key) = kv.Value
                     Next
