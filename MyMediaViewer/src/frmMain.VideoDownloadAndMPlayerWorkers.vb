@@ -503,9 +503,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Same pass structure, driven by b.completed. An item counts as done when its preview file
-    ''' exists or generation returns True. doThumbnailPreviewWorkerCommand(2, ...) is sent after
-    ''' every item that was handled, whether it succeeded or not.
+    ''' Same pass structure, driven by b.completed. An item counts as done once it has been
+    ''' handled, whether its preview file exists, generation made it or generation failed, so a
+    ''' video whose preview cannot be made is not retried forever. doThumbnailPreviewWorkerCommand(2,
+    ''' ...) is sent after every item that was handled, whether it succeeded or not.
     ''' </summary>
     Private Sub bgwVideoPreviewHoverThumnails_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwVideoPreviewHoverThumnails.DoWork
         If g_videoThumbPreviewDict.Count = 0 Then Exit Sub
@@ -527,11 +528,10 @@ Partial Public Class frmMain
 
                     If File.Exists(g_movieThumbPreviewObject.thumbnailname) = False Then
 
-                        b.completed = doGenerateVideoHoverPreview(b, g_movieThumbPreviewObject, False, "")
+                        doGenerateVideoHoverPreview(b, g_movieThumbPreviewObject, False, "")
 
-                    Else
-                        b.completed = True
                     End If
+                    b.completed = True
                     doThumbnailPreviewWorkerCommand(2, CStr(b.id), b)
 
                 End If
