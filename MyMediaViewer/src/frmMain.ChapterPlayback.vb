@@ -207,11 +207,12 @@ Partial Public Class frmMain
 
                 If bShowingPlaylist Then
                     ' Rotation wins over random position. For random, a duration of 120 gives
-                    ' getRnd(119) + 1.
+                    ' getRnd(119) + 1. An empty duration leaves the position unchanged.
                     If frmEmbeddedWMP.chkRotatePlaylist.Checked AndAlso frmEmbeddedWMP.nRotatePlaylist.Value > 0 Then
                         frmEmbeddedWMP.doSetRotateInterval(moviepath, currentPosInMilliSeconds)
                     ElseIf frmEmbeddedWMP.chkPlayerRandomPosition.Checked Then
-                        frmEmbeddedWMP.doSetMyPlayerPosition(CInt(getRnd(getVideoDurationByID(EZFPGlobalMovieID) - 1) + 1))
+                        Dim durationStr As String = getVideoDurationByID(EZFPGlobalMovieID)
+                        If durationStr.Length > 0 Then frmEmbeddedWMP.doSetMyPlayerPosition(CInt(getRnd(CInt(durationStr) - 1) + 1))
                     End If
                 End If
                 frmEmbeddedWMP.Focus()
