@@ -290,7 +290,7 @@ Partial Module module1
                 g_mimeTypes.Add("application/java-vm", ".class")
                 g_mimeTypes.Add("application/x-java-jnlp-file", ".jnlp")
                 g_mimeTypes.Add("application/java-serialized-object", ".ser")
-                g_mimeTypes.Add("text/x-java-source,java", ".java")
+                g_mimeTypes.Add("text/x-java-source", ".java")
                 g_mimeTypes.Add("application/javascript", ".js")
                 g_mimeTypes.Add("application/json", ".json")
                 g_mimeTypes.Add("application/vnd.joost.joda-archive", ".joda")
@@ -773,10 +773,9 @@ Partial Module module1
                 g_mimeTypes.Add(".s", "text/x-asm")
                 g_mimeTypes.Add(".atomcat", "application/atomcat+xml")
                 g_mimeTypes.Add(".atomsvc", "application/atomsvc+xml")
-                ' The key is the whole text ".atom, .xml". A lookup by ".atom" or ".xml" alone
-                ' does not reach this entry. The plain ".xml" key further down is a separate
-                ' entry.
-                g_mimeTypes.Add(".atom, .xml", "application/atom+xml")
+                ' Only ".atom" is keyed here. The ".xml" of the other branch's value has its own
+                ' ".xml" key further down, and a key must not be added twice.
+                g_mimeTypes.Add(".atom", "application/atom+xml")
                 g_mimeTypes.Add(".ac", "application/pkix-attr-cert")
                 g_mimeTypes.Add(".aif", "audio/x-aiff")
                 g_mimeTypes.Add(".avi", "video/x-msvideo")
@@ -992,14 +991,14 @@ Partial Module module1
                 g_mimeTypes.Add(".class", "application/java-vm")
                 g_mimeTypes.Add(".jnlp", "application/x-java-jnlp-file")
                 g_mimeTypes.Add(".ser", "application/java-serialized-object")
-                g_mimeTypes.Add(".java", "text/x-java-source,java")
+                g_mimeTypes.Add(".java", "text/x-java-source")
                 g_mimeTypes.Add(".js", "application/javascript")
                 g_mimeTypes.Add(".json", "application/json")
                 g_mimeTypes.Add(".joda", "application/vnd.joost.joda-archive")
                 g_mimeTypes.Add(".jpm", "video/jpm")
-                ' The key is the single string ".jpeg, .jpg". A lookup by ".jpg" or ".jpeg" alone
-                ' finds nothing here, because keys only match as whole strings.
-                g_mimeTypes.Add(".jpeg, .jpg", "image/jpeg")
+                ' The two extensions joined in the other branch's value each get a key here.
+                g_mimeTypes.Add(".jpeg", "image/jpeg")
+                g_mimeTypes.Add(".jpg", "image/jpeg")
                 g_mimeTypes.Add(".jpgv", "video/jpeg")
                 g_mimeTypes.Add(".ktz", "application/vnd.kahootz")
                 g_mimeTypes.Add(".mmd", "application/vnd.chipnuts.karaoke-mmd")
@@ -1272,9 +1271,8 @@ Partial Module module1
                 g_mimeTypes.Add(".rtf", "application/rtf")
                 g_mimeTypes.Add(".rtx", "text/richtext")
                 g_mimeTypes.Add(".link66", "application/vnd.route66.link66+xml")
-                ' As with the Atom key, ".rss, .xml" is stored as one key. A lookup by ".rss"
-                ' alone does not match it.
-                g_mimeTypes.Add(".rss, .xml", "application/rss+xml")
+                ' As with the Atom key, only ".rss" is keyed here.
+                g_mimeTypes.Add(".rss", "application/rss+xml")
                 g_mimeTypes.Add(".shf", "application/shf+xml")
                 g_mimeTypes.Add(".st", "application/vnd.sailingtracker.track")
                 g_mimeTypes.Add(".svg", "image/svg+xml")
@@ -1400,7 +1398,7 @@ Partial Module module1
                 g_mimeTypes.Add(".der", "application/x-x509-ca-cert")
                 g_mimeTypes.Add(".fig", "application/x-xfig")
                 g_mimeTypes.Add(".xhtml", "application/xhtml+xml")
-                ' A lookup by ".xml" reaches this entry, not the joined Atom or RSS keys above.
+                ' A lookup by ".xml" reaches this entry, not the Atom or RSS keys above.
                 g_mimeTypes.Add(".xml", "application/xml")
                 g_mimeTypes.Add(".xdf", "application/xcap-diff+xml")
                 g_mimeTypes.Add(".xenc", "application/xenc+xml")
