@@ -283,14 +283,17 @@ Public Class BrowseTests
         Assert.DoesNotContain(Directory.GetFiles(Path.GetDirectoryName(p.Folder)), Function(f) f.Contains("\"))
     End Sub
 
-    'Hovering a thumbnail makes its preview with ffmpeg
+    'Hovering a thumbnail makes its preview with ffmpeg; previews made in the background for the videos
+    'the page shows end even when one cannot be made (no ffmpeg to make it with)
     <Fact>
     Public Sub HoverMakesAPreview()
         Dim d As String = p.NewFolder("hover")
         makeVideo(Path.Combine(d, "hover video.mp4"), "testsrc=duration=5")
+        makeVideo(Path.Combine(d, "other video.mp4"), "testsrc=duration=3")
         addFolder(d)
         showFolder(d)
         Dim id As Integer = videoID(d, "hover video.mp4")
+        Dim other As Integer = videoID(d, "other video.mp4")
         withHoverMode("Video", Sub()
                                    Assert.True(p.Run(Function() isVideoThumbnailPreview()))
                                    p.Run(Sub() M.doMovieThumbPreview(1, id, M.videogrid_getIndexById(id, True)))
@@ -301,6 +304,24 @@ Public Class BrowseTests
                                        p.Run(Sub() getVideoThumbnailPreviewFilename(addSlash(d) & "hover video.mp4", exists))
                                    End While
                                    Assert.True(exists)
+                                   Dim before As Boolean = p.Run(Function() MyMediaViewer.My.MyProject.Forms.frmSettings.chkBackgroundGenerateVideoPreviewGif.Checked)
+                                   Dim ffmpeg As String = p.Run(Function() EZFPThumbnailPreviewPath)
+                                   Try
+                                       'As the page asks when the other video's thumbnail comes into view, on a machine without ffmpeg
+                                       Assert.True(p.Run(Function()
+                                                             MyMediaViewer.My.MyProject.Forms.frmSettings.chkBackgroundGenerateVideoPreviewGif.Checked = True
+                                                             EZFPThumbnailPreviewPath = ""
+                                                             M.doGenerateBackgroundVideoPreview(M.videogrid_getIndexById(other, True), CStr(other))
+                                                             Return M.bgwVideoPreviewHoverThumnails.IsBusy
+                                                         End Function))
+                                       Assert.True(LibraryTests.WaitFor(Function() Not p.Run(Function() M.bgwVideoPreviewHoverThumnails.IsBusy)))
+                                   Finally
+                                       p.Run(Sub()
+                                                 MyMediaViewer.My.MyProject.Forms.frmSettings.chkBackgroundGenerateVideoPreviewGif.Checked = before
+                                                 M.doStopVideoThumbnailHoverPreviewBackgroundGenerationProcess()
+                                                 EZFPThumbnailPreviewPath = ffmpeg
+                                             End Sub)
+                                   End Try
                                End Sub)
     End Sub
 
