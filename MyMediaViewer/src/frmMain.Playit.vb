@@ -358,7 +358,9 @@ Partial Public Class frmMain
                 EZFPGlobalMovieID = CInt(currentMovieID)
 
                 If Not IsNothing(g_EZFPPlayerVideo) AndAlso g_EZFPPlayerVideo.Count > 0 Then
-                    frmEmbeddedWMP.mediaProgress.MaxValue = g_EZFPPlayerVideo(0).length.Value
+                    ' A video with no stored length keeps the maximum until the player reports the
+                    ' duration.
+                    If g_EZFPPlayerVideo(0).length.HasValue Then frmEmbeddedWMP.mediaProgress.MaxValue = g_EZFPPlayerVideo(0).length.Value
                     ' The rating is compared with twice the chosen favourite threshold. A
                     ' threshold of 4 marks ratings of 8 or more.
                     frmEmbeddedWMP.doUpdateFavoriteButton(g_EZFPPlayerVideo(0).rating IsNot Nothing AndAlso g_EZFPPlayerVideo(0).rating >= CDbl(frmSettings.cmboFavRating.Text) * 2)
