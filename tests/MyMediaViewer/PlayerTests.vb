@@ -421,6 +421,22 @@ Public Class PlayerTests
                           Player.nRotatePlaylist.Value = interval
                       End Sub)
             End Try
+            'random position on, for a video of the playlist with no stored duration: it plays all the same
+            Dim random As Boolean = p.Run(Function() Player.chkPlayerRandomPosition.Checked)
+            Try
+                p.Run(Sub()
+                          ExecSQL("UPDATE movies SET length = NULL WHERE ID = {0}", one)
+                          Player.chkPlayerRandomPosition.Checked = True
+                      End Sub)
+                navigate(Sub()
+                             M.setcurrentClip(first, 0)
+                             M.playVideoChapter(one, -1, 1)
+                         End Sub)
+                Assert.Equal(one, p.Run(Function() EZFPGlobalMovieID))
+                Assert.Equal(WMPPlayState.wmppsPlaying, playState())
+            Finally
+                p.Run(Sub() Player.chkPlayerRandomPosition.Checked = random)
+            End Try
             'Home shows the library again
             navigate(Sub() M.doNavHomeVideos())
             Assert.True(p.Run(Function() M.WebBrowser1.Visible AndAlso Not M.WebBrowser3.Visible))
