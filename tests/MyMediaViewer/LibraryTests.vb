@@ -589,6 +589,25 @@ Public Class LibraryTests
         End Using
     End Sub
 
+    'The content types of downloads: a download's content type names its file's extension, and the
+    'table's other direction gives an extension its content type (a .jpg or .jpeg picture image/jpeg)
+    <Fact>
+    Public Sub DownloadContentTypesAndExtensions()
+        Assert.Equal(".jpg", p.Run(Function() getFileExtensionByContentType("image/jpeg")))
+        Assert.Equal(".java", p.Run(Function() getFileExtensionByContentType("text/x-java-source")))
+        Dim populate As Reflection.MethodInfo = GetType(module1).GetMethod("doPopulateMimeTypes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Try
+            Assert.Equal({"image/jpeg", "image/jpeg", "application/atom+xml", "application/rss+xml", "application/xml"},
+                         p.Run(Function()
+                                   populate.Invoke(Nothing, {False})
+                                   Return {".jpg", ".jpeg", ".atom", ".rss", ".xml"}.Select(Function(x) If(g_mimeTypes.ContainsKey(x), g_mimeTypes(x), "")).ToArray
+                               End Function))
+        Finally
+            'downloads fill the table in their own direction again on first use
+            p.Run(Sub() g_mimeTypes.Clear())
+        End Try
+    End Sub
+
     'Folder browser: Add ▸ video folder in frmFolderBrowser: the folder picked in the tree
     '(ExpTree) is the selection, "New folder" makes a sub-folder there (named in an input box) and
     'selects it, and OK adds that folder to the library
