@@ -19,8 +19,10 @@ Partial Module module1
         Try
 
             ' The two branches list the same pairs in the same order, with key and value swapped.
-            ' Adding, removing or editing a pair in one branch needs the mirror change in the
-            ' other, or the two directions will disagree.
+            ' A value that joins two extensions is keyed by each of them in the other branch,
+            ' except an extension that has a key of its own there. Adding, removing or editing a
+            ' pair in one branch needs the mirror change in the other, or the two directions will
+            ' disagree.
             If keyIsContentType = True Then
 
                 ' Content type keyed to extension. Each content type string is a key here, so the
