@@ -831,8 +831,8 @@ Partial Module module2
     End Sub
 
     ''' <summary>
-    ''' Links to a performer's IMDb and TMDb pages; without ids the search pages of both sites for
-    ''' the performer shown. source 1 is the lightbox, 2 frmEditCast.
+    ''' Links to a performer's IMDb and TMDb pages; without ids the home pages of both sites, until
+    ''' CastWebLinks puts in the performer's own. source 1 is the lightbox, 2 frmEditCast.
     ''' </summary>
     Public Function getActorIMDBHTMLLink(ByVal imdbID As String, ByVal tmdbID As String, ByVal source As Integer) As String
         Dim imdbURL As String, tmdbURL As String
