@@ -393,8 +393,8 @@ Partial Public Class frmSettings
         oldPath = addSlash(oldPath)
         newPath = addSlash(newPath)
 
-        ' Any exception ends the method and is discarded. Rows already updated keep the new path,
-        ' and folder-level steps after the failure do not run.
+        ' Any exception ends the method and is passed on to the caller, which reports it. Rows
+        ' already updated keep the new path, and folder-level steps after the failure do not run.
         Try
 
             ' A non-negative ID rewrites just that one movie row. It skips favourites, keywords,
@@ -440,9 +440,9 @@ Partial Public Class frmSettings
                             rs.SetValue(rs.GetOrdinal("fullpath"), newDbFullPath)
                             rs.Update()
 
-                            'Update thumbnail video name
-                            g_VideoThumbnailTools.updateThumbnailVideoname(oldPath & rs("filename"),
-                                                                           newPath & rs("filename"))
+                            'Update thumbnail video name (a subfolder's movie is keyed by its own folder)
+                            g_VideoThumbnailTools.updateThumbnailVideoname(dbFullPath & rs("filename"),
+                                                                           newDbFullPath & rs("filename"))
 
                             If Not updateByID Then
                                 ' Many movies share one fullpath, so favourites, keywords and
@@ -489,6 +489,7 @@ Partial Public Class frmSettings
             End If
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -561,6 +562,7 @@ Partial Public Class frmSettings
             End If
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
