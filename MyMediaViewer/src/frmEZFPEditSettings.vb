@@ -94,9 +94,19 @@ Public Class frmEZFPEditSettings
                     Dim newname As String = frmEZFPMessageBox.showEZFPInputBox("Enter a new name for this saved search:", "RenreTec", CStr(lstSearches.Items(lstSearches.SelectedIndex)), MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "", False, False, False, False, Nothing, 0, False, 0, False, 0, Nothing, False, False, "", "", False)
                     newname = stripInvalidChars(newname, False)
                     If Trim(newname) <> "" Then
-                        ' Only rows under the current marker with the old name are renamed. The
-                        ' last-search rows are never listed, so they cannot be selected here.
-                        ExecSQL("UPDATE searchcriteria SET category = {0} WHERE movie = {1} AND category = {2}", Trim(newname), IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}"), lstSearches.Items(lstSearches.SelectedIndex))
+                        ' A name another search of the marker already has (the database compares
+                        ' without case) is refused: the two searches' rows would merge, and one
+                        ' search_settings row, keyed by the first row's ID, would be orphaned.
+                        Dim marker As String = CStr(IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}"))
+                        Dim sname As String = CStr(lstSearches.Items(lstSearches.SelectedIndex))
+                        Dim nname As String = Trim(newname)
+                        If Not String.Equals(nname, sname, StringComparison.OrdinalIgnoreCase) AndAlso (From recset In db.searchcriteria Where recset.movie = marker AndAlso recset.category = nname).Count > 0 Then
+                            frmEZFPMessageBox.showEZFPMsgBox("Search <b>'" & nname & "'</b> already exists!", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, "RenreTec", "", False, False, Nothing, 0, "", True, 0, False, 0, Nothing, False, False, Nothing, False, "", False, False, "", False, False, False, False)
+                        Else
+                            ' Only rows under the current marker with the old name are renamed. The
+                            ' last-search rows are never listed, so they cannot be selected here.
+                            ExecSQL("UPDATE searchcriteria SET category = {0} WHERE movie = {1} AND category = {2}", nname, marker, sname)
+                        End If
                     End If
                     initMySearches(CStr(IIf(mediaType = mediaTypes.movies, "{EZFPSEARCHVIDS}", "{EZFPSEARCHPICS}")))
                     rebuildWebSearchMenu(False)
