@@ -204,6 +204,11 @@ Partial Public Class frmSettings
                         _moveVideoThumbnailParams.cmd = 2  'move to custom folder
                         bgwMoveVideoThumbnails.RunWorkerAsync()
 
+                    ElseIf rbThumbDirDatabase.Checked Then
+
+                        _moveVideoThumbnailParams.cmd = 3  'move to the database
+                        bgwMoveVideoThumbnails.RunWorkerAsync()
+
                     End If
                 End If
 
