@@ -458,6 +458,10 @@ Public Class LibraryTests
               End Sub)
         Assert.True(WaitFor(Function() p.Run(Function() iVideoPage = 1 AndAlso l_videoFolderInfo.totalFolders.Count = 2)))
         Dim tile As Integer = p.Run(Function() l_videoFolderInfo.totalFolders.IndexOf(addSlash(a)))
+        'the sub-folder's video has its thumbnail in the cache database, keyed by its own folder
+        Dim subID As String = CStr(Scalar("SELECT ID FROM movies WHERE filename = 's.mp4' AND fullpath = '" & sqlPath(Path.Combine(a, "sub")) & "'"))
+        Dim hasThumb As Func(Of String, Boolean) = Function(folder) p.Run(Function() g_VideoThumbnailTools.getMyThumbnailObject(addSlash(folder) & "s.mp4", subID).exists)
+        Assert.True(WaitFor(Function() hasThumb(Path.Combine(a, "sub"))))
         Dim said As String = ""
         Answering(p, Sub() M.doEZFPEditableUpdate(tile, 0, "x", 0, Path.GetFileName(b)), Answer(Of frmEZFPMessageBox)(Sub(f)
                                                                                                                         said = f.lblMessage.Text
@@ -469,6 +473,7 @@ Public Class LibraryTests
         Assert.True(File.Exists(Path.Combine(renamed, "a.mp4")) AndAlso Not Directory.Exists(a))
         Assert.Equal(1, count("movies", "filename = 'a.mp4' AND fullpath = '" & sqlPath(renamed) & "'"))
         Assert.Equal(1, count("movies", "filename = 's.mp4' AND fullpath = '" & sqlPath(Path.Combine(renamed, "sub")) & "'"))
+        Assert.True(hasThumb(Path.Combine(renamed, "sub")))
         Assert.Equal(1, count("paths", "mtype = 0 AND path = '" & sqlPath(renamed) & "'"))
         Assert.Contains(Path.GetFileName(renamed), File.ReadAllText(Path.Combine(p.Folder, "temp", "videolibrary.htm")))
 

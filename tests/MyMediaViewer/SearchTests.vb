@@ -362,5 +362,39 @@ Public Class SearchTests
         Assert.Equal(2, ShownVideos(p).Count)
         p.Run(Sub() M.doMovieSavedSearch(w & " mkv"))
         Assert.Equal({w & "_b.mkv"}, ShownVideos(p))
+
+        'a second saved search; renaming the first to its name in the saved searches window is refused
+        'and both are kept as saved, a rename to a new name keeps the search and its dialog settings
+        p.Run(Sub() saveSearchCriteria(w & " other", True))
+        Dim said As New List(Of String)
+        'the saved searches window (initMe shows it) with the search picked and Rename clicked, the new
+        'name typed in the prompt, then closed
+        Dim rename As Action(Of String) = Sub(newName)
+                                              Answer(Of frmEZFPMessageBox)(p, Sub(b)
+                                                                                  said.Add(b.lblMessage.Text)
+                                                                                  b.txtInput.Text = newName
+                                                                                  b.DialogResult = DialogResult.OK
+                                                                              End Sub,
+                                                                           Sub() Answer(Of frmEZFPEditSettings)(p, Sub(f)
+                                                                                                                       f.lstSearches.SelectedIndex = f.lstSearches.Items.IndexOf(w & " mkv")
+                                                                                                                       GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.cbRename, New Object() {EventArgs.Empty})
+                                                                                                                       f.Close()
+                                                                                                                   End Sub, Sub() MyMediaViewer.My.MyProject.Forms.frmEZFPEditSettings.initMe(2)))
+                                          End Sub
+        Dim rowsOf As Func(Of String, Integer) = Function(name) p.Run(Function() getRecordCountBySQL("searchcriteria", "movie = '{EZFPSEARCHVIDS}' AND category = '" & name & "'"))
+        Dim rows() As Integer = {rowsOf(w & " mkv"), rowsOf(w & " other")}
+        Dim settingsID As Integer = p.Run(Function() getSearchSettingsID("{EZFPSEARCHVIDS}", w & " mkv"))
+        Assert.True(settingsID > 0)
+        rename(w & " other")
+        Assert.Equal(2, said.Count)
+        Assert.Contains("already exists", said(1))
+        Assert.Equal(rows, {rowsOf(w & " mkv"), rowsOf(w & " other")})
+        Assert.True(p.Run(Function() getSearchSettingsID("{EZFPSEARCHVIDS}", w & " other")) > 0)
+        p.Run(Sub() M.doMovieSavedSearch(w & " mkv"))
+        Assert.Equal({w & "_b.mkv"}, ShownVideos(p))
+        rename(w & " mkv renamed")
+        Assert.Equal(settingsID, p.Run(Function() getSearchSettingsID("{EZFPSEARCHVIDS}", w & " mkv renamed")))
+        p.Run(Sub() M.doMovieSavedSearch(w & " mkv renamed"))
+        Assert.Equal({w & "_b.mkv"}, ShownVideos(p))
     End Sub
 End Class

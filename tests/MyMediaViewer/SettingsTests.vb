@@ -497,6 +497,38 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    'Thumbnail Settings: the location "Database" applied and confirmed runs the move, which ends with
+    '"Done" and gives the button back its "Update" caption
+    <Fact>
+    Public Sub ThumbnailLocationDatabaseAppliedEndsAndFreesTheButton()
+        Dim kept As RadioButton = p.Run(Function() {Fm.frmSettings.rbThumbDirSame, Fm.frmSettings.rbThumbDirCustom, Fm.frmSettings.rbThumbDirDatabase}.FirstOrDefault(Function(r) r.Checked))
+        Dim said As New List(Of String)
+        AnswerDialogs(Of frmEZFPMessageBox)(p, Sub(b)
+                                                   said.Add(b.lblMessage.Text)
+                                                   b.DialogResult = DialogResult.Yes
+                                               End Sub,
+                                            Sub(b)
+                                                said.Add(b.lblMessage.Text)
+                                                b.DialogResult = DialogResult.OK
+                                            End Sub)
+        Try
+            p.Run(Sub()
+                      Fm.frmSettings.rbThumbDirDatabase.Checked = True
+                      ClickOn(Fm.frmSettings.cbApplyThumbLocation)
+                  End Sub)
+            Dim until As Date = Now.AddSeconds(30)
+            While said.Count < 2 AndAlso Now < until
+                Thread.Sleep(200)
+            End While
+            Assert.Equal(2, said.Count)
+            Assert.Contains("to the database", said(0))
+            Assert.Equal("Done", said(1))
+            Assert.Equal("Update", p.Run(Function() Fm.frmSettings.cbApplyThumbLocation.Text))
+        Finally
+            p.Run(Sub() CType(If(kept, Fm.frmSettings.rbThumbDirSame), RadioButton).Checked = True)
+        End Try
+    End Sub
+
     'About shows the version, a tip page is written with its picture, and the tag usage report
     'counts the library's tags
     <Fact>
