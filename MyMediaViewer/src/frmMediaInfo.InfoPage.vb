@@ -35,9 +35,10 @@ Partial Public Class frmMediaInfo
             Dim folder As String = ID.Replace(EZFP_CONTENT_FOLDER, "").Replace(EZFP_CONTENT_MULTIPLEFOLDERS, "")
             folder = addSlash(folder)
 
-            ' The LIKE pattern is the folder followed by %, so it counts every video whose path
-            ' starts with it, subfolders included.
-            totalcount = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies where fullpath like {0}", folder & "%")(0)
+            ' The LIKE pattern is the slash-terminated folder followed by %, so it counts every video
+            ' whose path starts with it, subfolders included (on Linux stored natively, "/a/b/c\"
+            ' under "/a/b\"), and none of a sibling folder whose name merely starts the same.
+            totalcount = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies where fullpath like {0} ESCAPE '!' OR fullpath like {1} ESCAPE '!'", escapeLikePattern(folder) & "%", escapeLikePattern(getNativePath(folder)) & "%")(0)
             sHTML.Append("<tr><td width='40%' valign='top'><b>Folder" & EZFP_SEP & "</b></td><td width='60%'>" & folder & "</td></tr>")
             sHTML.Append("<tr><td width='40%' valign='top'><b>Total Videos" & EZFP_SEP & "</b></td><td width='60%'>" & Format(totalcount, "###,###,###,###") & "</td></tr>")
 
@@ -125,7 +126,9 @@ Partial Public Class frmMediaInfo
                         scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaTypes_e.Videos)
                     End If
 
-                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaTypes_e.Videos))(0)
+                    ' The folder and its subfolders (stored natively on Linux), not a sibling
+                    ' whose name starts the same.
+                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM movies WHERE (fullpath like {0} ESCAPE '!' OR fullpath like {2} ESCAPE '!') AND categoryid = {1}", escapeLikePattern(addSlash(scntfolder)) & "%", getCategoryIdByName(scategory, MediaTypes_e.Videos), escapeLikePattern(getNativePath(addSlash(scntfolder))) & "%")(0)
 
                     If Not IsNothing(_MediaInfoDetails) Then
                         _MediaInfoDetails.header = scntfolder
@@ -218,7 +221,9 @@ Partial Public Class frmMediaInfo
                         scategory = frmMain.doGetCategoryFromMediaPath(scntfolder, MediaTypes_e.Images)
                     End If
 
-                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE fullpath like {0} AND categoryid = {1}", scntfolder & "%", getCategoryIdByName(scategory, MediaTypes_e.Images))(0)
+                    ' The folder and its subfolders (stored natively on Linux), not a sibling
+                    ' whose name starts the same.
+                    ifilecnt = db.ExecuteStoreQuery(Of Integer)("SELECT count(*) FROM pictures WHERE (fullpath like {0} ESCAPE '!' OR fullpath like {2} ESCAPE '!') AND categoryid = {1}", escapeLikePattern(addSlash(scntfolder)) & "%", getCategoryIdByName(scategory, MediaTypes_e.Images), escapeLikePattern(getNativePath(addSlash(scntfolder))) & "%")(0)
 
                     If Not IsNothing(_MediaInfoDetails) Then
                         _MediaInfoDetails.header = scntfolder
