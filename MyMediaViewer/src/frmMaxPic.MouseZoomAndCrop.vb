@@ -40,6 +40,7 @@ Partial Public Class frmMaxPic
             ' above.
             While hwnd <> IntPtr.Zero
                 hwnd = FindWindow(vbNullString, "Save image as")
+                DoEvents()
             End While
 
             ' Pause, then let pending window messages run, so the form repaints with its controls
@@ -47,10 +48,14 @@ Partial Public Class frmMaxPic
             Sleep(300)
             DoEvents()
 
-            KillFiles(SaveFileDialog1.FileName, False)
-            ' The file at currentIMG is copied byte for byte, so on-screen zoom and pan are never
-            ' part of the saved file.
-            FileCopy(currentIMG, SaveFileDialog1.FileName)
+            ' Saved onto itself (the same path, by the file system's case rules), the picture is
+            ' already there: deleting the target would delete the source before the copy.
+            If Not String.Equals(getNativePath(SaveFileDialog1.FileName), getNativePath(currentIMG), If(Path.DirectorySeparatorChar = "\"c, StringComparison.OrdinalIgnoreCase, StringComparison.Ordinal)) Then
+                KillFiles(SaveFileDialog1.FileName, False)
+                ' The file at currentIMG is copied byte for byte, so on-screen zoom and pan are never
+                ' part of the saved file.
+                FileCopy(currentIMG, SaveFileDialog1.FileName)
+            End If
             OverlayMessage("Image saved")
             bypassShowNav = False
         End If
