@@ -225,6 +225,26 @@ Public Class BrowseTests
         Assert.Equal({"bird one", "bird two"}, pageVideos().OrderBy(Function(s) s).ToArray)
     End Sub
 
+    'The information of a folder with a subfolder (its tile's info on the category's folder page) counts
+    'the videos of the folder and its subfolder, not those of a folder beside it whose name begins the same
+    <Fact>
+    Public Sub FolderInformationCountsOnlyItsOwnVideos()
+        Dim d As String = p.NewFolder("herons")
+        Directory.CreateDirectory(Path.Combine(d, "birds", "young"))
+        Directory.CreateDirectory(Path.Combine(d, "birds2"))
+        makeVideo(Path.Combine(d, "birds", "heron one.mp4"))
+        makeVideo(Path.Combine(d, "birds", "young", "heron two.mp4"), "testsrc=duration=2")
+        makeVideo(Path.Combine(d, "birds2", "heron three.mp4"), "testsrc=duration=3")
+        addFolder(d)
+        navigate(Sub() M.doMovieNavigate(33))
+        navigate(Sub() M.doShowVideoByCategory(-1, Path.GetFileName(d)))
+        'the folder's count is made in the background
+        Assert.True(PictureTests.waitFor(p, Function() g_vidFolderCount.Values.Any(Function(c) c.path.EndsWith("birds\"))), "folder count")
+        Dim birds As Integer = p.Run(Function() l_videoFolderInfo.totalFolders.FindIndex(Function(f) f.EndsWith("birds")))
+        p.Run(Sub() M.showMovieInfoDialog("", idx:=birds, typ:=1))
+        Assert.Contains("Total Vidoes" & EZFP_SEP & "</b></td><td width='60%'>2<", page("mediainfomaindetails.htm"))
+    End Sub
+
     'Favourites, most viewed and watch later each list only their videos
     <Fact>
     Public Sub SpecialListsShowTheirVideos()

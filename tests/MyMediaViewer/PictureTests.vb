@@ -181,6 +181,30 @@ Public Class PictureTests
             closeViewer()
         End Try
     End Sub
+
+    'Save image as (doSavePictureAs), the file chosen in the save dialog and its overwrite confirmed: saved
+    'onto another picture, that one becomes a copy of the picture shown; saved onto the picture shown
+    'itself, the picture is kept as it was
+    <Fact>
+    Public Sub SaveImageAsOverwritesAnotherPictureAndKeepsItsOwn()
+        Dim ids() As Integer = showPictures(p, "save me.jpg")
+        Dim other As String = makePicture(p.NewFolder("saveto"), "older.jpg", 100, 100)
+        p.Run(Sub() M.showMaxPicture(ids(0)))
+        Try
+            Dim cur As String = getNativePath(p.Run(Function() Max.currentIMG))
+            Dim bytes() As Byte = File.ReadAllBytes(cur)
+            Dim dialog As SaveFileDialog = p.Run(Function() Max.SaveFileDialog1)
+            Dim overwrite As New LibraryTests.Reply("overwrite", Function(f) f.GetType.Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+            LibraryTests.Answering(p, Sub() Max.doSavePictureAs(), LibraryTests.ChooseFiles(dialog, other), overwrite)
+            Assert.Equal(bytes, File.ReadAllBytes(other))
+            LibraryTests.Answering(p, Sub() Max.doSavePictureAs(), LibraryTests.ChooseFiles(dialog, cur), overwrite)
+            Assert.True(File.Exists(cur))
+            Assert.Equal(bytes, File.ReadAllBytes(cur))
+        Finally
+            closeViewer()
+        End Try
+    End Sub
+
     'The picture page's slideshow (header slideshow menu: JS doRaiseSlideshowEvent(1)) shows the page's
     'pictures one after the other full screen until it is stopped
     <Fact>
@@ -300,5 +324,26 @@ Public Class PictureTests
         Assert.True(waitFor(p, Function() ("" & M.WebBrowser2.Url?.ToString).EndsWith("imagelibrary.htm")), "category page again")
         LibraryTests.ClickFolderTile(p, stripCharacters(Path.GetFileName(d)))
         Assert.True(waitFor(p, Function() tblPictures IsNot Nothing AndAlso tblPictures.Count = 1 AndAlso tblPictures(0).filename = "own.jpg"), "own tile")
+    End Sub
+
+    'The information of a folder with a subfolder (its tile's info on the category's folder page) counts
+    'the pictures of the folder and its subfolder, not those of a folder beside it whose name begins the same
+    <Fact>
+    Public Sub FolderInformationCountsOnlyItsOwnPictures()
+        Dim d As String = p.NewFolder("Egrets")
+        makePicture(Directory.CreateDirectory(Path.Combine(d, "birds")).FullName, "egret one.jpg", 300, 200)
+        makePicture(Directory.CreateDirectory(Path.Combine(d, "birds", "young")).FullName, "egret two.jpg", 300, 200)
+        makePicture(Directory.CreateDirectory(Path.Combine(d, "birds2")).FullName, "egret three.jpg", 300, 200)
+        p.Run(Sub()
+                  mediaType = mediaTypes.pictures
+                  M.toggleMainPanel(False)
+                  M.doShowCategory(LibraryTests.Settings.doCreateNewImageCategoryByFolder(d, False, "", True))
+              End Sub)
+        Assert.True(waitFor(p, Function() l_pictureFolderInfo.totalFolders.Count = 2), "category page")
+        'the folder's count is made in the background
+        Assert.True(waitFor(p, Function() g_imgFolderCount.Values.Any(Function(c) c.path.EndsWith("birds\"))), "folder count")
+        Dim birds As Integer = p.Run(Function() l_pictureFolderInfo.totalFolders.FindIndex(Function(f) addSlash(f).EndsWith("birds\")))
+        p.Run(Sub() M.showPictureInfoDialog(birds, 1))
+        Assert.Contains("Total Images" & EZFP_SEP & "</b></td><td width='60%'>2<", File.ReadAllText(Path.Combine(p.Folder, "temp", "mediainfomaindetails.htm")))
     End Sub
 End Class
