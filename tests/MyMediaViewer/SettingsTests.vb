@@ -516,10 +516,7 @@ Public Class SettingsTests
                       Fm.frmSettings.rbThumbDirDatabase.Checked = True
                       ClickOn(Fm.frmSettings.cbApplyThumbLocation)
                   End Sub)
-            Dim until As Date = Now.AddSeconds(30)
-            While said.Count < 2 AndAlso Now < until
-                Thread.Sleep(200)
-            End While
+            LibraryTests.WaitFor(Function() said.Count >= 2)
             Assert.Equal(2, said.Count)
             Assert.Contains("to the database", said(0))
             Assert.Equal("Done", said(1))
